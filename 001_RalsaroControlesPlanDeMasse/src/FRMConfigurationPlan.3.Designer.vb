@@ -1,0 +1,51 @@
+Partial Class FRMConfigurationPlan
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label_Titre1_Capteur As System.Windows.Forms.Label
+    Friend WithEvents Label_Titre3_Capteur As System.Windows.Forms.Label
+    Friend WithEvents Btn_Titre_Police_Capteur As System.Windows.Forms.Button
+    Friend WithEvents Btn_Supprimer_Objet As System.Windows.Forms.Button
+    Friend WithEvents Btn_Enregistrer As System.Windows.Forms.Button
+    Friend WithEvents Label_Sous_Titre_Selection As System.Windows.Forms.Label
+    Friend WithEvents Btn_Fermer_Fenetre As System.Windows.Forms.Button
+    Friend WithEvents Label_Titre_Police_Capteur As System.Windows.Forms.Label
+    Friend WithEvents Label_Config_Couleur_Bord_Alpha_Ecran As System.Windows.Forms.Label
+    Friend WithEvents Label_Titre2_Ecran As System.Windows.Forms.Label
+    Friend WithEvents Label_Config_Couleur_Fond_Alpha_Ecran As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_Config_Image_Ecran As System.Windows.Forms.PictureBox
+    Friend WithEvents Btn_Config_Couleur_Fond_Ecran As System.Windows.Forms.Button
+    Friend WithEvents Label_Config_Couleur_Fond_Ecran As System.Windows.Forms.Label
+    Friend WithEvents Label_Config_Image_Ecran As System.Windows.Forms.Label
+    Friend WithEvents Btn_Config_Image_Ecran As System.Windows.Forms.Button
+    Friend WithEvents PictureBox_Config_Couleur_Fond_Ecran As System.Windows.Forms.PictureBox
+    Friend WithEvents Btn_Config_Image_Supprimer_Ecran As System.Windows.Forms.Button
+    Friend WithEvents Btn_Config_Couleur_Bord_Ecran As System.Windows.Forms.Button
+    Friend WithEvents Label_Config_Couleur_Bord_Ecran As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_Config_Couleur_Bord_Ecran As System.Windows.Forms.PictureBox
+    Friend WithEvents TrackBar_Config_Couleur_Bord_Ecran As System.Windows.Forms.TrackBar
+    Friend WithEvents TrackBar_Config_Couleur_Fond_Ecran As System.Windows.Forms.TrackBar
+    Friend WithEvents Label_Titre_Nom_Ecran As System.Windows.Forms.Label
+    Friend WithEvents TextBox_Titre_Nom_Ecran As System.Windows.Forms.TextBox
+    Friend WithEvents Label_Titre1_Ecran As System.Windows.Forms.Label
+    Friend WithEvents Label_Titre3_Poste As System.Windows.Forms.Label
+    Friend WithEvents Label_Config_Sur_Plan_Apparition_Ecran_Poste As System.Windows.Forms.Label
+    Friend WithEvents ComboBox_Config_Sur_Plan_Apparition_Ecran_Poste As System.Windows.Forms.ComboBox
+    Friend WithEvents Label_Config_Couleur_Bord_Alpha_Poste As System.Windows.Forms.Label
+    Friend WithEvents Label_Titre2_Poste As System.Windows.Forms.Label
+    Friend WithEvents Label_Config_Couleur_Fond_Alpha_Poste As System.Windows.Forms.Label
+    Friend WithEvents Btn_Config_Couleur_Fond_Poste As System.Windows.Forms.Button
+    Friend WithEvents Label_Config_Couleur_Fond_Poste As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_Config_Couleur_Fond_Poste As System.Windows.Forms.PictureBox
+    Friend WithEvents Btn_Config_Couleur_Bord_Poste As System.Windows.Forms.Button
+    Friend WithEvents Label_Config_Couleur_Bord_Poste As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_Config_Couleur_Bord_Poste As System.Windows.Forms.PictureBox
+    Friend WithEvents TrackBar_Config_Couleur_Bord_Poste As System.Windows.Forms.TrackBar
+    Friend WithEvents TrackBar_Config_Couleur_Fond_Poste As System.Windows.Forms.TrackBar
+    Friend WithEvents Btn_Titre_Couleur_Poste As System.Windows.Forms.Button
+    Friend WithEvents Label_Titre_Couleur_Poste As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_Titre_Couleur_Poste As System.Windows.Forms.PictureBox
+    Friend WithEvents Label_Titre_Couleur_Alpha_Poste As System.Windows.Forms.Label
+    Friend WithEvents TrackBar_Titre_Couleur_Poste As System.Windows.Forms.TrackBar
+    Friend WithEvents Label_Titre_Nom_Poste As System.Windows.Forms.Label
+    Friend WithEvents Label_Titre_Police_Poste As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,49 @@
+Partial Class FRMConfigurationPlan
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TextBox_Titre_Nom_Poste As System.Windows.Forms.TextBox
+    Friend WithEvents Label_Titre1_Poste As System.Windows.Forms.Label
+    Friend WithEvents Btn_Titre_Police_Poste As System.Windows.Forms.Button
+    Friend WithEvents Label_Titre3_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Label_Config_Sur_Plan_Apparition_Ecran_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Label_Config_Couleur_Bord_Alpha_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Label_Titre2_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents ComboBox_Config_Sur_Plan_Apparition_Ecran_LienEcran As System.Windows.Forms.ComboBox
+    Friend WithEvents Label_Config_Couleur_Fond_Alpha_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Label_Titre_Couleur_Bord_Alpha_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_Config_Image_LienEcran As System.Windows.Forms.PictureBox
+    Friend WithEvents Btn_Titre_Couleur_LienEcran As System.Windows.Forms.Button
+    Friend WithEvents Btn_Config_Couleur_Fond_LienEcran As System.Windows.Forms.Button
+    Friend WithEvents Label_Config_Couleur_Fond_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Label_Titre_Nom_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Label_Config_Image_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Btn_Titre_Couleur_Bord_LienEcran As System.Windows.Forms.Button
+    Friend WithEvents Btn_Config_Image_LienEcran As System.Windows.Forms.Button
+    Friend WithEvents PictureBox_Config_Couleur_Fond_LienEcran As System.Windows.Forms.PictureBox
+    Friend WithEvents Label_Titre_Position_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Label_Titre_Couleur_Fond_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Btn_Config_Image_Supprimer_LienEcran As System.Windows.Forms.Button
+    Friend WithEvents Label_Config_Taille_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Label_Titre_Couleur_Bord_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Label_Titre_Couleur_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Btn_Config_Couleur_Bord_LienEcran As System.Windows.Forms.Button
+    Friend WithEvents Label_Titre_Police_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Label_Config_Couleur_Bord_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents TextBox_Titre_Nom_LienEcran As System.Windows.Forms.TextBox
+    Friend WithEvents PictureBox_Config_Couleur_Bord_LienEcran As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox_Titre_Couleur_Bord_LienEcran As System.Windows.Forms.PictureBox
+    Friend WithEvents Label_Config_Taille_Pourcent_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_Titre_Couleur_LienEcran As System.Windows.Forms.PictureBox
+    Friend WithEvents TrackBar_Config_Couleur_Bord_LienEcran As System.Windows.Forms.TrackBar
+    Friend WithEvents TrackBar_Titre_Couleur_Bord_LienEcran As System.Windows.Forms.TrackBar
+    Friend WithEvents TrackBar_Config_Couleur_Fond_LienEcran As System.Windows.Forms.TrackBar
+    Friend WithEvents Label_Titre1_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents TrackBar_Config_Taille_LienEcran As System.Windows.Forms.TrackBar
+    Friend WithEvents TrackBar_Titre_Couleur_Fond_LienEcran As System.Windows.Forms.TrackBar
+    Friend WithEvents Btn_Titre_Police_LienEcran As System.Windows.Forms.Button
+    Friend WithEvents ComboBox_Titre_Position_LienEcran As System.Windows.Forms.ComboBox
+    Friend WithEvents Label_Titre_Couleur_Fond_Alpha_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_Titre_Couleur_Fond_LienEcran As System.Windows.Forms.PictureBox
+    Friend WithEvents Label_Titre_Couleur_Alpha_LienEcran As System.Windows.Forms.Label
+    Friend WithEvents Btn_Titre_Couleur_Fond_LienEcran As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,7 @@
+namespace Ralsaro.Log
+{
+    public interface IFichierLog
+    {
+        ParametresFichierLog ParametresFichierLog { get; }
+    }
+}
