@@ -460,10 +460,10 @@ Public Module Conversion
         DimA = d.Year
 
         Dim1 = DimA Mod 19
-        DimB = CInt(DimA / 100)
-        DimC = (DimB - CInt(DimB / 4) - CInt((8 * DimB + 13) / 25) + 19 * Dim1 + 15) Mod 30
-        DimD = DimC - CInt(DimC / 28) * (1 - CInt(DimC / 28) * CInt(29 / (DimC + 1)) * CInt((21 - Dim1) / 11))
-        DimJour = DimD - ((DimA + CInt(DimA / 4) + DimD + 2 - DimB + CInt(DimB / 4)) Mod 7) + 29
+        DimB = DimA \ 100
+        DimC = (DimB - DimB \ 4 - (8 * DimB + 13) \ 25 + 19 * Dim1 + 15) Mod 30
+        DimD = DimC - (DimC \ 28) * (1 - (DimC \ 28) * (29 \ (DimC + 1)) * ((21 - Dim1) \ 11))
+        DimJour = DimD - ((DimA + DimA \ 4 + DimD + 2 - DimB + DimB \ 4) Mod 7) + 28
         DimermonthtBase = 3
         ' DimJour is a day of March. Past 31 it rolls into April, for example 35 becomes day 4 of
         ' month 4.

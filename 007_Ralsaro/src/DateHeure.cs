@@ -29,7 +29,7 @@ namespace Ralsaro
 
         public long UnixTimeStamp
         {
-            get { return checked((long)Math.Round((double)(Math.Floor(mInstant.Ticks / 1E7)))); }
+            get { return checked((long)Math.Round((double)(Math.Floor(mInstant.ToUnixTimeTicks() / 1E7)))); }
         }
 
         public DateTime DateTime
@@ -69,7 +69,7 @@ namespace Ralsaro
 
         public TimeSpan Subtract(DateHeure dateheure)
         {
-            return new TimeSpan(checked(mInstant.Ticks - dateheure.mInstant.Ticks));
+            return new TimeSpan(checked(mInstant.ToUnixTimeTicks() - dateheure.mInstant.ToUnixTimeTicks()));
         }
 
         public override string ToString()
