@@ -108,14 +108,6 @@ Partial Public Class FRMAccueil : Inherits FRMEnfantMainMDI
 
 #Region "Enregistrement"
 #Region "Plan"
-    ''' <summary>
-    ''' Click droit sur le plan
-    ''' </summary>
-    Private Sub PlanClicDroit(ByVal sender As Object, ByVal xDansPlan As Integer, ByVal yDansPlan As Integer) Handles LidePlan2.OnClicDroit
-        ' The click coordinates are not used; the plan shows its own menu.
-        Me.LidePlan2.Afficher_Menu()
-    End Sub
-
 #End Region
 
 #End Region

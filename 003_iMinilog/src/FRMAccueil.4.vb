@@ -737,7 +737,7 @@ Partial Public Class FRMAccueil
     Private NotInheritable Class FontSerializationBinder
         Inherits System.Runtime.Serialization.SerializationBinder
 
-        Public Overrides Function BindToType(assemblyName As String, typeName As String) As Type
+        Public Overrides Function BindToType(assemblyName As String, typeName As String) As System.Type
             Select Case typeName
                 Case GetType(Font).FullName, GetType(FontStyle).FullName, GetType(GraphicsUnit).FullName
                     ' The type is always resolved from the Font assembly, whatever assembly name

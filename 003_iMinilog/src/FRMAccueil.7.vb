@@ -153,9 +153,9 @@ Partial Public Class FRMAccueil
                                     SetTSSLPrincipale(String.Format(My.Resources.Resources.RECUPERATION_VOIES_IMINILIDES, liMinilide.Nom, liMinilide.Adresse))
                                     ' The voies are rebuilt from the device on every pass and
                                     ' saved as one batch through EnregistrerLesVoies.
-                                    Dim lLesVoiesXMLD As List(Of iMinilog.Voie) = luiMinilideXMLD.GetLesVoies()
+                                    Dim lLesVoiesXMLD As List(Of Ralsaro.iMinilog.Voie) = luiMinilideXMLD.GetLesVoies()
                                     Dim lLesVoiesSQLite As New List(Of SQLite.iMinilog.Voie)
-                                    For Each lVoieXMLD As iMinilog.Voie In lLesVoiesXMLD
+                                    For Each lVoieXMLD As Ralsaro.iMinilog.Voie In lLesVoiesXMLD
                                         ' Each voie is created with liMinilide as its owner.
                                         Dim lVoieSQLite As New SQLite.iMinilog.Voie(liMinilide)
                                         lVoieSQLite.CopieDepuis(lVoieXMLD)
@@ -329,7 +329,7 @@ Partial Public Class FRMAccueil
                                         ' the loops below cast every item to
                                         ' XMLD.iMinilog.Alarme. Only XMLD alarms may be added
                                         ' to it.
-                                        Dim llesAlarmesAEnregistrer As New List(Of iMinilog.Alarme)
+                                        Dim llesAlarmesAEnregistrer As New List(Of Ralsaro.iMinilog.Alarme)
                                         ' *********************************
                                         ' * Récupération des dernières alarmes
                                         ' ********************************
@@ -477,7 +477,7 @@ Partial Public Class FRMAccueil
                                             ' Cycles are read only for devices whose
                                             ' GereLesCycles is true. For other devices the cycle
                                             ' counters are never touched.
-                                            Dim llesCyclesAEnregistrer As New List(Of iMinilog.Cycle)
+                                            Dim llesCyclesAEnregistrer As New List(Of Ralsaro.iMinilog.Cycle)
                                             SetTSSLPrincipale(String.Format(My.Resources.Resources.RECUPERATION_DERNIER_NUMERO_CYCLE_IMINILIDE, liMinilide.NumeroSerie))
                                             Dim lDernierCyclesiMinilide As Long = liMinilide.GetNumeroDerniereCycle()
                                             If (lDernierCyclesiMinilide > 0) Then
