@@ -6,7 +6,7 @@ Option Strict On
 ''' </summary>
 Public Class Voie
     ''' <summary>
-    ''' Implicit values are Inconnu = 0, Temperature = 1, Contact = 2. This differs from the integer
+    ''' Implicit values are Inconnu = 0, Temperature = 1, Contact = 2, TEMPERATURE_CONDUIT = 3. This differs from the integer
     ''' codes of IntegerToeType, where 0 means Temperature and 1 means Contact. Convert with
     ''' IntegerToeType and eTypeToInteger, never by casting.
     ''' </summary>
@@ -23,6 +23,10 @@ Public Class Voie
         ''' La voie est de type contact, donc sa valeur peut être 0 (fermé) ou 1 (ouvert)
         ''' </summary>
         Contact
+        ''' <summary>
+        ''' La voie est une température de conduit, tracée en escalier
+        ''' </summary>
+        TEMPERATURE_CONDUIT
     End Enum
     Protected mNumero As Integer = -1
     Protected mNumeroSerieIminilide As Long = -1L
@@ -196,7 +200,7 @@ Public Class Voie
                             ret = My.Resources.INCONNU
                         End If
                     End If
-                ' Reached only for Inconnu, since eType has no other members.
+                ' Reached for Inconnu and TEMPERATURE_CONDUIT.
                 Case Else
                     ' le type est inconnu, on regarde si c'est un contact
                     If mLibelleUnite.ToUpper.Contains("CONTACT") Then
