@@ -10,7 +10,7 @@ Public Class Mesure
     Inherits Ralsaro.iMinilog.Mesure
     Implements IMessageLog
 
-    Public Shadows Event OnMessageLog As IMessageLog.OnMessageLogEventHandler Implements IMessageLog.OnMessageLog
+    Public Shadows Event OnMessageLog As Global.Ralsaro.Log.OnMessageLogEventHandler Implements IMessageLog.OnMessageLog
 
     ''' <summary>
     ''' Reads skip readings stamped more than this many minutes after the current time.

@@ -10,6 +10,15 @@ Public Module iMinilog
 
 	Private Const NB_TENTATIVES_REQUETE As Integer = 3
 	Private Const MS_ENTRE_TENTATIVES_REQUETE As Integer = 500
+
+	''' <summary>
+	''' Nombre de tentatives d'une requête (nb_tentatives) : Automatique garde NB_TENTATIVES_REQUETE,
+	''' AutreRequete n'en fait qu'une, pour une erreur attendue comme une table déjà existante.
+	''' </summary>
+	Public Enum TypeRequete
+		Automatique = -1
+		AutreRequete = 1
+	End Enum
 	Public Event OnMessageLog(ByVal sender As Object, ByVal e As MessageLogEventArgs)
 
 	''' <summary>
@@ -456,7 +465,7 @@ Public Module iMinilog
 		' A database already in per-channel mode is refused, so measurements are never moved
 		' twice.
 		If GetMethodeTableMesure() <> eMethodeTableMesure.UnSeulFichierPourToutesLesDonnees Then
-			RaiseEvent OnMessageLog(Nothing, New MessageLogEventArgs("La base de données est déjà paramétrée pour utiliser un fichier de données par voie", General.eTypeMessageLog.Avertissement, False))
+			RaiseEvent OnMessageLog(Nothing, New MessageLogEventArgs("La base de données est déjà paramétrée pour utiliser un fichier de données par voie", General.eTypeMessageLog.Attention, False))
 			Throw New Exception(My.Resources.ON_FILE_PER_CHANNEL_METHOD_ALREADY_SET)
 		End If
 
