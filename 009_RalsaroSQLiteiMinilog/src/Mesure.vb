@@ -43,7 +43,7 @@ Public Class Mesure
         req = req & " AND numero<='" & iMinilog.toSQLTxt(numero) & "'" & _
             " ORDER BY numero DESC" & _
             " LIMIT 1"
-        Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, v)
+        Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, If(methode_table = iMinilog.eMethodeTableMesure.UnFichierParIminilideParVoie, v, Nothing))
         If dr.Read() Then
             ' Timestamps are stored in UTC and converted here to the device's time zone.
             FromSQLiteDataReader(dr, Me, im.TZ)
@@ -68,7 +68,7 @@ Public Class Mesure
         req = req & " AND numero<='" & iMinilog.toSQLTxt(numero) & "'" & _
             " ORDER BY numero DESC" & _
             " LIMIT 1"
-        Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, v)
+        Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, If(methode_table = iMinilog.eMethodeTableMesure.UnFichierParIminilideParVoie, v, Nothing))
         If dr.Read() Then
             Dim im As iMinilide = New iMinilide(v.IdiMinilide)
             FromSQLiteDataReader(dr, Me, im.TZ)
@@ -486,7 +486,7 @@ Public Class Mesure
                     " AND dateheure_mesure <= '" & iMinilog.toSQLTxt((DateTime.Now.ToUniversalTime()).AddMinutes(NB_MINUTES_MAX_APRES_NOW).ToUniversalTime()) & "'" & _
                     " ORDER BY numero ASC" & _
                     " LIMIT 1"
-        Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, v)
+        Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, If(methode_table = iMinilog.eMethodeTableMesure.UnFichierParIminilideParVoie, v, Nothing))
 
         If dr.Read() Then
             FromSQLiteDataReader(dr, mesure, im.TZ)
@@ -513,7 +513,7 @@ Public Class Mesure
         req = req & " AND numero>='" & iMinilog.toSQLTxt(numero) & "'" & _
                     " ORDER BY numero ASC" & _
                     " LIMIT 1"
-        Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, v)
+        Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, If(methode_table = iMinilog.eMethodeTableMesure.UnFichierParIminilideParVoie, v, Nothing))
         If dr.Read() Then
             FromSQLiteDataReader(dr, mesure, im.TZ)
         End If

@@ -509,8 +509,9 @@ Public Module iMinilog
 				txt_avancement = "Récupération des mesures du iMinilide " & i.NumeroSerie.ToString() & " Voie " & v.Numero.ToString()
 				RaiseEvent OnMessageLog(Nothing, New MessageLogEventArgs("Récupération des mesures", General.eTypeMessageLog.Information, False))
 				' The full date range loads every measurement of the channel into one list in
-				' memory before writing.
-				Dim lem = Mesure.GetLesMesures(v, Date.MinValue, Date.MaxValue, i.TZ, True)
+				' memory before writing. They are read in the machine's zone (empty TZ), the zone
+				' that EnregistrerLesMesures converts from, so their UTC times are kept.
+				Dim lem = Mesure.GetLesMesures(v, Date.MinValue, Date.MaxValue, "", True)
 				RaiseEvent OnMessageLog(Nothing, New MessageLogEventArgs("Mesures récupérées : " & lem.Count.ToString(), General.eTypeMessageLog.Information, False))
 
 				pct_action_en_cours = 33
