@@ -131,7 +131,7 @@ Public Class XMLDCom
 
     ''' <summary>
     ''' Maps the data type to the resource name appended to the URL and expected back in the reply's
-    ''' contenu attribute. The four blank ones target the base path itself. A type with no case here
+    ''' contenu attribute. The blank ones target the base path itself. A type with no case here
     ''' yields "erreur".
     ''' </summary>
     Private Function eTypeDonneesToString() As String
@@ -146,6 +146,8 @@ Public Class XMLDCom
                 LeType = ""
 
             Case eTypeDonnees.ModuleXMLD
+                LeType = ""
+            Case eTypeDonnees.CSVONLY, eTypeDonnees.DEMANDE
                 LeType = ""
 
             Case eTypeDonnees.Mesure
@@ -320,7 +322,7 @@ Public Class XMLDCom
     Private Function getChemin() As String
         Dim LeChemin As String = ""
         Select Case mTypeDonnees
-            Case eTypeDonnees.iMinilide, eTypeDonnees.Version, eTypeDonnees.Identification, eTypeDonnees.ModuleXMLD
+            Case eTypeDonnees.iMinilide, eTypeDonnees.Version, eTypeDonnees.Identification, eTypeDonnees.ModuleXMLD, eTypeDonnees.CSVONLY, eTypeDonnees.DEMANDE
                 LeChemin = ""
             Case eTypeDonnees.Mesure, eTypeDonnees.Alarme, eTypeDonnees.Evenement, eTypeDonnees.Cycle, eTypeDonnees.CGOPERAT, _
                   eTypeDonnees.CGENTSOR, eTypeDonnees.CGSALLES, eTypeDonnees.CGECRANS, eTypeDonnees.CGLIDE_INI, eTypeDonnees.Parametres_CGLide, _
@@ -1095,6 +1097,8 @@ Public Class XMLDCom
         CG2_Evenement
         CG2_Cycle
         CG2_Operateur
+        CSVONLY
+        DEMANDE
     End Enum
 
 End Class
