@@ -14,6 +14,7 @@ Public Class iMinilide
     Private mTypeInterface As eTypeInterface = eTypeInterface.Cable
 
     Private mVersionMinimumIMinilog As String = ""
+    Private mTimeOut As Integer = -1
 
     Public Enum eTypeInterface
         Cable = 0
@@ -27,6 +28,7 @@ Public Class iMinilide
     Public Sub New(ByVal adresse As String, Optional ByVal timeout As Integer = -1)
 
         mAdresse = adresse
+        mTimeOut = timeout
         Dim com As XMLDCom = New XMLDCom("http://" + mAdresse + "/serveurxmld")
         com.NbEssaiMax = 1
         If timeout > 0 Then
@@ -200,6 +202,15 @@ Public Class iMinilide
         End Get
     End Property
 
+    ''' <summary>
+    ''' Timeout in seconds given when the device was built, used by every request to it.
+    ''' </summary>
+    Public ReadOnly Property TimeOut() As Integer
+        Get
+            Return mTimeOut
+        End Get
+    End Property
+
     Public ReadOnly Property VersionMinimumIMinilog() As String
         Get
             Return mVersionMinimumIMinilog
@@ -265,7 +276,7 @@ Public Class iMinilide
         Else
             lb.AddRange(IPAddress.Parse(mDNS).GetAddressBytes())
         End If
-        com.Envoyer("255.255.255.255", 16055, lb.ToArray)
+        com.Envoyer(Constantes.AdresseBroadcast(), 16055, lb.ToArray)
 
     End Sub
 
@@ -335,7 +346,7 @@ Public Class iMinilide
 
         'on envoie une commande broadcast pour chercher tous les imini ...
         Dim com As New ConnexionUDP
-        com.Envoyer("255.255.255.255", 16055, New Byte() {1})
+        com.Envoyer(Constantes.AdresseBroadcast(), 16055, New Byte() {1})
         Dim debut As DateTime = Now
         Do
             ' Each receive waits only for the time still remaining, so the whole search does
@@ -471,7 +482,7 @@ Public Class iMinilide
 
         'on envoie une commande broadcast pour chercher tous les imini ...
         Dim com As New ConnexionUDP
-        com.Envoyer("255.255.255.255", 16055, New Byte() {1})
+        com.Envoyer(Constantes.AdresseBroadcast(), 16055, New Byte() {1})
         Dim debut As DateTime = Now
         Do
             Dim r() As Byte = com.Recevoir(CInt(temps_attente_secondes_maxi - (Now.Subtract(debut).TotalSeconds())))

@@ -102,9 +102,14 @@ Public Class AppareilsSimules
             ' the base path itself.
             Dim contenu As String = chemin.Substring("/serveurxmld".Length).Trim("/"c)
             If contenu.Length = 0 Then contenu = "iminilide"
-            SyncLock mDonnees
-                texte = "<?xml version=""1.0"" encoding=""UTF-8""?>" & ReponseXMLD(im, demande.Root.<D>.First(), contenu).ToString(SaveOptions.DisableFormatting)
-            End SyncLock
+            ' Line breaks are written as character references, so that they come back as stored.
+            Dim sortie As New IO.StringWriter()
+            Using w = Xml.XmlWriter.Create(sortie, New Xml.XmlWriterSettings With {.OmitXmlDeclaration = True, .NewLineHandling = Xml.NewLineHandling.Entitize})
+                SyncLock mDonnees
+                    ReponseXMLD(im, demande.Root.<D>.First(), contenu).WriteTo(w)
+                End SyncLock
+            End Using
+            texte = "<?xml version=""1.0"" encoding=""UTF-8""?>" & sortie.ToString()
             ' XMLDCom accepts this content type only when it stands alone, without a charset.
             ctx.Response.ContentType = "text/xml"
         ElseIf ctx.Request.HttpMethod = "GET" AndAlso chemin = "/" Then
