@@ -18,11 +18,15 @@ Public Class LGLigne
         Solide
         Pointille
         Trait_Long
+        pointillet = Pointille
+        tireté = Trait_Long
     End Enum
 
     Public Enum e_Type_Texte
         Commentaire
         Petit
+        ' Petit keeps the text on the value's line.
+        horizontal = Petit
     End Enum
 
     ''' <summary>

@@ -93,6 +93,7 @@ Public Class LGMarqueur
         Aucun
         Plein
         Hachure
+        solide = Plein
     End Enum
 
     Private m_Type_Fond As e_Type_Fond = e_Type_Fond.Aucun
@@ -128,6 +129,8 @@ Public Class LGMarqueur
     Public Enum e_Type_Remplissage
         Dedans
         Dehors
+        ' The program's alarm and cycle markers shade the zone between their lines.
+        hachures = Dedans
     End Enum
 
     Private m_Type_Remplissage As e_Type_Remplissage = e_Type_Remplissage.Dedans

@@ -370,7 +370,7 @@ Partial Public Class SelviLin
       ce_lgpoint = New LGPoint
 
       Select Case la_courbe.Type_Courbe
-        Case e_Type_Courbe.Temperature
+        Case e_Type_Courbe.Temperature, e_Type_Courbe.en_escalier
           ce_placement = Verifier_Valeur_Courbe_X_Souris(la_courbe.Courbe, Pixel_En_DateHeure(position_souris_sur_graphe.X), ce_lgpoint)
         Case e_Type_Courbe.Contact_Sec
           ce_placement = Verifier_Valeur_Courbe_X_Contact_Sec_Souris(la_courbe.Courbe, Pixel_En_DateHeure(position_souris_sur_graphe.X), la_courbe.Pourcentage_Pixel_Y, ce_lgpoint)
@@ -378,7 +378,7 @@ Partial Public Class SelviLin
           ce_placement = Verifier_Valeur_Courbe_X_Souris(la_courbe.Courbe, Pixel_En_DateHeure(position_souris_sur_graphe.X), ce_lgpoint)
       End Select
 
-      If ce_placement = LGPoint.e_Placement.A_Entre_B_et_C Then
+      If ce_placement = LGPoint.e_Placement.Calcule Then
 
         Dim ce_point_pixel_compare As Point = LGPoint_En_Point(ce_lgpoint, la_courbe.EchelleY)
         Dim ecart_hypotenuse As Double

@@ -15,6 +15,9 @@ Partial Public Class SelviLin
         Courbe
         ''' <summary>mode pour la manipulation des ligne, exemple ajout et suppression après un clic droit</summary>
         DeplacementLigne
+        ' Names used by the program for the two zoom modes.
+        rectangle_zoom_horizontal_et_vertical = Zoom
+        rectangle_zoom_horizontal_seulement = Zoom_Date
     End Enum
     Public Enum e_Mouvement_Souris
         Aucun
@@ -80,6 +83,10 @@ Partial Public Class SelviLin
         Contact_Sec
         ''' <summary>ligne ou courbe représentant la valeur d'un paramètre mais à échelle multiple. exemple le code TOR pour les intrusions</summary>
         Multiple
+        ''' <summary>courbe tracée en escalier : chaque valeur tient jusqu'au point suivant</summary>
+        en_escalier
+        ''' <summary>aucun type particulier : courbe tracée comme une température</summary>
+        aucune = Temperature
     End Enum
     Public Structure s_Marqueur
         Public Marqueur As LGMarqueur

@@ -342,10 +342,10 @@ Partial Public Class SelviLin
                 If e.Location.X > DISTANCE_ECHELLE_GAUCHE And e.Location.X < (m_Largeur_Controle - ((If(mLesEchellesY.Count <= 0, 1, mLesEchellesY.Count) * DISTANCE_ECHELLE_DROITE))) And e.Location.Y > DISTANCE_ECHELLE_HAUT And e.Location.Y < DISTANCE_ECHELLE_HAUT + m_Longueur_Axe_Y Then
                     'click sur le graphe
                     Select Case m_Mode_Souris
-                        ' Only in Deplacement mode. The order of checks is comment, then line,
+                        ' Only in Normal mode. The order of checks is comment, then line,
                         ' then marker, then curve point, and the first hit stops the rest
                         ' through Trouve.
-                        Case e_Mode_Souris.Deplacement
+                        Case e_Mode_Souris.Normal
                             'Commentaire
                             If m_Affichage_Commentaires And Not Trouve Then
                                 index = LGCommentaire_Proche(e.Location, True)
@@ -418,7 +418,7 @@ Partial Public Class SelviLin
                     End Select
                 Else 'click sur les axes
                     Select Case m_Mode_Souris
-                        Case e_Mode_Souris.Deplacement
+                        Case e_Mode_Souris.Normal
                             Dim Ligne As LGLigne
                             ' The axis zones are tested against m_Position_Souris, the
                             ' position last stored by the control, not against e.
@@ -464,7 +464,7 @@ Partial Public Class SelviLin
                 If Not mBloquerInvalidate Then Invalidate()
             ElseIf e.Button = Windows.Forms.MouseButtons.Right Then
                 Select Case m_Mode_Souris
-                    Case e_Mode_Souris.Deplacement
+                    Case e_Mode_Souris.Normal
                         ' The X axis band runs from the bottom of the plot down to the control
                         ' height minus the legend part. For example, with a height of 600,
                         ' DISTANCE_ECHELLE_BAS = 80 and DISTANCE_ECHELLE_BAS_SANS_LEGENDE =

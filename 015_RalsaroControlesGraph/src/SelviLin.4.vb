@@ -119,9 +119,11 @@ Partial Public Class SelviLin
                             Verifier_Valeur_Courbe_X_Souris(s_Courbe_Loc.Courbe, Pixel_En_DateHeure(Me.PointToClient(MousePosition).X), Point_Clic_Droit)
                         End If
                         Select Case s_Courbe_Loc.Type_Courbe
-                            Case e_Type_Courbe.Temperature
-                                'Traitement et dessin de la courbe
-                                Traiter_Et_Dessiner_Courbe(s_Courbe_Loc.Courbe, s_Courbe_Loc.Couleur, m_Lissage_Courbe, m_Tension_Lissage, m_Affichage_Points, s_Courbe_Loc.PeriodeAcquisition, s_Courbe_Loc.EchelleY)
+                            Case e_Type_Courbe.Temperature, e_Type_Courbe.en_escalier
+                                'Traitement et dessin de la courbe (en escalier : sans lissage)
+                                m_Dessin_En_Escalier = s_Courbe_Loc.Type_Courbe = e_Type_Courbe.en_escalier
+                                Traiter_Et_Dessiner_Courbe(s_Courbe_Loc.Courbe, s_Courbe_Loc.Couleur, m_Lissage_Courbe And Not m_Dessin_En_Escalier, m_Tension_Lissage, m_Affichage_Points, s_Courbe_Loc.PeriodeAcquisition, s_Courbe_Loc.EchelleY)
+                                m_Dessin_En_Escalier = False
 
                                 'Dessin du point de la courbe sous la souris
                                 If (m_Affichage_Point_Souris_Courbe = True) Then
@@ -179,7 +181,7 @@ Partial Public Class SelviLin
 
                     'Detecter le type de courbe
                     Select Case m_Les_Courbes.Item(m_Index_Courbe_MouseDown).Type_Courbe
-                        Case e_Type_Courbe.Temperature
+                        Case e_Type_Courbe.Temperature, e_Type_Courbe.en_escalier
                             Point_Courbe_Souris = LGPoint_En_Point(Point_Clic_Droit, m_Les_Courbes.Item(m_Index_Courbe_MouseDown).EchelleY)
                             TexteInfoLibelle = m_Les_Courbes.Item(m_Index_Courbe_MouseDown).Titre & vbCrLf & Point_Clic_Droit.DateHeure.ToString(My.Resources.FORMAT_DATE_HEURE) & vbCrLf & My.Resources.VALEUR & " = " & Round(Point_Clic_Droit.Valeur, 2) & " " & m_Les_Courbes.Item(m_Index_Courbe_MouseDown).UniteSigle
                         Case e_Type_Courbe.Contact_Sec
@@ -389,7 +391,7 @@ Partial Public Class SelviLin
             ' The text is built the same way as the popup for each curve type, so a comment
             ' repeats what the popup showed.
             Select Case Ancien_Marqueur.Courbe.Type_Courbe
-                Case e_Type_Courbe.Temperature
+                Case e_Type_Courbe.Temperature, e_Type_Courbe.en_escalier
                     Comment.Texte = Ancien_Marqueur.Courbe.Titre & vbCrLf & Ancien_Marqueur.DateHeure.ToString(My.Resources.FORMAT_DATE_HEURE) & vbCrLf & My.Resources.VALEUR & " = " & Round(Ancien_Marqueur.Valeur, 2) & " " & Ancien_Marqueur.Courbe.UniteSigle
                 Case e_Type_Courbe.Contact_Sec
                     Comment.Texte = Ancien_Marqueur.Courbe.Titre & vbCrLf & Ancien_Marqueur.DateHeure.ToString(My.Resources.FORMAT_DATE_HEURE) & vbCrLf & My.Resources.VALEUR & " = " & Valeur_Contact_Sec(Ancien_Marqueur.Valeur, Ancien_Marqueur.Courbe)

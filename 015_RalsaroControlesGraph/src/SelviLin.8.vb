@@ -319,11 +319,28 @@ DessinerCourbe:
         ' DrawLines needs at least two points. A single point is drawn as a marker circle, and an
         ' empty array draws nothing.
         If les_points.Length > 1 Then
+            If m_Dessin_En_Escalier Then les_points = Points_En_Escalier(les_points)
             m_Graphics.DrawLines(crayon, les_points)
         ElseIf les_points.Length = 1 Then
             Me.Dessiner_Point(Me.Point_En_LGPoint(les_points(0), Nothing), crayon.Color, e)
         End If
     End Sub
+
+    ''' <summary>Vrai pendant le dessin d'une courbe en_escalier.</summary>
+    Private m_Dessin_En_Escalier As Boolean = False
+
+    ''' <summary>
+    ''' Met les points en escalier : chaque valeur tient jusqu'à l'heure du point suivant, où la
+    ''' courbe monte ou descend verticalement.
+    ''' </summary>
+    Private Function Points_En_Escalier(ByVal les_points As Point()) As Point()
+        Dim marches As New List(Of Point)
+        For i As Integer = 0 To les_points.Length - 1
+            If i > 0 Then marches.Add(New Point(les_points(i).X, les_points(i - 1).Y))
+            marches.Add(les_points(i))
+        Next
+        Return marches.ToArray()
+    End Function
 
     ''' <summary>
     ''' Same rules as the straight version, except that a failing DrawCurve is written to the

@@ -24,7 +24,7 @@ Partial Public Class SelviLin
             l_stylo_trait.StartCap = Drawing2D.LineCap.ArrowAnchor
             l_stylo_trait.EndCap = Drawing2D.LineCap.ArrowAnchor
             Select Case m.Type_Ligne
-                Case LGLigne.e_Type_Ligne.Continu
+                Case LGLigne.e_Type_Ligne.Solide
                     l_stylo_trait.DashStyle = Drawing2D.DashStyle.Solid
                 Case LGLigne.e_Type_Ligne.Pointille
                     l_stylo_trait.DashStyle = Drawing2D.DashStyle.Custom
@@ -415,7 +415,7 @@ Partial Public Class SelviLin
         Dim l_Motif_Pointille(1) As Single
 
         Select Case l.Type_Ligne
-            Case LGLigne.e_Type_Ligne.Continu
+            Case LGLigne.e_Type_Ligne.Solide
             Case LGLigne.e_Type_Ligne.Pointille
                 l_Motif_Pointille(0) = 4
                 l_Motif_Pointille(1) = 3
@@ -436,7 +436,7 @@ Partial Public Class SelviLin
 
                     l_stylo_trait = New Pen(l.Couleur)
                     Select Case l.Type_Ligne
-                        Case LGLigne.e_Type_Ligne.Continu
+                        Case LGLigne.e_Type_Ligne.Solide
                             l_stylo_trait.DashStyle = Drawing2D.DashStyle.Solid
                         Case Else
                             l_stylo_trait.DashStyle = Drawing2D.DashStyle.Custom
@@ -460,7 +460,7 @@ Partial Public Class SelviLin
 
                     l_stylo_trait = New Pen(l.Couleur)
                     Select Case l.Type_Ligne
-                        Case LGLigne.e_Type_Ligne.Continu
+                        Case LGLigne.e_Type_Ligne.Solide
                             l_stylo_trait.DashStyle = Drawing2D.DashStyle.Solid
                         Case Else
                             l_stylo_trait.DashStyle = Drawing2D.DashStyle.Custom
@@ -506,7 +506,7 @@ Partial Public Class SelviLin
                 ' m_Espacement_Commentaire_Texte_Bordure, and one arrowhead on each side. Each
                 ' black outline is drawn after its fill so that it stays on top.
                 Select Case l.Type_Texte
-                    Case LGLigne.e_Type_Libelle.Simple
+                    Case LGLigne.e_Type_Texte.Commentaire
                         l_stylo.DashStyle = Drawing2D.DashStyle.Solid
                         l_stylo.Color = l.Couleur_Fond
                         m_Graphics.FillRectangle(l_stylo.Brush, Rec_Dessin)

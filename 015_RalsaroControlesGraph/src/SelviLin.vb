@@ -36,7 +36,7 @@ Partial Public Class SelviLin
     Dim DEPASSEMENT_AXE As Integer = 10
 
     'Évènements
-    Event OnAffichageCommentairesModifie(ByVal pSender As Object, ByVal pE As EventArgsAffichageCommentaires)
+    Event OnAffichageCommentairesModifie As OnAffichageCommentairesModifieEventHandler
 
     ' propriétés
     Const DEFAULT_Y_MIN As Integer = 0

@@ -786,7 +786,7 @@ Public Class SelviLinControleComplet
         If TypeOf sender Is SelviLin Then
             Dim g As SelviLin = CType(sender, SelviLin)
 
-            If g.Mode_Souris = SelviLin.eMouseMode.normal Then
+            If g.Mode_Souris = SelviLin.e_Mode_Souris.Normal Then
                 For Each g0 As SelviLin In mLesGraphiques
                     If g0.Equals(g) = False Then
                         g0.Mode_Normal()

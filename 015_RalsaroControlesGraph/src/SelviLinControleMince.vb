@@ -152,13 +152,13 @@ Public Class SelviLinControleMince
     End Sub
 
     ''' <summary>
-    ''' When one chart switches to view dragging, every other chart goes back to normal mode, so at
-    ''' most one chart is in that mouse mode.
+    ''' When one chart goes back to normal mode, where dragging moves the view, every other chart
+    ''' goes back to normal mode too.
     ''' </summary>
     Private Sub SelviLin_OnModeZoomChange(ByVal sender As Object, ByVal e As System.EventArgs)
         If TypeOf (sender) Is SelviLin Then
             Dim Graph As SelviLin = CType(sender, SelviLin)
-            If Graph.Mode_Souris = SelviLin.eModeSouris.Deplacement_Vue Then
+            If Graph.Mode_Souris = SelviLin.e_Mode_Souris.Normal Then
                 For Each g As SelviLin In mLesGraphiques
                     If Not g.Equals(Graph) Then
                         g.Mode_Normal()

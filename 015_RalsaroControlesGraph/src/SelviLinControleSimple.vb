@@ -383,7 +383,7 @@ Public Class SelviLinControleSimple
     Private Sub SelviLin_OnModeZoomChange(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If TypeOf sender Is SelviLin Then
             Dim g As SelviLin = CType(sender, SelviLin)
-            If g.Mode_Souris = SelviLin.eModeSouris.Normal Then
+            If g.Mode_Souris = SelviLin.e_Mode_Souris.Normal Then
                 For Each g2 As SelviLin In mLesGraphiques
                     If Not g2.Equals(g) Then
                         g2.Mode_Normal()
