@@ -512,6 +512,27 @@ Partial Public Class FRMConfigurationPlan
     End Sub
 
 
+    ''' <summary>
+    ''' Runs on the import thread: the loading panel shows while the file is read, then the image
+    ''' goes to the picture box and to the selected object on the window's thread.
+    ''' </summary>
+    Private Sub ConvertirFichier(ByVal dlg As OpenFileDialog, ByVal pb As PictureBox, ByVal btn As Button)
+        Invoke(New SimpleCallBack(AddressOf AfficherChargementEnCours))
+        Try
+            Dim img As Image = LidePlan2.ImageDepuisFichier(dlg.FileName)
+            If img Is Nothing Then
+                Invoke(New AfficherMessageBoxErreurCallBack(AddressOf AfficherMessageBoxErreur), My.Resources.ERREUR_ESSAYEZ_AUTRE_IMAGE)
+            Else
+                Invoke(New Set_Champ_Image_Callback(AddressOf Set_Champ_Image), pb, btn, img)
+                Invoke(New Modifer_Image_import_CallBack(AddressOf Modifier_Image_import), img.Clone())
+            End If
+        Catch ex As Exception
+            Invoke(New AfficherMessageBoxErreurCallBack(AddressOf AfficherMessageBoxErreur), My.Resources.ERREUR_IMAGE_NA_PAS_PU_ETRE_CHARGEE)
+        Finally
+            Invoke(New SimpleCallBack(AddressOf MasquerChargementEnCours))
+        End Try
+    End Sub
+
     Private Sub AfficherChargementEnCours()
         PANChargement.Dock = DockStyle.Fill
         PANChargement.Show()

@@ -135,16 +135,16 @@ Partial Public Class LidePlan
 #Region "Privé"
 
     Private mTypeCapteursAutoriseDepassement As New List(Of Integer)(New Integer() _
-    {PMCapteur.TypeCapteur.Autre, PMCapteur.TypeCapteur.BlocCapteur, PMCapteur.TypeCapteur.Compresseur, _
-    PMCapteur.TypeCapteur.Compteur, PMCapteur.TypeCapteur.Debitmetre, PMCapteur.TypeCapteur.Horloge, _
-    PMCapteur.TypeCapteur.Pesage, PMCapteur.TypeCapteur.CapteurImpulsionnel})
+    {PMCapteur.eTypeCapteur.Autre, PMCapteur.eTypeCapteur.BlocCapteur, PMCapteur.eTypeCapteur.Compresseur, _
+    PMCapteur.eTypeCapteur.Compteur, PMCapteur.eTypeCapteur.Debitmetre, PMCapteur.eTypeCapteur.Horloge, _
+    PMCapteur.eTypeCapteur.Pesage, PMCapteur.eTypeCapteur.CapteurImpulsionnel})
 
     Private mTypeCapteursAutoriseMesure As New List(Of Integer)(New Integer() _
-   {PMCapteur.TypeCapteur.Autre, PMCapteur.TypeCapteur.Compresseur, _
-   PMCapteur.TypeCapteur.Compteur, PMCapteur.TypeCapteur.Debitmetre, PMCapteur.TypeCapteur.Horloge, _
-   PMCapteur.TypeCapteur.Pesage, PMCapteur.TypeCapteur.CapteurImpulsionnel})
+   {PMCapteur.eTypeCapteur.Autre, PMCapteur.eTypeCapteur.Compresseur, _
+   PMCapteur.eTypeCapteur.Compteur, PMCapteur.eTypeCapteur.Debitmetre, PMCapteur.eTypeCapteur.Horloge, _
+   PMCapteur.eTypeCapteur.Pesage, PMCapteur.eTypeCapteur.CapteurImpulsionnel})
 
-    Private mTypeCapteurAutoriseTexte As New List(Of Integer)(New Integer() {PMCapteur.TypeCapteur.InfoTexte})
+    Private mTypeCapteurAutoriseTexte As New List(Of Integer)(New Integer() {PMCapteur.eTypeCapteur.InfoTexte})
 
     Private mPeutConfigurerAlarme As Boolean = False
 

@@ -885,7 +885,7 @@ Public Class LidePlan2
                     ' Append all the pages of the PDF into one long image
                     Using appendImage As IMagickImage = images.AppendVertically()
 
-                        Dim bitmap As Bitmap = appendImage.ToBitmap()
+                        Dim bitmap As New Bitmap(New IO.MemoryStream(appendImage.ToByteArray(MagickFormat.Png)))
 
                         If bitmap.Width <= mTailleMaxImage AndAlso bitmap.Height <= mTailleMaxImage Then
                             Return New Bitmap(bitmap)
@@ -995,7 +995,7 @@ Public Class LidePlan2
                     mGraphics.FillRectangle(p.Brush, rectangle)
 
                     Dim text As String = "CGLIDE STOPPÉE"
-                    Dim font As New Drawing.Font("Arial", 30, FontStyle.Bold)
+                    Dim font As New System.Drawing.Font("Arial", 30, FontStyle.Bold)
                     Dim rectangleText As Size = TextRenderer.MeasureText(text, font)
                     Dim point As PointF = New PointF(CSng(Me.Width / 2 - rectangleText.Width / 2), CSng(Me.Height / 2 - rectangleText.Height / 2))
 

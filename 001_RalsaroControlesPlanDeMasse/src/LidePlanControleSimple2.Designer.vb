@@ -344,5 +344,5 @@ Partial Class LidePlanControleSimple2
     Public WithEvents TV_AlarmeEnCours As TreeView
     Public WithEvents BTNAcquitter As Button
     Friend WithEvents Btn_Documentation As Button
-    Friend WithEvents TableLayoutPanel1 As TableLayoutPanel
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
 End Class

@@ -17,6 +17,18 @@ Public Class PMCapteur
             mNumCapteur = value
         End Set
     End Property
+    ''' <summary>Codes of the sensor types held by TypeCapteur.</summary>
+    Public Enum eTypeCapteur
+        Autre
+        BlocCapteur
+        Compresseur
+        Compteur
+        Debitmetre
+        Horloge
+        Pesage
+        CapteurImpulsionnel
+        InfoTexte
+    End Enum
     Private mTypeCapteur As Integer = 0
     Public Property TypeCapteur() As Integer
         Get

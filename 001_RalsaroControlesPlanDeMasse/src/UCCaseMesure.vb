@@ -5,6 +5,10 @@ Public Class UCCaseMesure
         Acquitte
         EnAlarme
         CycleEnCours
+        ' Names that 003 uses for the same states.
+        Ok = Normal
+        AlarmeBas = EnAlarme
+        AlarmeHaut = EnAlarme
     End Enum
 
 
