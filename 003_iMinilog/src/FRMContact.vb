@@ -2,6 +2,7 @@
 ''' Fenêtre "Comment contacter SN Ralsaro" : le fabricant et son portail.
 ''' </summary>
 Public Class FRMContact
+    Inherits Form
 
     Private Const ADRESSE_PORTAIL As String = "http://portail-capteurs.example/"
 

@@ -2,6 +2,7 @@
 ''' Écran de démarrage, affiché par FRMMainMDI pendant l'initialisation.
 ''' </summary>
 Public Class FRMSplashScreen
+    Inherits Form
 
     Private WithEvents LBLVersion As New Label
 

@@ -2,6 +2,7 @@
 ''' Fenêtre "À propos" : version du logiciel et de chacune de ses bibliothèques.
 ''' </summary>
 Public Class FRMVersion
+    Inherits Form
 
     Private WithEvents PBLogo As New PictureBox
     Private WithEvents LBLVersion As New Label
