@@ -1,7 +1,14 @@
 # Environment for test.sh and start.sh (sourced by both).
+_stubs="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 
-# user32 stand-in (stubs/user32): built with the machine's C compiler when missing or older than
-# its source, and found by Mono through LD_LIBRARY_PATH (RalsaroSys.dll.config maps user32.dll).
-_user32="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)/user32"
-[ "$_user32/libuser32.so" -nt "$_user32/user32.c" ] || cc -shared -fPIC -O2 -o "$_user32/libuser32.so" "$_user32/user32.c"
-export LD_LIBRARY_PATH="$_user32${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
+# Builds stubs/$1/$2.c into lib$2.so with the machine's C compiler when missing or older.
+_stub_c() {
+  [ "$_stubs/$1/lib$2.so" -nt "$_stubs/$1/$2.c" ] || cc -shared -fPIC -O2 -o "$_stubs/$1/lib$2.so" "$_stubs/$1/$2.c" -ldl
+}
+
+# user32 stand-in (stubs/user32): RalsaroSys.dll.config maps user32.dll to libuser32.so, which
+# Mono finds through LD_LIBRARY_PATH.
+_stub_c user32 user32 && export LD_LIBRARY_PATH="$_stubs/user32${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
+
+# Magick.NET's native library is opened with RTLD_DEEPBIND (stubs/magick/deepbind.c).
+_stub_c magick deepbind && export LD_PRELOAD="$_stubs/magick/libdeepbind.so${LD_PRELOAD:+:$LD_PRELOAD}"
