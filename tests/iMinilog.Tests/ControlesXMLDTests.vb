@@ -16,9 +16,15 @@ Public Class ControlesXMLDTests
             For Each e In elements
                 choix.AjouterElement(e, False)
             Next
+            ' The user selects the second line and clicks Valider; the form is closed in any case so
+            ' that ShowDialog never blocks.
             AddHandler choix.Shown, Sub()
-                                        DirectCast(choix.Controls.Find("LVElements", True)(0), ListView).Items(1).Selected = True
-                                        DirectCast(choix.Controls.Find("BTNValider", True)(0), Button).PerformClick()
+                                        Try
+                                            DirectCast(choix.Controls.Find("LVElements", True)(0), ListView).Items(1).Selected = True
+                                            DirectCast(choix.Controls.Find("BTNValider", True)(0), Button).PerformClick()
+                                        Finally
+                                            If choix.Visible Then choix.Close()
+                                        End Try
                                     End Sub
             Assert.Equal(DialogResult.OK, choix.ShowDialog())
             Assert.Equal(1, choix.IndexElementChoisi)
