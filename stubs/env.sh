@@ -12,3 +12,6 @@ _stub_c user32 user32 && export LD_LIBRARY_PATH="$_stubs/user32${LD_LIBRARY_PATH
 
 # Magick.NET's native library is opened with RTLD_DEEPBIND (stubs/magick/deepbind.c).
 _stub_c magick deepbind && export LD_PRELOAD="$_stubs/magick/libdeepbind.so${LD_PRELOAD:+:$LD_PRELOAD}"
+
+# Windows Explorer stand-in (stubs/explorer/explorer.exe), found by Process.Start("explorer.exe", …).
+export PATH="$_stubs/explorer:$PATH"

@@ -417,7 +417,7 @@ Public Class FRMProduits
             SFDRenomage.FileName = ""
             SFDRenomage.Filter = My.Resources.FORMAT_CSV & " (*.csv)|*.csv|" & My.Resources.AUTRE & "|*.*"
             If (SFDRenomage.ShowDialog() = DialogResult.OK) Then
-                Dim fichierOuvert As New Ralsaro.IO.Fichier(SFDRenomage.FileName, Ralsaro.IO.General.eTypeOuvertureFichier.Lecture)
+                Dim fichierOuvert As New Ralsaro.IO.Fichier(SFDRenomage.FileName, Ralsaro.IO.General.eTypeOuvertureFichier.LectureSeuleNonBlocante)
                 ChoixImport(fichierOuvert)
             End If
         Catch ex As System.IO.IOException
@@ -525,7 +525,7 @@ Public Class FRMProduits
             SFDRenomage.FileName = ""
             SFDRenomage.Filter = My.Resources.FORMAT_CSV & " (*.csv)|*.csv|" & My.Resources.AUTRE & "|*.*"
             If (SFDRenomage.ShowDialog() = DialogResult.OK) Then
-                Dim fichierOuvert As New Ralsaro.IO.Fichier(SFDRenomage.FileName, Ralsaro.IO.General.eTypeOuvertureFichier.Lecture)
+                Dim fichierOuvert As New Ralsaro.IO.Fichier(SFDRenomage.FileName, Ralsaro.IO.General.eTypeOuvertureFichier.LectureSeuleNonBlocante)
                 fichierOuvert.EncodageParDefaut = System.Text.Encoding.UTF8
                 ' Fixed settings matching GenererFichierCSV: a header row, codes included, ";" as
                 ' separator and UTF-8.
