@@ -1,6 +1,6 @@
 Imports System.Drawing.Printing
 Imports System.IO
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Imports MigraDoc.Rendering
 Imports MigraDoc.Rendering.Printing
 Imports MigraDoc.RtfRendering
@@ -170,7 +170,7 @@ Public Class FrmApercu
         Try
             If PDLGPrincipal.ShowDialog() = DialogResult.OK Then
 
-                Dim renderer As DocumentRenderer = DPPrincipal.Renderer
+                Dim renderer As MigraDocCore.Rendering.DocumentRenderer = DPPrincipal.Renderer
 
                 If renderer IsNot Nothing Then
 
