@@ -133,7 +133,7 @@ Partial Public Class SelviLin
         End Get
         Set(value As Boolean)
             m_Affichage_Commentaires = value
-            RaiseEvent OnAffichageGrilleModifie(Me, New EventArgs())
+            RaiseEvent OnAffichageCommentairesModifie(Me, New EventArgs())
             If Not mBloquerInvalidate Then Invalidate()
         End Set
     End Property
