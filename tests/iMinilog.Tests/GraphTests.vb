@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.Windows.Forms
 Imports Ralsaro.Controles.Graph
 
 ' The chart control (015) as the program's measure views (FRMGraph) use it.
@@ -149,6 +150,29 @@ Public Class GraphTests
             Ralsaro.Sys.Preference.SetPreference("vp_tref", "")
             Ralsaro.Sys.Preference.SetPreference("vp_z", "")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Marqueur_ModifieParSonDialogue()
+        Dim m As New LGMarqueur With {.Texte = "avant"}
+        Using dlg As New dlgMarqueur(m)
+            dlg.Show()
+            DirectCast(dlg.Controls.Find("TXTTexte", True)(0), TextBox).Text = "après"
+            DirectCast(dlg.Controls.Find("RBNon", True)(0), RadioButton).Checked = True
+            DirectCast(dlg.Controls.Find("BTNValider", True)(0), Button).PerformClick()
+            Assert.Equal(DialogResult.OK, dlg.Resultat)
+            Assert.Same(m, dlg.Marqueur)
+            Assert.Equal("après", m.Texte)
+            Assert.False(m.Afficher_Texte)
+        End Using
+        ' Annuler leaves the marker as it was.
+        Using dlg As New dlgMarqueur(m)
+            dlg.Show()
+            DirectCast(dlg.Controls.Find("TXTTexte", True)(0), TextBox).Text = "autre"
+            DirectCast(dlg.Controls.Find("BTNAnnuler", True)(0), Button).PerformClick()
+            Assert.Equal(DialogResult.Cancel, dlg.Resultat)
+            Assert.Equal("après", m.Texte)
+        End Using
     End Sub
 
 End Class
