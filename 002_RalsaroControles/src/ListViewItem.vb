@@ -15,4 +15,8 @@ Public Class ListViewItem : Inherits System.Windows.Forms.ListViewItem
     Public Sub New(ByVal items As String())
         MyBase.New(items)
     End Sub
+
+    Public Sub New(ByVal text As String)
+        MyBase.New(text)
+    End Sub
 End Class

@@ -138,7 +138,7 @@ Partial Public Class FRMAccueil
     Private Sub Ajouter_Voies_Sur_Plan(sender As Object, e As EventArgs, obj As Object) Handles LidePlanControleSimple2.AjouterObjectSelectionne
         Try
             Dim lidePlan As Controles.PlanDeMasse.LidePlan2 = sender
-            Dim tObj As Type = obj.GetType
+            Dim tObj As System.Type = obj.GetType
 
             If tObj = GetType(Ralsaro.SQLite.iMinilog.iMinilide) Then
                 ' Clears the selection so that only the sensors added here end up selected

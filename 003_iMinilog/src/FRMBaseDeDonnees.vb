@@ -37,7 +37,7 @@ Public Class FRMBaseDeDonnees
         Dim eMethode As Ralsaro.SQLite.iMinilog.iMinilog.eMethodeTableMesure = Ralsaro.SQLite.iMinilog.iMinilog.GetMethodeTableMesure()
 
         Select Case eMethode
-            Case Ralsaro.SQLite.iMinilog.iMinilog.eMethodeTableMesure.FichierParVoie
+            Case Ralsaro.SQLite.iMinilog.iMinilog.eMethodeTableMesure.UnFichierParIminilideParVoie
                 ' The form is taller in this mode so the file list panel fits; in the single-table
                 ' mode the panel is hidden.
                 Me.Height = 610
@@ -134,7 +134,7 @@ Public Class FRMBaseDeDonnees
                 TXTTotalTailleFichiers.Text = Ralsaro.Conversion.Conversion.OctetsToString(TailleTotaleFichiersMesures)
 
                 PANFichiersMesures.Show()
-            Case Ralsaro.SQLite.iMinilog.iMinilog.eMethodeTableMesure.TableUnique
+            Case Ralsaro.SQLite.iMinilog.iMinilog.eMethodeTableMesure.UnSeulFichierPourToutesLesDonnees
                 Me.Height = 470
                 BTNMethodeMesure.Visible = True
                 LBLInfoMethodeMesures.Text = My.Resources.MEASURES_RECORDED_MAIN_DATABASE_FILE

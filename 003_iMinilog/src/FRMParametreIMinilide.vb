@@ -152,7 +152,7 @@ Public Class FRMParametreIMinilide
         ' Line breaks are stored as CR LF: the LF is dropped and the text split on CR into at most
         ' two parts. For example "ABC" & vbCrLf & "DEF" gives "ABC" and "DEF"; any further CR
         ' stays in the second part.
-        Dim Noms As String() = mIminilide.Nom.Replace(vbLf, "").Split(vbCr, 2)
+        Dim Noms As String() = mIminilide.Nom.Replace(vbLf, "").Split(vbCr.ToCharArray, 2)
         If (Noms.Length > 0) Then
             TXTNom1.Text = Noms(0)
         End If

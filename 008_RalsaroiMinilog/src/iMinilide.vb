@@ -71,10 +71,13 @@ Public Class iMinilide
         End Set
     End Property
 
-    Public ReadOnly Property NumeroSerie() As Long
+    Public Property NumeroSerie() As Long
         Get
             Return mNumeroSerie
         End Get
+        Set(ByVal value As Long)
+            mNumeroSerie = value
+        End Set
     End Property
 
     Public ReadOnly Property NumeroSerieToString() As String
