@@ -335,6 +335,8 @@ Public Class FRMMainMDI
 
             Me.Visible = True
             Me.BringToFront()
+            ' Under Mono the home window, shown while this window was hidden, stays hidden with it.
+            Me.mFRMAccueil.Show()
 
             ' An empty text leaves a single space in the status bar, which clears the loading
             ' messages.
