@@ -5,9 +5,9 @@ Imports Ralsaro.Controles.Apercu
 Imports Ralsaro.iMinilog
 Imports Ralsaro.iMinilog.Beans
 Imports Ralsaro.Sys
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.IO
-Imports MigraDoc.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.IO
+Imports MigraDocCore.Rendering
 Imports MigraDoc.Rendering.Printing
 Imports System.ComponentModel
 Imports System.Drawing.Printing
@@ -121,10 +121,10 @@ Partial Public Class FRMAccueil : Inherits FRMEnfantMainMDI
 #End Region
 
 #Region "Mise en page générale de l'export"
-    Public ReadOnly Property OrientationPourTraitementDeTexte As MigraDoc.DocumentObjectModel.Orientation Implements IFenetreExportable.OrientationPourTraitementDeTexte
+    Public ReadOnly Property OrientationPourTraitementDeTexte As MigraDocCore.DocumentObjectModel.Orientation Implements IFenetreExportable.OrientationPourTraitementDeTexte
         Get
             ' Exports of this screen always use portrait orientation.
-            Return MigraDoc.DocumentObjectModel.Orientation.Portrait
+            Return MigraDocCore.DocumentObjectModel.Orientation.Portrait
         End Get
     End Property
 

@@ -2,13 +2,13 @@ Imports System.IO
 Imports System.Web
 Imports Ralsaro.iMinilog
 Imports Ralsaro.Controles
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports MigraDoc.DocumentObjectModel.Shapes
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports MigraDocCore.DocumentObjectModel.Shapes
 Imports MigraDoc.RtfRendering
-Imports MigraDoc.Rendering
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
+Imports MigraDocCore.Rendering
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
 
 Partial Public Class FRMAccueil
     Inherits FRMEnfantMainMDI
@@ -77,7 +77,7 @@ Partial Public Class FRMAccueil
     ''' <summary>
     ''' Builds a one-page A4 document, 1 cm margins, holding the plan image at full printable width.
     ''' </summary>
-    Private Function GenererDocumentExport(Optional ByVal orientation As MigraDoc.DocumentObjectModel.Orientation = MigraDoc.DocumentObjectModel.Orientation.Landscape) As MigraDoc.DocumentObjectModel.Document Implements IFenetreExportable.GenererDocumentExport
+    Private Function GenererDocumentExport(Optional ByVal orientation As MigraDocCore.DocumentObjectModel.Orientation = MigraDocCore.DocumentObjectModel.Orientation.Landscape) As MigraDocCore.DocumentObjectModel.Document Implements IFenetreExportable.GenererDocumentExport
 
         Dim doc As Document = New Document
         Dim la_section As Section = doc.AddSection()
@@ -102,7 +102,7 @@ Partial Public Class FRMAccueil
         img = para.AddImage(nomfichier)
 
         Select Case orientation
-            Case MigraDoc.DocumentObjectModel.Orientation.Portrait
+            Case MigraDocCore.DocumentObjectModel.Orientation.Portrait
                 largeur_disponible = 21.0
             Case Else : largeur_disponible = 29.7
         End Select

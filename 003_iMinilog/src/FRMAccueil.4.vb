@@ -15,7 +15,7 @@ Imports Ralsaro.iMinilog.Voie
 Imports Ralsaro.Log
 Imports Ralsaro.Sys
 
-Imports MigraDoc.Rendering
+Imports MigraDocCore.Rendering
 Imports MigraDoc.RtfRendering
 Imports Ralsaro.iMinilog.Apercu
 

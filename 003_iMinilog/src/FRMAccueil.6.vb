@@ -1,7 +1,7 @@
 Imports System.Windows
 Imports Ralsaro
 Imports Ralsaro.Conversion
-Imports MigraDoc.DocumentObjectModel.Styles
+Imports MigraDocCore.DocumentObjectModel.Styles
 Imports Ralsaro.Controles.Graph
 Imports System.Threading
 

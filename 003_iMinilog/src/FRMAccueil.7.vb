@@ -11,9 +11,9 @@ Imports Ralsaro
 Imports Ralsaro.iMinilog
 
 
-Imports MigraDoc.Rendering
+Imports MigraDocCore.Rendering
 Imports MigraDoc.RtfRendering
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 
 Partial Public Class FRMAccueil
     Inherits FRMEnfantMainMDI

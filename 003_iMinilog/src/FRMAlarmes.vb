@@ -39,9 +39,9 @@ Public Class FRMAlarmes
 
     End Sub
 
-    Public ReadOnly Property OrientationPourTraitementDeTexte As MigraDoc.DocumentObjectModel.Orientation Implements IFenetreExportable.OrientationPourTraitementDeTexte
+    Public ReadOnly Property OrientationPourTraitementDeTexte As MigraDocCore.DocumentObjectModel.Orientation Implements IFenetreExportable.OrientationPourTraitementDeTexte
         Get
-            Return MigraDoc.DocumentObjectModel.Orientation.Landscape
+            Return MigraDocCore.DocumentObjectModel.Orientation.Landscape
         End Get
     End Property
 
@@ -49,19 +49,19 @@ Public Class FRMAlarmes
     ''' Builds the report. It has one section per block of rows, each with a footer, a title, column
     ''' headings, day heading rows and one row per alarm.
     ''' </summary>
-    Public Function GenererDocumentExport(Optional ByVal orientation As MigraDoc.DocumentObjectModel.Orientation = MigraDoc.DocumentObjectModel.Orientation.Landscape) As MigraDoc.DocumentObjectModel.Document Implements IFenetreExportable.GenererDocumentExport
+    Public Function GenererDocumentExport(Optional ByVal orientation As MigraDocCore.DocumentObjectModel.Orientation = MigraDocCore.DocumentObjectModel.Orientation.Landscape) As MigraDocCore.DocumentObjectModel.Document Implements IFenetreExportable.GenererDocumentExport
         ' The time is read once, so every section footer shows the same "edited on" time.
         Dim maintenant As DateTime = Now
-        Dim doc As New MigraDoc.DocumentObjectModel.Document
-        Dim pdf As New PdfSharp.Pdf.PdfDocument
-        Dim doc_texte As New MigraDoc.DocumentObjectModel.Document
+        Dim doc As New MigraDocCore.DocumentObjectModel.Document
+        Dim pdf As New PdfSharpCore.Pdf.PdfDocument
+        Dim doc_texte As New MigraDocCore.DocumentObjectModel.Document
         Dim texte_logiciel_pour_entete As String = "SN Ralsaro - iMinilog " & Constantes.VersionProduit
 
-        Dim section As MigraDoc.DocumentObjectModel.Section = Nothing
-        Dim paragraph As MigraDoc.DocumentObjectModel.Paragraph
-        Dim tableau As MigraDoc.DocumentObjectModel.Tables.Table = Nothing
-        Dim cell As MigraDoc.DocumentObjectModel.Tables.Cell
-        Dim row As MigraDoc.DocumentObjectModel.Tables.Row
+        Dim section As MigraDocCore.DocumentObjectModel.Section = Nothing
+        Dim paragraph As MigraDocCore.DocumentObjectModel.Paragraph
+        Dim tableau As MigraDocCore.DocumentObjectModel.Tables.Table = Nothing
+        Dim cell As MigraDocCore.DocumentObjectModel.Tables.Cell
+        Dim row As MigraDocCore.DocumentObjectModel.Tables.Row
 
         ' When True, the footer has two columns: the software text on the left and the edition
         ' date on the right.
@@ -76,9 +76,9 @@ Public Class FRMAlarmes
         ' are 1 cm each, leaving 19 cm in portrait and 27.7 cm in landscape.
         Dim largeur_totale_pdf_consideree As Double = 27.7
         Select Case orientation
-            Case MigraDoc.DocumentObjectModel.Orientation.Portrait
+            Case MigraDocCore.DocumentObjectModel.Orientation.Portrait
                 largeur_totale_pdf_consideree = 19
-            Case MigraDoc.DocumentObjectModel.Orientation.Landscape
+            Case MigraDocCore.DocumentObjectModel.Orientation.Landscape
                 largeur_totale_pdf_consideree = 27.7
         End Select
 
@@ -107,10 +107,10 @@ Public Class FRMAlarmes
         ' message. The loop below then adds nothing.
         If LVAlarmes.Items.Count <= 0 Then
             section = doc.AddSection
-            section.PageSetup.PageFormat = MigraDoc.DocumentObjectModel.PageFormat.A4
+            section.PageSetup.PageFormat = MigraDocCore.DocumentObjectModel.PageFormat.A4
             section.PageSetup.Orientation = orientation
-            section.PageSetup.FooterDistance = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(0.5)
-            section.PageSetup.BottomMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(0.8)
+            section.PageSetup.FooterDistance = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(0.5)
+            section.PageSetup.BottomMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(0.8)
             tableau = section.Footers.Primary.AddTable
             tableau.AddColumn()
             If utiliser_en_tete_et_souligner_date Then
@@ -121,40 +121,40 @@ Public Class FRMAlarmes
             If utiliser_en_tete_et_souligner_date Then
                 ' The footer splits the printable width into two halves. In landscape, 27.7 * 5 =
                 ' 138.5 mm each, which makes 277 mm in total.
-                tableau.Columns(0).Width = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(largeur_totale_pdf_consideree * 5)
-                tableau.Columns(1).Width = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(largeur_totale_pdf_consideree * 5)
+                tableau.Columns(0).Width = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(largeur_totale_pdf_consideree * 5)
+                tableau.Columns(1).Width = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(largeur_totale_pdf_consideree * 5)
                 'Date
                 paragraph = row.Cells(1).AddParagraph()
-                paragraph.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(6)
-                paragraph.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+                paragraph.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(6)
+                paragraph.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
                 paragraph.AddText(String.Format(My.Resources.EDITE_LE, iMinilog.DateTimeToString(maintenant)))
 
             Else
                 ' A single footer column takes the whole width, for example 27.7 * 10 = 277 mm.
-                tableau.Columns(0).Width = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(largeur_totale_pdf_consideree * 10)
+                tableau.Columns(0).Width = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(largeur_totale_pdf_consideree * 10)
             End If
 
             'Infos légendes de la page
             paragraph = row.Cells(0).AddParagraph()
-            paragraph.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(6)
+            paragraph.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(6)
             If utiliser_en_tete_et_souligner_date Then
-                paragraph.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+                paragraph.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
             Else
-                paragraph.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+                paragraph.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
             End If
             paragraph.AddText(texte_logiciel_pour_entete)
-            section.PageSetup.TopMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(0.5)
-            section.PageSetup.LeftMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(1)
-            section.PageSetup.RightMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(1)
+            section.PageSetup.TopMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(0.5)
+            section.PageSetup.LeftMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(1)
+            section.PageSetup.RightMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(1)
 
             paragraph = section.AddParagraph()
             paragraph.Format.Font.Size = 18
             paragraph.Format.Font.Bold = False
-            paragraph.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+            paragraph.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
             paragraph.AddText(Me.LBLTitre.Text)
             paragraph.AddLineBreak()
-            tableau = New MigraDoc.DocumentObjectModel.Tables.Table
-            tableau.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+            tableau = New MigraDocCore.DocumentObjectModel.Tables.Table
+            tableau.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
 
 
             tableau.Borders.Visible = True
@@ -168,13 +168,13 @@ Public Class FRMAlarmes
                 ' Each column keeps its on-screen share of the width. For example, a 150 px column
                 ' out of 600 px in landscape gets 27.7 * 0.25 = 6.925 cm.
                 Dim largeur_col As Double = largeur_totale_pdf_consideree * (col.Width / total_des_largeurs_de_colonnes_pdf_avant_redimensionnement_auto)
-                tableau.AddColumn(MigraDoc.DocumentObjectModel.Unit.FromCentimeter(largeur_col))
+                tableau.AddColumn(MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(largeur_col))
             Next
             paragraph = section.AddParagraph
             paragraph.Format.Font.Size = 10
             paragraph.Format.Font.Bold = True
             paragraph.Format.Font.Italic = True
-            paragraph.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+            paragraph.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
             paragraph.AddLineBreak()
             row = tableau.AddRow
             compteur_colonnes = -1
@@ -182,9 +182,9 @@ Public Class FRMAlarmes
                 compteur_colonnes = compteur_colonnes + 1
                 ' The heading row uses bold white text on slate grey.
                 tableau.Rows(0).Format.Font.Bold = True
-                tableau.Rows(0).Cells(compteur_colonnes).Shading.Color = MigraDoc.DocumentObjectModel.Colors.SlateGray
+                tableau.Rows(0).Cells(compteur_colonnes).Shading.Color = MigraDocCore.DocumentObjectModel.Colors.SlateGray
                 paragraph = tableau.Rows(0).Cells(compteur_colonnes).AddParagraph
-                paragraph.Format.Font.Color = MigraDoc.DocumentObjectModel.Colors.White
+                paragraph.Format.Font.Color = MigraDocCore.DocumentObjectModel.Colors.White
                 paragraph.AddText(col.Text)
             Next
             section.Add(tableau)
@@ -203,10 +203,10 @@ Public Class FRMAlarmes
             ' headings included.
             If compteur_lignes Mod 10000 = 1 Then
                 section = doc.AddSection
-                section.PageSetup.PageFormat = MigraDoc.DocumentObjectModel.PageFormat.A4
+                section.PageSetup.PageFormat = MigraDocCore.DocumentObjectModel.PageFormat.A4
                 section.PageSetup.Orientation = orientation
-                section.PageSetup.FooterDistance = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(0.5)
-                section.PageSetup.BottomMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(0.8)
+                section.PageSetup.FooterDistance = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(0.5)
+                section.PageSetup.BottomMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(0.8)
                 tableau = section.Footers.Primary.AddTable
                 tableau.AddColumn()
                 If utiliser_en_tete_et_souligner_date Then
@@ -215,30 +215,30 @@ Public Class FRMAlarmes
                 row = tableau.AddRow
 
                 If utiliser_en_tete_et_souligner_date Then
-                    tableau.Columns(0).Width = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(largeur_totale_pdf_consideree * 5)
-                    tableau.Columns(1).Width = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(largeur_totale_pdf_consideree * 5)
+                    tableau.Columns(0).Width = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(largeur_totale_pdf_consideree * 5)
+                    tableau.Columns(1).Width = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(largeur_totale_pdf_consideree * 5)
                     'Date
                     paragraph = row.Cells(1).AddParagraph()
-                    paragraph.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(6)
-                    paragraph.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+                    paragraph.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(6)
+                    paragraph.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
                     paragraph.AddText(String.Format(My.Resources.EDITE_LE, Constantes.DateHeureToString(maintenant)))
 
                 Else
-                    tableau.Columns(0).Width = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(largeur_totale_pdf_consideree * 10)
+                    tableau.Columns(0).Width = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(largeur_totale_pdf_consideree * 10)
                 End If
 
                 'Infos légendes de la page
                 paragraph = row.Cells(0).AddParagraph()
-                paragraph.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(6)
+                paragraph.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(6)
                 If utiliser_en_tete_et_souligner_date Then
-                    paragraph.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+                    paragraph.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
                 Else
-                    paragraph.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+                    paragraph.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
                 End If
                 paragraph.AddText(texte_logiciel_pour_entete)
-                section.PageSetup.TopMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(0.5)
-                section.PageSetup.LeftMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(1)
-                section.PageSetup.RightMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(1)
+                section.PageSetup.TopMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(0.5)
+                section.PageSetup.LeftMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(1)
+                section.PageSetup.RightMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(1)
 
                 tableau = Nothing
 
@@ -248,11 +248,11 @@ Public Class FRMAlarmes
                 paragraph = section.AddParagraph
                 paragraph.Format.Font.Size = 18
                 paragraph.Format.Font.Bold = False
-                paragraph.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+                paragraph.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
                 paragraph.AddText(Me.LBLTitre.Text)
                 paragraph.AddLineBreak()
-                tableau = New MigraDoc.DocumentObjectModel.Tables.Table
-                tableau.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+                tableau = New MigraDocCore.DocumentObjectModel.Tables.Table
+                tableau.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
 
 
                 tableau.Borders.Visible = True
@@ -264,22 +264,22 @@ Public Class FRMAlarmes
                 For Each col As ColumnHeader In LVAlarmes.Columns
                     i = i + 1
                     Dim largeur_col As Double = largeur_totale_pdf_consideree * (col.Width / total_des_largeurs_de_colonnes_pdf_avant_redimensionnement_auto)
-                    tableau.AddColumn(MigraDoc.DocumentObjectModel.Unit.FromCentimeter(largeur_col))
+                    tableau.AddColumn(MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(largeur_col))
                 Next
                 paragraph = section.AddParagraph
                 paragraph.Format.Font.Size = 10
                 paragraph.Format.Font.Bold = True
                 paragraph.Format.Font.Italic = True
-                paragraph.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+                paragraph.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
                 paragraph.AddLineBreak()
                 row = tableau.AddRow
                 compteur_colonnes = -1
                 For Each col As ColumnHeader In LVAlarmes.Columns
                     compteur_colonnes = compteur_colonnes + 1
                     tableau.Rows(0).Format.Font.Bold = True
-                    tableau.Rows(0).Cells(compteur_colonnes).Shading.Color = MigraDoc.DocumentObjectModel.Colors.SlateGray
+                    tableau.Rows(0).Cells(compteur_colonnes).Shading.Color = MigraDocCore.DocumentObjectModel.Colors.SlateGray
                     paragraph = tableau.Rows(0).Cells(compteur_colonnes).AddParagraph
-                    paragraph.Format.Font.Color = MigraDoc.DocumentObjectModel.Colors.White
+                    paragraph.Format.Font.Color = MigraDocCore.DocumentObjectModel.Colors.White
                     paragraph.AddText(col.Text)
                 Next
             End If
@@ -292,19 +292,19 @@ Public Class FRMAlarmes
                 ' The heading cell spans every column. With six sub-items, it merges 5 cells to
                 ' its right.
                 cell.MergeRight = itm.SubItems.Count - 1
-                cell.VerticalAlignment = MigraDoc.DocumentObjectModel.Tables.VerticalAlignment.Bottom
-                cell.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+                cell.VerticalAlignment = MigraDocCore.DocumentObjectModel.Tables.VerticalAlignment.Bottom
+                cell.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
                 cell.Borders.Left.Visible = False
                 cell.Borders.Right.Visible = False
                 paragraph = row.Cells(0).AddParagraph
-                row.HeightRule = MigraDoc.DocumentObjectModel.Tables.RowHeightRule.AtLeast
+                row.HeightRule = MigraDocCore.DocumentObjectModel.Tables.RowHeightRule.AtLeast
 
                 ' At least 1 cm of height leaves space above each day. The text sits at the
                 ' bottom, next to that day's rows.
-                row.Height = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(1)
+                row.Height = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(1)
 
                 paragraph.Format.Font.Bold = True
-                paragraph.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(10)
+                paragraph.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(10)
                 paragraph.AddText(itm.Group.Header)
                 groupe_courant = itm.Group
                 compteur_lignes = compteur_lignes + 1
@@ -312,15 +312,15 @@ Public Class FRMAlarmes
             row = tableau.AddRow
             ' The row copies the list item's colours and font, so the report looks like the
             ' screen.
-            row.Shading.Color = New MigraDoc.DocumentObjectModel.Color(itm.BackColor.A, itm.BackColor.R, itm.BackColor.G, itm.BackColor.B)
-            row.Format.Font.Color = New MigraDoc.DocumentObjectModel.Color(itm.ForeColor.A, itm.ForeColor.R, itm.ForeColor.G, itm.ForeColor.B)
+            row.Shading.Color = New MigraDocCore.DocumentObjectModel.Color(itm.BackColor.A, itm.BackColor.R, itm.BackColor.G, itm.BackColor.B)
+            row.Format.Font.Color = New MigraDocCore.DocumentObjectModel.Color(itm.ForeColor.A, itm.ForeColor.R, itm.ForeColor.G, itm.ForeColor.B)
 
-            row.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(itm.Font.Size)
+            row.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(itm.Font.Size)
             row.Format.Font.Bold = itm.Font.Bold
             row.Format.Font.Italic = itm.Font.Italic
-            row.Format.Font.Underline = IIf(itm.Font.Underline, MigraDoc.DocumentObjectModel.Underline.Single, MigraDoc.DocumentObjectModel.Underline.None)
+            row.Format.Font.Underline = IIf(itm.Font.Underline, MigraDocCore.DocumentObjectModel.Underline.Single, MigraDocCore.DocumentObjectModel.Underline.None)
             row.Format.Font.Italic = itm.Font.Italic
-            row.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(itm.Font.Size)
+            row.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(itm.Font.Size)
             compteur_colonnes = -1
 
             For Each stitm As ListViewItem.ListViewSubItem In itm.SubItems
@@ -330,14 +330,14 @@ Public Class FRMAlarmes
                 cell = row.Cells(compteur_colonnes)
 
 
-                cell.VerticalAlignment = MigraDoc.DocumentObjectModel.Tables.VerticalAlignment.Center
+                cell.VerticalAlignment = MigraDocCore.DocumentObjectModel.Tables.VerticalAlignment.Center
                 Select Case LVAlarmes.Columns(compteur_colonnes).TextAlign
                     Case HorizontalAlignment.Left
-                        cell.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+                        cell.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
                     Case HorizontalAlignment.Right
-                        cell.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+                        cell.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
                     Case HorizontalAlignment.Center
-                        cell.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+                        cell.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
                 End Select
                 paragraph = cell.AddParagraph
                 ' Only the first column gets an icon. It uses the same acknowledged/raised choice
@@ -349,24 +349,24 @@ Public Class FRMAlarmes
                         paragraph.AddImage(nomautre)
                     End If
                 End If
-                row.HeightRule = MigraDoc.DocumentObjectModel.Tables.RowHeightRule.Auto
+                row.HeightRule = MigraDocCore.DocumentObjectModel.Tables.RowHeightRule.Auto
                 ' When sub-items carry their own style, it overrides the row-level formatting set
                 ' above.
                 If itm.UseItemStyleForSubItems = False Then
 
 
-                    paragraph.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(stitm.Font.Size)
-                    cell.Shading.Color = New MigraDoc.DocumentObjectModel.Color(stitm.BackColor.A, stitm.BackColor.R, stitm.BackColor.G, stitm.BackColor.B)
-                    cell.Format.Font.Color = New MigraDoc.DocumentObjectModel.Color(stitm.ForeColor.A, stitm.ForeColor.R, stitm.ForeColor.G, stitm.ForeColor.B)
-                    cell.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(stitm.Font.Size)
+                    paragraph.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(stitm.Font.Size)
+                    cell.Shading.Color = New MigraDocCore.DocumentObjectModel.Color(stitm.BackColor.A, stitm.BackColor.R, stitm.BackColor.G, stitm.BackColor.B)
+                    cell.Format.Font.Color = New MigraDocCore.DocumentObjectModel.Color(stitm.ForeColor.A, stitm.ForeColor.R, stitm.ForeColor.G, stitm.ForeColor.B)
+                    cell.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(stitm.Font.Size)
                     cell.Format.Font.Bold = stitm.Font.Bold
                     cell.Format.Font.Italic = stitm.Font.Italic
-                    cell.Format.Font.Underline = IIf(stitm.Font.Underline, MigraDoc.DocumentObjectModel.Underline.Single, MigraDoc.DocumentObjectModel.Underline.None)
+                    cell.Format.Font.Underline = IIf(stitm.Font.Underline, MigraDocCore.DocumentObjectModel.Underline.Single, MigraDocCore.DocumentObjectModel.Underline.None)
                     cell.Format.Font.Italic = stitm.Font.Italic
-                    cell.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(stitm.Font.Size)
+                    cell.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(stitm.Font.Size)
 
                 Else
-                    paragraph.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(itm.Font.Size)
+                    paragraph.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(itm.Font.Size)
                 End If
                 paragraph.AddText(stitm.Text)
             Next
@@ -383,17 +383,17 @@ Public Class FRMAlarmes
     Public Sub Apercu() Implements IFenetreImprimable.Apercu
         Dim aperçu As New FrmApercu
         ' The preview window receives the document as DDL text, not as an object.
-        Dim DDL As String = MigraDoc.DocumentObjectModel.IO.DdlWriter.WriteToString(Me.GenererDocumentExport)
+        Dim DDL As String = MigraDocCore.DocumentObjectModel.IO.DdlWriter.WriteToString(Me.GenererDocumentExport)
         aperçu.Ddl = DDL
         aperçu.ShowDialog()
     End Sub
 
     Public Sub Imprimer(parametres_impression As System.Drawing.Printing.PrinterSettings) Implements IFenetreImprimable.Imprimer
 
-        Dim doc As MigraDoc.DocumentObjectModel.Document = Me.GenererDocumentExport
+        Dim doc As MigraDocCore.DocumentObjectModel.Document = Me.GenererDocumentExport
 
 
-        Dim renderer As New MigraDoc.Rendering.DocumentRenderer(doc)
+        Dim renderer As New MigraDocCore.Rendering.DocumentRenderer(doc)
         ' PrepareDocument lays out the pages before printing.
         renderer.PrepareDocument()
         If renderer IsNot Nothing Then

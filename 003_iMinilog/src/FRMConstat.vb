@@ -1,8 +1,8 @@
 Imports System.IO
 
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports MigraDoc.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports MigraDocCore.Rendering
 
 Imports Ralsaro.iMinilog
 Imports Ralsaro.Conversion
@@ -96,14 +96,14 @@ Public Class FRMConstat
     ''' Builds a MigraDoc document that mirrors the ListView: a header row, one merged row per
     ''' group, and each item's colours and fonts.
     ''' </summary>
-    Public Function GenererDocumentExport(Optional orientation As MigraDoc.DocumentObjectModel.Orientation = MigraDoc.DocumentObjectModel.Orientation.Landscape) As Document Implements IFenetreExportable.GenererDocumentExport
+    Public Function GenererDocumentExport(Optional orientation As MigraDocCore.DocumentObjectModel.Orientation = MigraDocCore.DocumentObjectModel.Orientation.Landscape) As Document Implements IFenetreExportable.GenererDocumentExport
         Dim dateheure As DateTime = Now
         ' Every export is laid out in portrait whatever value is passed, so the widths below are
         ' sized for 19 cm.
-        orientation = MigraDoc.DocumentObjectModel.Orientation.Portrait
+        orientation = MigraDocCore.DocumentObjectModel.Orientation.Portrait
         Dim document_export As New Document
 
-        Dim doc_pdf As New PdfSharp.Pdf.PdfDocument
+        Dim doc_pdf As New PdfSharpCore.Pdf.PdfDocument
         Dim docDst As New Document
 
         Dim basRECEDE As String = "SN Ralsaro - iMinilog " & Constantes.VersionProduit
@@ -124,9 +124,9 @@ Public Class FRMConstat
         ' 1 cm, so 21 − 2 = 19 in portrait and 29.7 − 2 = 27.7 in landscape.
         Dim ratio_page_entete_et_basderecede As Double = 27.7
         Select Case orientation
-            Case MigraDoc.DocumentObjectModel.Orientation.Portrait
+            Case MigraDocCore.DocumentObjectModel.Orientation.Portrait
                 ratio_page_entete_et_basderecede = 19
-            Case MigraDoc.DocumentObjectModel.Orientation.Landscape
+            Case MigraDocCore.DocumentObjectModel.Orientation.Landscape
                 ratio_page_entete_et_basderecede = 27.7
         End Select
 
@@ -470,7 +470,7 @@ Public Class FRMConstat
         Dim fenetre As New Ralsaro.Controles.Apercu.FrmApercu
 
         ' The preview window takes the document as DDL text.
-        Dim t As String = MigraDoc.DocumentObjectModel.IO.DdlWriter.WriteToString(GenererDocumentExport())
+        Dim t As String = MigraDocCore.DocumentObjectModel.IO.DdlWriter.WriteToString(GenererDocumentExport())
 
         fenetre.Ddl = t
         fenetre.ShowDialog()
@@ -480,7 +480,7 @@ Public Class FRMConstat
 
         Dim document_a_imprimer = GenererDocumentExport
 
-        Dim renderer = New MigraDoc.Rendering.DocumentRenderer(document_a_imprimer)
+        Dim renderer = New MigraDocCore.Rendering.DocumentRenderer(document_a_imprimer)
         ' Pages are laid out here before the renderer is handed to the print document.
         renderer.PrepareDocument()
         If renderer Is Nothing Then Exit Sub

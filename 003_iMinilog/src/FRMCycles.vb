@@ -5,11 +5,11 @@ Imports System.IO
 Imports System.Drawing.Printing
 
 Imports Ralsaro
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports MigraDoc.DocumentObjectModel.Styles
-Imports MigraDoc.DocumentObjectModel.Shapes
-Imports MigraDoc.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports MigraDocCore.DocumentObjectModel.Styles
+Imports MigraDocCore.DocumentObjectModel.Shapes
+Imports MigraDocCore.Rendering
 
 Imports System.Web
 
@@ -28,7 +28,7 @@ Partial Public Class FRMCycles
     Public Event DemandeChargementGraph(ByVal sender As Object, ByVal e As Constantes.DemandeChargementGraphAvecCycleEventArgs)
 
 #Region "Interface IFenetreExportable"
-    Public ReadOnly Property OrientationPourTraitementDeTexte As MigraDoc.DocumentObjectModel.Orientation Implements IFenetreExportable.OrientationPourTraitementDeTexte
+    Public ReadOnly Property OrientationPourTraitementDeTexte As MigraDocCore.DocumentObjectModel.Orientation Implements IFenetreExportable.OrientationPourTraitementDeTexte
         Get
             Return Orientation.Landscape
         End Get
@@ -57,17 +57,17 @@ Partial Public Class FRMCycles
     ''' widths), not from mLesCycles. As a side effect, columns 3 and 4 wider than 235 px are
     ''' narrowed on screen too.
     ''' </summary>
-    Public Function GenererDocumentExport(Optional ByVal orientation As Orientation = 1) As MigraDoc.DocumentObjectModel.Document Implements IFenetreExportable.GenererDocumentExport
+    Public Function GenererDocumentExport(Optional ByVal orientation As Orientation = 1) As MigraDocCore.DocumentObjectModel.Document Implements IFenetreExportable.GenererDocumentExport
         Dim date_export As DateTime = Now
-        Dim document As New MigraDoc.DocumentObjectModel.Document
-        Dim renderer As MigraDoc.Rendering.DocumentRenderer
+        Dim document As New MigraDocCore.DocumentObjectModel.Document
+        Dim renderer As MigraDocCore.Rendering.DocumentRenderer
 
-        Dim pdf_document As New PdfSharp.Pdf.PdfDocument
-        Dim document_migradoc As New MigraDoc.DocumentObjectModel.Document
+        Dim pdf_document As New PdfSharpCore.Pdf.PdfDocument
+        Dim document_migradoc As New MigraDocCore.DocumentObjectModel.Document
 
         Dim nomlogo As String = "SN Ralsaro - iMinilog " & Constantes.VersionProduit
 
-        Dim section As MigraDoc.DocumentObjectModel.Section = Nothing
+        Dim section As MigraDocCore.DocumentObjectModel.Section = Nothing
         Dim numero_page As Paragraph = Nothing
         Dim paragraphe As Paragraph
         Dim table As Table = Nothing
@@ -136,7 +136,7 @@ Partial Public Class FRMCycles
         ' a notice, so it always has a page.
         If LVCycles.Items.Count <= 0 Then
             section = document.AddSection
-            section.PageSetup.PageFormat = MigraDoc.DocumentObjectModel.PageFormat.A4
+            section.PageSetup.PageFormat = MigraDocCore.DocumentObjectModel.PageFormat.A4
             section.PageSetup.Orientation = orientation
             section.PageSetup.FooterDistance = Unit.FromCentimeter(0.5)
             section.PageSetup.BottomMargin = Unit.FromCentimeter(0.8)
@@ -204,7 +204,7 @@ Partial Public Class FRMCycles
             paragraphe.Format.Font.Size = 10
             paragraphe.Format.Font.Bold = True
             paragraphe.Format.Font.Italic = True
-            paragraphe.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+            paragraphe.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
             paragraphe.AddLineBreak()
 
             ligne = table.AddRow()
@@ -215,9 +215,9 @@ Partial Public Class FRMCycles
                 ' Header cells follow the ListView's display order from AddRange, not the
                 ' numbering of the ColumnHeader names.
                 table.Rows(0).Format.Font.Bold = True
-                table.Rows(0).Cells(nombre_colonnes).Shading.Color = MigraDoc.DocumentObjectModel.Colors.SlateGray
+                table.Rows(0).Cells(nombre_colonnes).Shading.Color = MigraDocCore.DocumentObjectModel.Colors.SlateGray
                 paragraphe = table.Rows(0).Cells(nombre_colonnes).AddParagraph()
-                paragraphe.Format.Font.Color = MigraDoc.DocumentObjectModel.Colors.White
+                paragraphe.Format.Font.Color = MigraDocCore.DocumentObjectModel.Colors.White
                 paragraphe.AddText(c.Text)
             Next
             section.Add(table)
@@ -238,7 +238,7 @@ Partial Public Class FRMCycles
             ' the 10000.
             If numero_ligne Mod 10000 = 1 Then
                 section = document.AddSection
-                section.PageSetup.PageFormat = MigraDoc.DocumentObjectModel.PageFormat.A4
+                section.PageSetup.PageFormat = MigraDocCore.DocumentObjectModel.PageFormat.A4
                 section.PageSetup.Orientation = orientation
                 section.PageSetup.FooterDistance = Unit.FromCentimeter(0.5)
                 section.PageSetup.BottomMargin = Unit.FromCentimeter(0.8)
@@ -308,7 +308,7 @@ Partial Public Class FRMCycles
                 paragraphe.Format.Font.Size = 10
                 paragraphe.Format.Font.Bold = True
                 paragraphe.Format.Font.Italic = True
-                paragraphe.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+                paragraphe.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
                 paragraphe.AddLineBreak()
 
                 ligne = table.AddRow()
@@ -317,9 +317,9 @@ Partial Public Class FRMCycles
                 For Each c As ColumnHeader In LVCycles.Columns
                     nombre_colonnes = nombre_colonnes + 1
                     table.Rows(0).Format.Font.Bold = True
-                    table.Rows(0).Cells(nombre_colonnes).Shading.Color = MigraDoc.DocumentObjectModel.Colors.SlateGray
+                    table.Rows(0).Cells(nombre_colonnes).Shading.Color = MigraDocCore.DocumentObjectModel.Colors.SlateGray
                     paragraphe = table.Rows(0).Cells(nombre_colonnes).AddParagraph()
-                    paragraphe.Format.Font.Color = MigraDoc.DocumentObjectModel.Colors.White
+                    paragraphe.Format.Font.Color = MigraDocCore.DocumentObjectModel.Colors.White
                     paragraphe.AddText(c.Text)
                 Next
             End If
@@ -338,18 +338,18 @@ Partial Public Class FRMCycles
                     cellule.MergeRight = (item.SubItems.Count - 1)
 
                     cellule.VerticalAlignment = VerticalAlignment.Bottom
-                    cellule.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+                    cellule.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
 
                     cellule.Borders.Left.Visible = False
                     cellule.Borders.Right.Visible = False
 
                     paragraphe = ligne.Cells(0).AddParagraph()
 
-                    ligne.HeightRule = MigraDoc.DocumentObjectModel.Tables.RowHeightRule.AtLeast
-                    ligne.Height = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(1)
+                    ligne.HeightRule = MigraDocCore.DocumentObjectModel.Tables.RowHeightRule.AtLeast
+                    ligne.Height = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(1)
 
                     paragraphe.Format.Font.Bold = True
-                    paragraphe.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(10)
+                    paragraphe.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(10)
                     paragraphe.AddText(item.Group.Header)
                     groupe_precedent = item.Group
                     numero_ligne += 1
@@ -405,7 +405,7 @@ Partial Public Class FRMCycles
                     End If
                 End If
 
-                ligne.HeightRule = MigraDoc.DocumentObjectModel.Tables.RowHeightRule.Auto
+                ligne.HeightRule = MigraDocCore.DocumentObjectModel.Tables.RowHeightRule.Auto
 
                 ' When subitems carry their own style, each cell copies it. Otherwise only the
                 ' item's font size is applied per paragraph, and the rest comes from the row.
@@ -437,22 +437,22 @@ Partial Public Class FRMCycles
     Public Sub Apercu() Implements IFenetreImprimable.Apercu
         Dim frm_apercu As New Ralsaro.Controles.Apercu.FrmApercu
         ' The preview form receives the document as DDL text and renders it itself.
-        Dim ligne_fine_renderer As String = MigraDoc.DocumentObjectModel.IO.DdlWriter.WriteToString(Me.GenererDocumentExport())
+        Dim ligne_fine_renderer As String = MigraDocCore.DocumentObjectModel.IO.DdlWriter.WriteToString(Me.GenererDocumentExport())
         frm_apercu.Ddl = ligne_fine_renderer
         frm_apercu.ShowDialog()
     End Sub
 
     Public Sub Imprimer(ByVal parametres_impression As System.Drawing.Printing.PrinterSettings) Implements IFenetreImprimable.Imprimer
         Dim impression_document As Boolean = True
-        Dim document_migradoc As MigraDoc.DocumentObjectModel.Document
-        Dim renderer As MigraDoc.Rendering.DocumentRenderer
+        Dim document_migradoc As MigraDocCore.DocumentObjectModel.Document
+        Dim renderer As MigraDocCore.Rendering.DocumentRenderer
         Dim migradocPrintDocument As MigraDoc.Rendering.Printing.MigraDocPrintDocument
         Dim Nb_Page As Integer
 
         ' PrepareDocument lays out the pages before printing. Generating the document also applies
         ' the column-width cap to the list on screen.
         document_migradoc = Me.GenererDocumentExport
-        renderer = New MigraDoc.Rendering.DocumentRenderer(document_migradoc)
+        renderer = New MigraDocCore.Rendering.DocumentRenderer(document_migradoc)
         renderer.PrepareDocument()
 
         If Not renderer Is Nothing Then

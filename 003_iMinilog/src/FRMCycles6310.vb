@@ -1,6 +1,6 @@
 Imports Ralsaro.SQLite.iMinilog
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.Rendering
 
 Public Class FRMCycles6310
     Inherits FRMEnfantMainMDI
@@ -14,9 +14,9 @@ Public Class FRMCycles6310
     ''' <summary>
     ''' Landscape, the same as the default orientation of GenererDocumentExport.
     ''' </summary>
-    ReadOnly Property OrientationPourTraitementDeTexte As MigraDoc.DocumentObjectModel.Orientation Implements IFenetreExportable.OrientationPourTraitementDeTexte
+    ReadOnly Property OrientationPourTraitementDeTexte As MigraDocCore.DocumentObjectModel.Orientation Implements IFenetreExportable.OrientationPourTraitementDeTexte
         Get
-            Return MigraDoc.DocumentObjectModel.Orientation.Landscape
+            Return MigraDocCore.DocumentObjectModel.Orientation.Landscape
         End Get
     End Property
 
@@ -46,16 +46,16 @@ Public Class FRMCycles6310
     ''' header row, one bold row per day group, and then one row per cycle copying the list's colors
     ''' and fonts.
     ''' </summary>
-    Public Function GenererDocumentExport(Optional ByVal orientation As MigraDoc.DocumentObjectModel.Orientation = MigraDoc.DocumentObjectModel.Orientation.Landscape) As MigraDoc.DocumentObjectModel.Document Implements IFenetreExportable.GenererDocumentExport
+    Public Function GenererDocumentExport(Optional ByVal orientation As MigraDocCore.DocumentObjectModel.Orientation = MigraDocCore.DocumentObjectModel.Orientation.Landscape) As MigraDocCore.DocumentObjectModel.Document Implements IFenetreExportable.GenererDocumentExport
         Dim date_courante As Date = Now
-        Dim document_a_exporter As New MigraDoc.DocumentObjectModel.Document
-        Dim document_pdf As New PdfSharp.Pdf.PdfDocument
-        Dim sousSection As New MigraDoc.DocumentObjectModel.Document
+        Dim document_a_exporter As New MigraDocCore.DocumentObjectModel.Document
+        Dim document_pdf As New PdfSharpCore.Pdf.PdfDocument
+        Dim sousSection As New MigraDocCore.DocumentObjectModel.Document
 
         Dim texte_footer As String = "SN Ralsaro - iMinilog " & VersionProduit
-        Dim section_courante As MigraDoc.DocumentObjectModel.Section = Nothing
+        Dim section_courante As MigraDocCore.DocumentObjectModel.Section = Nothing
 
-        Dim paragraphe As MigraDoc.DocumentObjectModel.Paragraph
+        Dim paragraphe As MigraDocCore.DocumentObjectModel.Paragraph
 
         Dim table As Tables.Table = Nothing
         Dim cel As Tables.Cell
@@ -80,9 +80,9 @@ Public Class FRMCycles6310
         ' 27.7 cm in landscape and 19 cm in portrait.
         Dim largeur_gauche As Double = 27.7
         Select Case orientation
-            Case MigraDoc.DocumentObjectModel.Orientation.Portrait
+            Case MigraDocCore.DocumentObjectModel.Orientation.Portrait
                 largeur_gauche = 19
-            Case MigraDoc.DocumentObjectModel.Orientation.Landscape
+            Case MigraDocCore.DocumentObjectModel.Orientation.Landscape
                 largeur_gauche = 27.7
         End Select
 
@@ -109,10 +109,10 @@ Public Class FRMCycles6310
         ' header row and a "no line" message.
         If LVCycles.Items.Count <= 0 Then
             section_courante = document_a_exporter.AddSection
-            section_courante.PageSetup.PageFormat = MigraDoc.DocumentObjectModel.PageFormat.A4
+            section_courante.PageSetup.PageFormat = MigraDocCore.DocumentObjectModel.PageFormat.A4
             section_courante.PageSetup.Orientation = orientation
-            section_courante.PageSetup.FooterDistance = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(0.5)
-            section_courante.PageSetup.BottomMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(0.8)
+            section_courante.PageSetup.FooterDistance = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(0.5)
+            section_courante.PageSetup.BottomMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(0.8)
             table = section_courante.Footers.Primary.AddTable
             table.AddColumn()
             If Inverser_adresses_et_footer = True Then
@@ -122,37 +122,37 @@ Public Class FRMCycles6310
             If Inverser_adresses_et_footer = True Then
                 ' largeur_gauche is in cm, so × 5 in mm is half the usable width. Example: 27.7 ×
                 ' 5 = 138.5 mm for each of the two footer columns.
-                table.Columns(0).Width = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(largeur_gauche * 5)
-                table.Columns(1).Width = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(largeur_gauche * 5)
+                table.Columns(0).Width = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(largeur_gauche * 5)
+                table.Columns(1).Width = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(largeur_gauche * 5)
                 paragraphe = Row.Cells(1).AddParagraph
-                paragraphe.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(6)
-                paragraphe.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+                paragraphe.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(6)
+                paragraphe.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
                 paragraphe.AddText(String.Format(My.Resources.EDITE_LE, DateTimeToString(date_courante)))
             Else
-                table.Columns(0).Width = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(largeur_gauche * 10)
+                table.Columns(0).Width = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(largeur_gauche * 10)
             End If
             paragraphe = Row.Cells(0).AddParagraph
-            paragraphe.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(6)
+            paragraphe.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(6)
             If Inverser_adresses_et_footer = True Then
-                paragraphe.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+                paragraphe.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
             Else
-                paragraphe.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+                paragraphe.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
             End If
             paragraphe.AddText(texte_footer)
 
-            section_courante.PageSetup.TopMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(0.5)
-            section_courante.PageSetup.LeftMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(1)
-            section_courante.PageSetup.RightMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(1)
+            section_courante.PageSetup.TopMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(0.5)
+            section_courante.PageSetup.LeftMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(1)
+            section_courante.PageSetup.RightMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(1)
 
             paragraphe = section_courante.AddParagraph
-            paragraphe.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(18)
+            paragraphe.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(18)
             paragraphe.Format.Font.Bold = False
-            paragraphe.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+            paragraphe.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
             paragraphe.AddText(LBLTitre.Text)
             paragraphe.AddLineBreak()
 
-            table = New MigraDoc.DocumentObjectModel.Tables.Table
-            table.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+            table = New MigraDocCore.DocumentObjectModel.Tables.Table
+            table.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
             table.Borders.Visible = True
 
             nombre_colonnes = LVCycles.Columns.Count
@@ -163,14 +163,14 @@ Public Class FRMCycles6310
                 ' Each PDF column gets the same share of the usable width as the list column has
                 ' of the total. Example: 120 px out of 1200 px in landscape gives 2.77 cm.
                 Dim largeur_col As Double = largeur_gauche * (large_col.Width / somme_largeur_colonnes)
-                table.AddColumn(MigraDoc.DocumentObjectModel.Unit.FromCentimeter(largeur_col))
+                table.AddColumn(MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(largeur_col))
             Next
 
             paragraphe = section_courante.AddParagraph
-            paragraphe.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(10)
+            paragraphe.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(10)
             paragraphe.Format.Font.Bold = True
             paragraphe.Format.Font.Italic = True
-            paragraphe.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+            paragraphe.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
             paragraphe.AddLineBreak()
 
             Row = table.AddRow
@@ -179,9 +179,9 @@ Public Class FRMCycles6310
                 nombre_colonnes += 1
                 table.Rows(0).Format.Font.Bold = True
 
-                table.Rows(0).Cells(nombre_colonnes).Shading.Color = MigraDoc.DocumentObjectModel.Colors.SlateGray
+                table.Rows(0).Cells(nombre_colonnes).Shading.Color = MigraDocCore.DocumentObjectModel.Colors.SlateGray
                 paragraphe = table.Rows(0).Cells(nombre_colonnes).AddParagraph()
-                paragraphe.Format.Font.Color = MigraDoc.DocumentObjectModel.Colors.White
+                paragraphe.Format.Font.Color = MigraDocCore.DocumentObjectModel.Colors.White
                 paragraphe.AddText(col.Text)
             Next
 
@@ -201,10 +201,10 @@ Public Class FRMCycles6310
             ' 20001 and so on. Day header rows also raise compteur_item.
             If compteur_item Mod 10000 = 1 Then
                 section_courante = document_a_exporter.AddSection
-                section_courante.PageSetup.PageFormat = MigraDoc.DocumentObjectModel.PageFormat.A4
+                section_courante.PageSetup.PageFormat = MigraDocCore.DocumentObjectModel.PageFormat.A4
                 section_courante.PageSetup.Orientation = orientation
-                section_courante.PageSetup.FooterDistance = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(0.5)
-                section_courante.PageSetup.BottomMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(0.8)
+                section_courante.PageSetup.FooterDistance = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(0.5)
+                section_courante.PageSetup.BottomMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(0.8)
                 table = section_courante.Footers.Primary.AddTable
                 table.AddColumn()
                 If Inverser_adresses_et_footer = True Then
@@ -212,39 +212,39 @@ Public Class FRMCycles6310
                 End If
                 Row = table.AddRow
                 If Inverser_adresses_et_footer = True Then
-                    table.Columns(0).Width = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(largeur_gauche * 5)
-                    table.Columns(1).Width = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(largeur_gauche * 5)
+                    table.Columns(0).Width = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(largeur_gauche * 5)
+                    table.Columns(1).Width = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(largeur_gauche * 5)
                     paragraphe = Row.Cells(1).AddParagraph
-                    paragraphe.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(6)
-                    paragraphe.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+                    paragraphe.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(6)
+                    paragraphe.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
                     paragraphe.AddText(String.Format(My.Resources.EDITE_LE, DateHeureToString(date_courante)))
                 Else
-                    table.Columns(0).Width = MigraDoc.DocumentObjectModel.Unit.FromMillimeter(largeur_gauche * 10)
+                    table.Columns(0).Width = MigraDocCore.DocumentObjectModel.Unit.FromMillimeter(largeur_gauche * 10)
                 End If
                 paragraphe = Row.Cells(0).AddParagraph
-                paragraphe.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(6)
+                paragraphe.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(6)
                 If Inverser_adresses_et_footer = True Then
-                    paragraphe.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+                    paragraphe.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
                 Else
-                    paragraphe.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+                    paragraphe.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
                 End If
                 paragraphe.AddText(texte_footer)
 
-                section_courante.PageSetup.TopMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(0.5)
-                section_courante.PageSetup.LeftMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(1)
-                section_courante.PageSetup.RightMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(1)
+                section_courante.PageSetup.TopMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(0.5)
+                section_courante.PageSetup.LeftMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(1)
+                section_courante.PageSetup.RightMargin = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(1)
 
                 table = Nothing
 
                 paragraphe = section_courante.AddParagraph
-                paragraphe.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(18)
+                paragraphe.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(18)
                 paragraphe.Format.Font.Bold = False
-                paragraphe.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+                paragraphe.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
                 paragraphe.AddText(LBLTitre.Text)
                 paragraphe.AddLineBreak()
 
-                table = New MigraDoc.DocumentObjectModel.Tables.Table
-                table.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+                table = New MigraDocCore.DocumentObjectModel.Tables.Table
+                table.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
                 table.Borders.Visible = True
 
                 nombre_colonnes = LVCycles.Columns.Count
@@ -253,14 +253,14 @@ Public Class FRMCycles6310
                     index += 1
 
                     Dim largeur_col As Double = largeur_gauche * (large_col.Width / somme_largeur_colonnes)
-                    table.AddColumn(MigraDoc.DocumentObjectModel.Unit.FromCentimeter(largeur_col))
+                    table.AddColumn(MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(largeur_col))
                 Next
 
                 paragraphe = section_courante.AddParagraph
-                paragraphe.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(10)
+                paragraphe.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(10)
                 paragraphe.Format.Font.Bold = True
                 paragraphe.Format.Font.Italic = True
-                paragraphe.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+                paragraphe.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
                 paragraphe.AddLineBreak()
 
                 Row = table.AddRow
@@ -269,9 +269,9 @@ Public Class FRMCycles6310
                     nombre_colonnes += 1
                     table.Rows(0).Format.Font.Bold = True
 
-                    table.Rows(0).Cells(nombre_colonnes).Shading.Color = MigraDoc.DocumentObjectModel.Colors.SlateGray
+                    table.Rows(0).Cells(nombre_colonnes).Shading.Color = MigraDocCore.DocumentObjectModel.Colors.SlateGray
                     paragraphe = table.Rows(0).Cells(nombre_colonnes).AddParagraph()
-                    paragraphe.Format.Font.Color = MigraDoc.DocumentObjectModel.Colors.White
+                    paragraphe.Format.Font.Color = MigraDocCore.DocumentObjectModel.Colors.White
                     paragraphe.AddText(col.Text)
                 Next
             End If
@@ -285,37 +285,37 @@ Public Class FRMCycles6310
                 ' The header cell spans all columns of the row, for example 9 more cells when
                 ' there are 10 subitems.
                 cel.MergeRight = item.SubItems.Count - 1
-                cel.VerticalAlignment = MigraDoc.DocumentObjectModel.Tables.VerticalAlignment.Bottom
+                cel.VerticalAlignment = MigraDocCore.DocumentObjectModel.Tables.VerticalAlignment.Bottom
                 cel.Format.Alignment = ParagraphAlignment.Left
                 cel.Borders.Left.Visible = False
                 cel.Borders.Right.Visible = False
                 paragraphe = Row.Cells(0).AddParagraph
-                Row.HeightRule = MigraDoc.DocumentObjectModel.Tables.RowHeightRule.AtLeast
-                Row.Height = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(1)
+                Row.HeightRule = MigraDocCore.DocumentObjectModel.Tables.RowHeightRule.AtLeast
+                Row.Height = MigraDocCore.DocumentObjectModel.Unit.FromCentimeter(1)
                 paragraphe.Format.Font.Bold = True
-                paragraphe.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(10)
+                paragraphe.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(10)
                 paragraphe.AddText(item.Group.Header)
                 groupeSav = item.Group
                 compteur_item += 1
             End If
 
             Row = table.AddRow
-            Row.Shading.Color = New MigraDoc.DocumentObjectModel.Color(item.BackColor.A, item.BackColor.R, item.BackColor.G, item.BackColor.B)
-            Row.Format.Font.Color = New MigraDoc.DocumentObjectModel.Color(item.ForeColor.A, item.ForeColor.R, item.ForeColor.G, item.ForeColor.B)
-            Row.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(item.Font.Size)
+            Row.Shading.Color = New MigraDocCore.DocumentObjectModel.Color(item.BackColor.A, item.BackColor.R, item.BackColor.G, item.BackColor.B)
+            Row.Format.Font.Color = New MigraDocCore.DocumentObjectModel.Color(item.ForeColor.A, item.ForeColor.R, item.ForeColor.G, item.ForeColor.B)
+            Row.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(item.Font.Size)
             Row.Format.Font.Bold = item.Font.Bold
             Row.Format.Font.Italic = item.Font.Italic
-            Row.Format.Font.Underline = IIf(item.Font.Underline, MigraDoc.DocumentObjectModel.Underline.Single, MigraDoc.DocumentObjectModel.Underline.None)
+            Row.Format.Font.Underline = IIf(item.Font.Underline, MigraDocCore.DocumentObjectModel.Underline.Single, MigraDocCore.DocumentObjectModel.Underline.None)
             Row.Format.Font.Italic = item.Font.Italic
 
-            Row.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(item.Font.Size)
+            Row.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(item.Font.Size)
             nombre_colonnes = -1
             For Each sub_item As ListViewItem.ListViewSubItem In item.SubItems
                 nombre_colonnes += 1
                 ' Subitems beyond the table's columns are dropped.
                 If nombre_colonnes < table.Columns.Count Then
                     cel = Row.Cells(nombre_colonnes)
-                    cel.VerticalAlignment = MigraDoc.DocumentObjectModel.Tables.VerticalAlignment.Center
+                    cel.VerticalAlignment = MigraDocCore.DocumentObjectModel.Tables.VerticalAlignment.Center
                     Select Case LVCycles.Columns(nombre_colonnes).TextAlign
                         Case HorizontalAlignment.Left
                             cel.Format.Alignment = ParagraphAlignment.Left
@@ -332,22 +332,22 @@ Public Class FRMCycles6310
                             paragraphe.AddImage(FichierAlarmeNonAcquittee)
                         End If
                     End If
-                    Row.HeightRule = MigraDoc.DocumentObjectModel.Tables.RowHeightRule.Auto
+                    Row.HeightRule = MigraDocCore.DocumentObjectModel.Tables.RowHeightRule.Auto
                     ' When the item sets its own style for subitems, each cell takes that
                     ' subitem's colors and font instead of the row's.
                     If item.UseItemStyleForSubItems = False Then
-                        paragraphe.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(sub_item.Font.Size)
-                        cel.Shading.Color = New MigraDoc.DocumentObjectModel.Color(sub_item.BackColor.A, sub_item.BackColor.R, sub_item.BackColor.G, sub_item.BackColor.B)
-                        cel.Format.Font.Color = New MigraDoc.DocumentObjectModel.Color(sub_item.ForeColor.A, sub_item.ForeColor.R, sub_item.ForeColor.G, sub_item.ForeColor.B)
-                        cel.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(sub_item.Font.Size)
+                        paragraphe.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(sub_item.Font.Size)
+                        cel.Shading.Color = New MigraDocCore.DocumentObjectModel.Color(sub_item.BackColor.A, sub_item.BackColor.R, sub_item.BackColor.G, sub_item.BackColor.B)
+                        cel.Format.Font.Color = New MigraDocCore.DocumentObjectModel.Color(sub_item.ForeColor.A, sub_item.ForeColor.R, sub_item.ForeColor.G, sub_item.ForeColor.B)
+                        cel.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(sub_item.Font.Size)
                         cel.Format.Font.Bold = sub_item.Font.Bold
                         cel.Format.Font.Italic = sub_item.Font.Italic
-                        cel.Format.Font.Underline = IIf(sub_item.Font.Underline, MigraDoc.DocumentObjectModel.Underline.Single, MigraDoc.DocumentObjectModel.Underline.None)
+                        cel.Format.Font.Underline = IIf(sub_item.Font.Underline, MigraDocCore.DocumentObjectModel.Underline.Single, MigraDocCore.DocumentObjectModel.Underline.None)
                         cel.Format.Font.Italic = sub_item.Font.Italic
 
-                        cel.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(sub_item.Font.Size)
+                        cel.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(sub_item.Font.Size)
                     Else
-                        paragraphe.Format.Font.Size = MigraDoc.DocumentObjectModel.Unit.FromPoint(item.Font.Size)
+                        paragraphe.Format.Font.Size = MigraDocCore.DocumentObjectModel.Unit.FromPoint(item.Font.Size)
                     End If
 
                     paragraphe.AddText(sub_item.Text)
@@ -367,19 +367,19 @@ Public Class FRMCycles6310
     ''' </summary>
     Public Sub Apercu() Implements IFenetreImprimable.Apercu
         Dim frmApercu As New Ralsaro.Controles.Apercu.FrmApercu
-        Dim DDL As String = MigraDoc.DocumentObjectModel.IO.DdlWriter.WriteToString(GenererDocumentExport())
+        Dim DDL As String = MigraDocCore.DocumentObjectModel.IO.DdlWriter.WriteToString(GenererDocumentExport())
 
         frmApercu.Ddl = DDL
         frmApercu.ShowDialog()
     End Sub
 
     Public Sub Imprimer(ByVal parametres_impression As System.Drawing.Printing.PrinterSettings) Implements IFenetreImprimable.Imprimer
-        Dim FactureToPrint As MigraDoc.DocumentObjectModel.Document
+        Dim FactureToPrint As MigraDocCore.DocumentObjectModel.Document
 
         FactureToPrint = GenererDocumentExport()
 
         ' PrepareDocument lays out the pages before the renderer is given to the print document.
-        Dim pdfRenderer As New MigraDoc.Rendering.DocumentRenderer(FactureToPrint)
+        Dim pdfRenderer As New MigraDocCore.Rendering.DocumentRenderer(FactureToPrint)
         pdfRenderer.PrepareDocument()
 
         If Not pdfRenderer Is Nothing Then

@@ -4,8 +4,8 @@ Imports Ralsaro.Controles
 Imports Ralsaro.iMinilog
 Imports Ralsaro.SQLite.iMinilog
 
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Shapes
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Shapes
 Imports MigraDoc.Rendering.Printing
 
 Imports System.Threading
@@ -133,7 +133,7 @@ Public Class FRMGraph
     ''' <summary>
     ''' Portrait here, while the print and preview document defaults to landscape.
     ''' </summary>
-    Public ReadOnly Property OrientationPourTraitementDeTexte() As MigraDoc.DocumentObjectModel.Orientation Implements IFenetreExportable.OrientationPourTraitementDeTexte
+    Public ReadOnly Property OrientationPourTraitementDeTexte() As MigraDocCore.DocumentObjectModel.Orientation Implements IFenetreExportable.OrientationPourTraitementDeTexte
         Get
             Return Orientation.Portrait
         End Get
@@ -159,7 +159,7 @@ Public Class FRMGraph
         ' Création de la boite de dialogue d'aperçu
         Dim frmApercu As Ralsaro.Controles.Apercu.FrmApercu = New Ralsaro.Controles.Apercu.FrmApercu
         Dim ddl As String = _
-                    MigraDoc.DocumentObjectModel.IO.DdlWriter.WriteToString(Me.GenererDocumentExport())
+                    MigraDocCore.DocumentObjectModel.IO.DdlWriter.WriteToString(Me.GenererDocumentExport())
         ' On passe le ddl généré en paramètre
         frmApercu.Ddl = ddl
         ' Affichage du dialogue
@@ -171,7 +171,7 @@ Public Class FRMGraph
     ''' </summary>
     Public Sub Imprimer(ByVal parametres_impression As PrinterSettings) Implements IFenetreImprimable.Imprimer
         Dim doc As Document = GenererDocumentExport()
-        Dim renderer As MigraDoc.Rendering.DocumentRenderer = New MigraDoc.Rendering.DocumentRenderer(doc)
+        Dim renderer As MigraDocCore.Rendering.DocumentRenderer = New MigraDocCore.Rendering.DocumentRenderer(doc)
         renderer.PrepareDocument()
 
         If renderer IsNot Nothing Then
@@ -191,7 +191,7 @@ Public Class FRMGraph
     Public Function GenererDocumentExport(Optional ByVal orientation As Orientation = Orientation.Landscape) As Document Implements IFenetreExportable.GenererDocumentExport
 
         Dim mMigraDocDoc As Document = New Document()
-        Dim section As MigraDoc.DocumentObjectModel.Section = mMigraDocDoc.AddSection()
+        Dim section As MigraDocCore.DocumentObjectModel.Section = mMigraDocDoc.AddSection()
         Dim para As Paragraph = section.AddParagraph()
         Dim image As Image = New Image()
         Dim width_max_page As Double

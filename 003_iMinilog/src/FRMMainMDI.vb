@@ -1,4 +1,4 @@
-Imports MigraDoc.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel
 Imports MigraDoc.RtfRendering
 Imports MigraDoc.Rendering
 Imports System.IO
@@ -585,7 +585,7 @@ Public Class FRMMainMDI
             If s.ShowDialog = DialogResult.OK Then
                 ' PDF export is always landscape, while RTF uses the child's
                 ' OrientationPourTraitementDeTexte.
-                doc = DirectCast(Me.ActiveMdiChild, IFenetreExportable).GenererDocumentExport(MigraDoc.DocumentObjectModel.Orientation.Landscape)
+                doc = DirectCast(Me.ActiveMdiChild, IFenetreExportable).GenererDocumentExport(MigraDocCore.DocumentObjectModel.Orientation.Landscape)
 
                 Dim font As PdfSharp.Pdf.PdfFontEmbedding = PdfFontEmbedding.Default
                 ' The first PdfDocumentRenderer argument is its Unicode flag. True keeps the

@@ -182,8 +182,7 @@ namespace MigraDoc.Rendering.Forms
         private SizeF PagePoints()
         {
             if (mPage < 1) return PageSize;
-            PageInfo info = mRenderer.FormattedDocument.GetPageInfo(mPage);
-            return new SizeF((float)info.Width.Point, (float)info.Height.Point);
+            return PageImages.Size(mRenderer, mPage);
         }
 
         private void ShowPage()

@@ -42,8 +42,8 @@ namespace MigraDoc.Rendering.Printing
 
         private bool Landscape(int page)
         {
-            PageInfo info = Renderer.FormattedDocument.GetPageInfo(page);
-            return info.Width.Point > info.Height.Point;
+            SizeF size = PageImages.Size(Renderer, page);
+            return size.Width > size.Height;
         }
 
         protected override void OnQueryPageSettings(QueryPageSettingsEventArgs e)

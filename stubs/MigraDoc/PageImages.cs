@@ -33,6 +33,15 @@ namespace MigraDoc.Rendering
             }
         }
 
+        /// <summary>Size in points of a laid-out page as it is seen, turned when it is landscape.</summary>
+        public static SizeF Size(DocumentRenderer renderer, int page)
+        {
+            PageInfo info = renderer.FormattedDocument.GetPageInfo(page);
+            double width = info.Width.Point, height = info.Height.Point;
+            bool turn = info.Orientation == PdfSharpCore.PageOrientation.Landscape && width < height;
+            return turn ? new SizeF((float)height, (float)width) : new SizeF((float)width, (float)height);
+        }
+
         /// <summary>The page (from 1) as a bitmap of the given resolution in dots per inch.</summary>
         public Bitmap Page(int page, int dpi)
         {
