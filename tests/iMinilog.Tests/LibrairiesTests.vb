@@ -1,7 +1,9 @@
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Threading
+Imports System.Windows.Forms
 Imports Ralsaro.Com.Net
+Imports Ralsaro.Com.XMLD
 
 ' The public classes of the libraries that no window reaches, each called as a caller would.
 Public Class LibrairiesTests
@@ -59,6 +61,82 @@ Public Class LibrairiesTests
         For Each mauvais In {"255.0.255.0", "255.255.255.1", "0.0.0.0", "255.255.256.0"}
             Assert.False(Connexion.AdresseReseauValide(mauvais), mauvais)
         Next
+    End Sub
+
+    ' A local XMLD server: every request gets the version reply; returns its URL.
+    Private Shared Function ServeurVersion(designation As String) As String
+        Dim url = "http://127.0.0.1:" & PortLibre(SocketType.Stream, ProtocolType.Tcp) & "/"
+        Dim http As New HttpListener()
+        http.Prefixes.Add(url)
+        http.Start()
+        Dim t As New Thread(Sub()
+                                While http.IsListening
+                                    Dim ctx = http.GetContext()
+                                    Dim corps = Text.Encoding.UTF8.GetBytes("<XMLD version=""1"" contenu=""version_logiciel""><L><C n=""V"">3</C><C n=""N"">3.0</C><C n=""D"">" & designation & "</C></L></XMLD>")
+                                    ctx.Response.ContentType = "text/xml"
+                                    ctx.Response.OutputStream.Write(corps, 0, corps.Length)
+                                    ctx.Response.Close()
+                                End While
+                            End Sub) With {.IsBackground = True}
+        t.Start()
+        Return url
+    End Function
+
+    ' 004: the server list kept in the general preferences, and the version test of a server.
+    <Fact>
+    Public Sub ServeursXMLD_SauvesEtRelusEtTesterConnexion()
+        Dim avant = Ralsaro.Sys.Preference.GetPreferenceGenerale("Les Serveurs XMLD")
+        Try
+            Parametres.LesServeursXMLD = New List(Of ServeurXMLD) From {
+                New ServeurXMLD With {.NomSite = "Site, nord", .URL = "http://127.0.0.1:1/", .TimeoutS = 12},
+                New ServeurXMLD With {.NomSite = "Sud", .URL = "http://127.0.0.1:2/"}}
+            Dim relus = Parametres.LesServeursXMLD
+            Assert.Equal({"Site  nord", "Sud"}, relus.Select(Function(s) s.NomSite))
+            Assert.Equal("http://127.0.0.1:1/xmld/", relus(0).URLXMLD)
+            Assert.Equal({12, 10}, relus.Select(Function(s) s.TimeoutS))
+        Finally
+            Ralsaro.Sys.Preference.SetPreferenceGenerale("Les Serveurs XMLD", avant)
+        End Try
+        Dim v = XMLDCom.TesterConnexion(ServeurVersion("Client") & "xmld/")
+        Assert.Equal(3, v.Version)
+        Assert.Equal("3.0", v.NomVersion)
+        Assert.Equal("Client", v.DesignationClient)
+    End Sub
+
+    Private Shared Function Controle(Of T As Control)(parent As Control, nom As String) As T
+        Return CType(parent.Controls.Find(nom, True).Single(), T)
+    End Function
+
+    ' 002: the message box answers with the button clicked; its details repeat the message.
+    <Fact>
+    Public Sub FRMMessageBox_RendLeBoutonClique()
+        Using f As New Ralsaro.Controles.FRMMessageBox("Titre", "Supprimer ?", Ralsaro.Controles.FRMMessageBox.eIcone.Question, MessageBoxButtons.YesNo, "3 appareils")
+            Dim details As String = Nothing
+            AddHandler f.Shown, Sub()
+                                    f.ChangerEtat()
+                                    details = Controle(Of TextBox)(f, "TXTDetails").Text
+                                    CType(Controle(Of FlowLayoutPanel)(f, "FLPButtons").Controls(1), Button).PerformClick()
+                                End Sub
+            Assert.Equal(DialogResult.No, f.ShowDialog())
+            Assert.Equal("Titre", f.Text)
+            Assert.Equal("Supprimer ?" & vbCrLf & "3 appareils", details)
+        End Using
+    End Sub
+
+    ' The loading step shows its progress, then "terminé".
+    <Fact>
+    Public Sub UCDetailChargement_AvancementPuisTermine()
+        Using uc As New Ralsaro.Controles.UCDetailChargement() With {.Size = New Drawing.Size(300, 30)}
+            uc.Description = "Mesures"
+            uc.Avancement = 40
+            Assert.Equal("40 %", Controle(Of Label)(uc, "LBLPourcentage").Text)
+            uc.EstTermine = True
+            Assert.Equal("terminé", Controle(Of Label)(uc, "LBLPourcentage").Text)
+            Assert.Equal("Mesures", Controle(Of Label)(uc, "LBLDescription").Text)
+            Using b As New Drawing.Bitmap(300, 30)
+                uc.DrawToBitmap(b, New Drawing.Rectangle(0, 0, 300, 30))
+            End Using
+        End Using
     End Sub
 
 End Class
