@@ -139,4 +139,94 @@ Public Class LibrairiesTests
         End Using
     End Sub
 
+    ' 015: a chart with one curve over a day, shown in the given form.
+    Private Shared ReadOnly JOUR As New Date(2024, 3, 12)
+
+    Private Shared Function Graphique(f As Form) As Ralsaro.Controles.Graph.SelviLin
+        Dim g As New Ralsaro.Controles.Graph.SelviLin() With {.Size = New Drawing.Size(400, 200)}
+        Dim courbe As New Ralsaro.Controles.Graph.LGCourbe()
+        For h = 0 To 24
+            courbe.AjouterLGPoint(New Ralsaro.Controles.Graph.LGPoint(JOUR.AddHours(h), CSng(h Mod 5), True))
+        Next
+        g.Ajouter_Courbe(courbe, "Voie 1", Drawing.Color.Blue, 1, 1, "Cuisine", Ralsaro.Controles.Graph.SelviLin.e_Type_Courbe.aucune, JOUR, JOUR.AddDays(1))
+        g.Definir_Echelle_X(JOUR, JOUR.AddDays(1))
+        f.Controls.Add(g)
+        Return g
+    End Function
+
+    Private Shared Sub Dessiner(c As Control)
+        Using b As New Drawing.Bitmap(c.Width, c.Height)
+            c.DrawToBitmap(b, New Drawing.Rectangle(0, 0, c.Width, c.Height))
+        End Using
+    End Sub
+
+    ' The thin toolbar zooms the first chart in time; the second one follows its scale.
+    <Fact>
+    Public Sub SelviLinControleMince_ZoomeEtSynchronise()
+        Using f As New Form() With {.Size = New Drawing.Size(500, 700)}
+            Dim g1 = Graphique(f), g2 = Graphique(f)
+            Dim barre As New Ralsaro.Controles.Graph.SelviLinControleMince() With {.Dock = DockStyle.Top}
+            f.Controls.Add(barre)
+            barre.AjouterGraphique(g1)
+            barre.AjouterGraphique(g2)
+            f.Show()
+            Controle(Of Button)(barre, "BTNZoomDateHeurePlus").PerformClick()
+            Assert.True(g1.X_Max - g1.X_Min < TimeSpan.FromDays(1))
+            Assert.Equal(g1.X_Min, g2.X_Min)
+            Assert.Equal(g1.X_Max, g2.X_Max)
+            Dessiner(barre)
+        End Using
+    End Sub
+
+    ' The full toolbar lists its charts and shows or hides their legend.
+    <Fact>
+    Public Sub SelviLinControleComplet_ListeEtLegende()
+        Using f As New Form() With {.Size = New Drawing.Size(900, 700)}
+            Dim g1 = Graphique(f), g2 = Graphique(f)
+            Dim barre As New Ralsaro.Controles.Graph.SelviLinControleComplet() With {.Dock = DockStyle.Top}
+            f.Controls.Add(barre)
+            f.Show()
+            barre.AjouterGraphique(g1)
+            barre.AjouterGraphique(g2)
+            Assert.Equal(3, Controle(Of ComboBox)(barre, "CBGraph").Items.Count)
+            barre.AfficherLegende = Not g1.Affichage_Legende
+            Assert.Equal(barre.AfficherLegende, g1.Affichage_Legende)
+            Assert.Equal(barre.AfficherLegende, g2.Affichage_Legende)
+            Controle(Of Button)(barre, "BTNZoomDateHeurePlus").PerformClick()
+            Assert.True(g2.X_Max - g2.X_Min < TimeSpan.FromDays(1))
+            Dessiner(barre)
+        End Using
+    End Sub
+
+    ' A clone has the same scales and curves in lists of its own.
+    <Fact>
+    Public Sub SelviLin_Clone()
+        Using f As New Form()
+            Dim g = Graphique(f)
+            Dim c = CType(g.Clone(), Ralsaro.Controles.Graph.SelviLin)
+            Assert.Equal(g.X_Min, c.X_Min)
+            Assert.Equal(g.X_Max, c.X_Max)
+            Assert.Equal(1, c.Les_Courbes.Count)
+            c.Ajouter_Courbe(New Ralsaro.Controles.Graph.LGCourbe(), "Voie 2", Drawing.Color.Red, 2, 1, "Cuisine", Ralsaro.Controles.Graph.SelviLin.e_Type_Courbe.aucune, JOUR, JOUR.AddDays(1))
+            Assert.Equal(1, g.Les_Courbes.Count)
+            c.Size = g.Size
+            Dessiner(c)
+        End Using
+    End Sub
+
+    ' The time marker dialog proposes the start line plus 2 hours.
+    <Fact>
+    Public Sub dlgAjoutLigneMarqueurTemps_DeuxHeuresApres()
+        Using f As New Form()
+            Dim depart As New Ralsaro.Controles.Graph.LGLigne(Graphique(f)) With {.Orientation = Ralsaro.Controles.Graph.LGLigne.e_Orientation.Verticale, .DateHeure = JOUR.AddHours(14.5)}
+            Using d As New Ralsaro.Controles.Graph.dlgAjoutLigneMarqueurTemps(depart)
+                d.Show()
+                Controle(Of Button)(d, "BTNValider").PerformClick()
+                Assert.Equal(DialogResult.OK, d.Resultat)
+                Assert.Equal(JOUR.AddHours(16.5), d.Ligne_Arrivee.DateHeure)
+                Assert.Equal(JOUR.AddHours(14.5), depart.DateHeure)
+            End Using
+        End Using
+    End Sub
+
 End Class
