@@ -229,4 +229,136 @@ Public Class LibrairiesTests
         End Using
     End Sub
 
+    ' 001: the first site plan, with one station and one sensor on it, as the program's older plan
+    ' windows fill it. A click on a station zooms on it.
+    Private Class PlanCliquable
+        Inherits Ralsaro.Controles.PlanDeMasse.LidePlan
+        Public Sub Cliquer(x As Integer, y As Integer)
+            OnMouseDown(New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+        End Sub
+    End Class
+
+    Private Shared Function Couleurs(c As Control) As HashSet(Of Integer)
+        Dim l As New HashSet(Of Integer)
+        Using b As New Drawing.Bitmap(c.Width, c.Height)
+            c.DrawToBitmap(b, New Drawing.Rectangle(0, 0, c.Width, c.Height))
+            For x = 0 To b.Width - 1 Step 2
+                For y = 0 To b.Height - 1 Step 2
+                    l.Add(b.GetPixel(x, y).ToArgb())
+                Next
+            Next
+        End Using
+        Return l
+    End Function
+
+    <Fact>
+    Public Sub LidePlan_PostesEtCapteursDessinesEtZoomSurUnPoste()
+        Ralsaro.Sys.Preference.Init("iMinilogTests")
+        Using f As New Form() With {.ClientSize = New Drawing.Size(200, 200)}
+            Dim lp As New PlanCliquable() With {.Dock = DockStyle.Fill, .Taille = New Drawing.Size(100, 100)}
+            lp.LesPMPostes.Add(New Ralsaro.Controles.PlanDeMasse.PMPoste With {.NumPoste = 1, .Titre = "Cuisine", .Position = New Drawing.Point(10, 10),
+                                                                               .Taille = New Drawing.Size(40, 40), .CouleurFond = Drawing.Color.Yellow, .AfficherTitre = True})
+            lp.LesPMCapteurs.Add(New Ralsaro.Controles.PlanDeMasse.PMCapteur With {.NumCapteur = 3, .NumPoste = 1, .Titre = "Frigo", .Position = New Drawing.Point(50, 50),
+                                                                                   .Taille = New Drawing.Size(40, 40), .CouleurFond = Drawing.Color.Red, .ValeurCouranteStr = "4.2", .Unite = "°C"})
+            f.Controls.Add(lp)
+            f.Show()
+            Dim vues = Couleurs(lp)
+            Assert.Contains(Drawing.Color.Yellow.ToArgb(), vues)
+            Assert.Contains(Drawing.Color.Red.ToArgb(), vues)
+            lp.Cliquer(30, 30)
+            Assert.True(lp.AUneZoneADessiner)
+            Assert.Equal(New Drawing.Rectangle(8, 8, 44, 44), lp.ZoneADessiner)
+            lp.RevenirZoomNormal()
+            Assert.False(lp.AUneZoneADessiner)
+            lp.DoitGriserPlan = True
+            Assert.DoesNotContain(Drawing.Color.Yellow.ToArgb(), Couleurs(lp))
+        End Using
+    End Sub
+
+    ' The thin plan toolbar hands each button on as its event.
+    <Fact>
+    Public Sub LidePlanControleMince_Evenements()
+        Using f As New Form()
+            Dim barre As New Ralsaro.Controles.PlanDeMasse.LidePlanControleMince()
+            f.Controls.Add(barre)
+            f.Show()
+            Dim recus As New List(Of String)
+            AddHandler barre.Monde, Sub() recus.Add("monde")
+            AddHandler barre.DeplamentGauche, Sub() recus.Add("gauche")
+            Controle(Of Button)(barre, "BTNMonde").PerformClick()
+            Controle(Of Button)(barre, "BTNDeplGauche").PerformClick()
+            Assert.Equal({"monde", "gauche"}, recus)
+            Dessiner(barre)
+        End Using
+    End Sub
+
+    ' The plan panel shows the alarms in progress and acknowledges both levels through its dialog.
+    <Fact>
+    Public Sub LidePlanControleSimple_AlarmesEtAcquittement()
+        Using f As New Form() With {.ClientSize = New Drawing.Size(300, 600)}
+            Dim panneau As New Ralsaro.Controles.PlanDeMasse.LidePlanControleSimple() With {.Dock = DockStyle.Fill, .peutAcquitterLesAlarmes = True}
+            f.Controls.Add(panneau)
+            f.Show()
+            panneau.setPeriodeAcquisition(4)
+            panneau.setPourcentage(25)
+            Assert.Equal("25% (3min)", Controle(Of Label)(panneau, "LBLChronoPourc").Text)
+            panneau.ajouterAlarmeEnCours(New Ralsaro.Controles.PlanDeMasse.LidePlanControleSimple.AlarmeEnCours("Cuisine", 0))
+            panneau.ajouterAlarmeEnCours(New Ralsaro.Controles.PlanDeMasse.LidePlanControleSimple.AlarmeEnCours("Four", 1))
+            panneau.DefinirAcquittementA(10)
+            panneau.MettreAJourAffichageLesAlarmesEnCours()
+            Assert.Equal("ALARME B", Controle(Of TextBox)(panneau, "TXTAlarmeEnCours").Text)
+            Assert.Equal("Alarme A acquittée (10 min)", Controle(Of TextBox)(panneau, "TXTAcquittement").Text)
+            Dessiner(panneau)
+
+            Dim acquits As New List(Of String)
+            AddHandler panneau.Acquitter, Sub(duree, type, texte) acquits.Add(duree & "/" & type & "/" & texte)
+            Dim minuteur As New Windows.Forms.Timer() With {.Interval = 100}
+            AddHandler minuteur.Tick, Sub()
+                                          For Each d In Application.OpenForms.OfType(Of Ralsaro.Controles.PlanDeMasse.FRMEntrerInformationsAcquittement)().ToList()
+                                              minuteur.Stop()
+                                              Controle(Of TextBox)(d, "TXTDureeAcquittement").Text = "8"
+                                              Controle(Of TextBox)(d, "TXTDescriptionAcquittement").Text = "Porte ouverte"
+                                              Controle(Of Button)(d, "BTNValider").PerformClick()
+                                          Next
+                                      End Sub
+            minuteur.Start()
+            Controle(Of Button)(panneau, "BTNAcquitter").PerformClick()
+            Assert.Equal({"8/0/Porte ouverte", "8/1/Porte ouverte"}, acquits)
+        End Using
+    End Sub
+
+    ' The acknowledge dialog returns a duration rounded to the acquisition period, the alarm
+    ' allowed and the text.
+    <Fact>
+    Public Sub FRMEntrerInformationsAcquittement_DureeTypeEtTexte()
+        Using d As New Ralsaro.Controles.PlanDeMasse.FRMEntrerInformationsAcquittement(5) With {.PeutAcquitterAlarmeA = True}
+            AddHandler d.Shown, Sub()
+                                    Controle(Of TextBox)(d, "TXTDureeAcquittement").Text = "12"
+                                    Controle(Of TextBox)(d, "TXTDescriptionAcquittement").Text = "Dégivrage"
+                                    Controle(Of Button)(d, "BTNValider").PerformClick()
+                                End Sub
+            Assert.Equal(DialogResult.OK, d.ShowDialog())
+            Assert.Equal(10, d.DureeAcquittement)
+            Assert.True(d.AcquitterAlarmeA)
+            Assert.False(d.AcquitterAlarmeB)
+            Assert.Equal("Dégivrage", d.DescriptionAcquittement)
+        End Using
+    End Sub
+
+    ' The measure box takes the colour of its state.
+    <Fact>
+    Public Sub UCCaseMesure_CouleurDeLEtat()
+        Using f As New Form()
+            Dim cm As New Ralsaro.Controles.PlanDeMasse.UCCaseMesure() With {.Size = New Drawing.Size(200, 160), .Nom = "Frigo", .Mesure = "4.2", .SigleUnite = "°C",
+                                                                             .Etat = Ralsaro.Controles.PlanDeMasse.UCCaseMesure.eEtat.EnAlarme}
+            f.Controls.Add(cm)
+            f.Show()
+            Assert.Contains(Drawing.Color.Red.ToArgb(), Couleurs(cm))
+            cm.Etat = Ralsaro.Controles.PlanDeMasse.UCCaseMesure.eEtat.Acquitte
+            Dim apres = Couleurs(cm)
+            Assert.Contains(Drawing.Color.Gold.ToArgb(), apres)
+            Assert.DoesNotContain(Drawing.Color.Red.ToArgb(), apres)
+        End Using
+    End Sub
+
 End Class
