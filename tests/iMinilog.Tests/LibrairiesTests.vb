@@ -107,6 +107,31 @@ Public Class LibrairiesTests
         Return CType(parent.Controls.Find(nom, True).Single(), T)
     End Function
 
+    ' The dialog keeps a site added to its list (shown by "Plus..."), tests the typed URL and connects on Valider.
+    <Fact>
+    Public Sub FRMServeurXMLD_AjouteEtValide()
+        Dim avant = Ralsaro.Sys.Preference.GetPreferenceGenerale("Les Serveurs XMLD")
+        Dim choisi = XMLDCom.GetServeurXMLDChoisi()
+        Dim url = ServeurVersion("Entrepôt")
+        Try
+            Using f As New FRMServeurXMLD()
+                f.Show()
+                Controle(Of TextBox)(f, "TXTURL").Text = url.TrimEnd("/"c)
+                Controle(Of TextBox)(f, "TXTTimeOut").Text = "5"
+                Controle(Of Button)(f, "BTNPlusMoins").PerformClick()
+                Controle(Of Button)(f, "BTNAjouterSite").PerformClick()
+                Controle(Of Button)(f, "BTNValider").PerformClick()
+                Assert.Equal(DialogResult.OK, f.Resultat)
+            End Using
+            Assert.Equal("Entrepôt", XMLDCom.GetServeurXMLDChoisi().NomSite)
+            Assert.Equal(url, XMLDCom.GetServeurXMLDChoisi().URL)
+            Assert.Equal(url.TrimEnd("/"c), Parametres.LesServeursXMLD.Single().URL)
+        Finally
+            Ralsaro.Sys.Preference.SetPreferenceGenerale("Les Serveurs XMLD", avant)
+            XMLDCom.ConnexionXMLD(choisi)
+        End Try
+    End Sub
+
     ' 002: the message box answers with the button clicked; its details repeat the message.
     <Fact>
     Public Sub FRMMessageBox_RendLeBoutonClique()
@@ -120,6 +145,27 @@ Public Class LibrairiesTests
             Assert.Equal(DialogResult.No, f.ShowDialog())
             Assert.Equal("Titre", f.Text)
             Assert.Equal("Supprimer ?" & vbCrLf & "3 appareils", details)
+        End Using
+    End Sub
+
+    ' FRMValeurs shows one UCValeur per element, each edited in its own kind of box.
+    <Fact>
+    Public Sub FRMValeurs_UCValeur_Modifies()
+        Using f As New Ralsaro.Controles.FRMValeurs("Réglages")
+            f.AjouterElement("NOM", "Nom", "Cuisine")
+            f.AjouterElement("ACTIF", "Actif", True)
+            f.AjouterElement("DELAI", "Délai", 15)
+            AddHandler f.Shown, Sub()
+                                    Dim lignes = Controle(Of FlowLayoutPanel)(f, "FLPGeneral").Controls.OfType(Of Ralsaro.Controles.UCValeur)().ToList()
+                                    Assert.Equal("Cuisine", Controle(Of TextBox)(lignes(0), "TXTChaineEntier").Text)
+                                    Controle(Of TextBox)(lignes(0), "TXTChaineEntier").Text = "Réserve"
+                                    Controle(Of CheckBox)(lignes(1), "CBBooleen").Checked = False
+                                    Controle(Of TextBox)(lignes(2), "TXTChaineEntier").Text = "30"
+                                    Dessiner(f)
+                                    Controle(Of Button)(f, "BTNValider").PerformClick()
+                                End Sub
+            Assert.Equal(DialogResult.OK, f.ShowDialog())
+            Assert.Equal({"Réserve", False, 30}, f.LesElements.Select(Function(e) e.Valeur))
         End Using
     End Sub
 
