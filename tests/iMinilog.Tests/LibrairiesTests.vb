@@ -107,6 +107,19 @@ Public Class LibrairiesTests
         Return CType(parent.Controls.Find(nom, True).Single(), T)
     End Function
 
+    ' Closes every open window after 10 s, so a message box on a failure ends the test instead of
+    ' blocking it.
+    Private Shared Function Gardien() As IDisposable
+        Dim t As New Windows.Forms.Timer() With {.Interval = 10000}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                                   f.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
     ' The dialog keeps a site added to its list (shown by "Plus..."), tests the typed URL and connects on Valider.
     <Fact>
     Public Sub FRMServeurXMLD_AjouteEtValide()
@@ -114,7 +127,7 @@ Public Class LibrairiesTests
         Dim choisi = XMLDCom.GetServeurXMLDChoisi()
         Dim url = ServeurVersion("Entrepôt")
         Try
-            Using f As New FRMServeurXMLD()
+            Using garde = Gardien(), f As New FRMServeurXMLD()
                 f.Show()
                 Controle(Of TextBox)(f, "TXTURL").Text = url.TrimEnd("/"c)
                 Controle(Of TextBox)(f, "TXTTimeOut").Text = "5"
@@ -135,7 +148,7 @@ Public Class LibrairiesTests
     ' 002: the message box answers with the button clicked; its details repeat the message.
     <Fact>
     Public Sub FRMMessageBox_RendLeBoutonClique()
-        Using f As New Ralsaro.Controles.FRMMessageBox("Titre", "Supprimer ?", Ralsaro.Controles.FRMMessageBox.eIcone.Question, MessageBoxButtons.YesNo, "3 appareils")
+        Using garde = Gardien(), f As New Ralsaro.Controles.FRMMessageBox("Titre", "Supprimer ?", Ralsaro.Controles.FRMMessageBox.eIcone.Question, MessageBoxButtons.YesNoCancel, "3 appareils")
             Dim details As String = Nothing
             AddHandler f.Shown, Sub()
                                     f.ChangerEtat()
@@ -151,13 +164,14 @@ Public Class LibrairiesTests
     ' FRMValeurs shows one UCValeur per element, each edited in its own kind of box.
     <Fact>
     Public Sub FRMValeurs_UCValeur_Modifies()
-        Using f As New Ralsaro.Controles.FRMValeurs("Réglages")
+        Using garde = Gardien(), f As New Ralsaro.Controles.FRMValeurs("Réglages")
             f.AjouterElement("NOM", "Nom", "Cuisine")
             f.AjouterElement("ACTIF", "Actif", True)
             f.AjouterElement("DELAI", "Délai", 15)
+            Dim montre As String = Nothing
             AddHandler f.Shown, Sub()
                                     Dim lignes = Controle(Of FlowLayoutPanel)(f, "FLPGeneral").Controls.OfType(Of Ralsaro.Controles.UCValeur)().ToList()
-                                    Assert.Equal("Cuisine", Controle(Of TextBox)(lignes(0), "TXTChaineEntier").Text)
+                                    montre = Controle(Of TextBox)(lignes(0), "TXTChaineEntier").Text
                                     Controle(Of TextBox)(lignes(0), "TXTChaineEntier").Text = "Réserve"
                                     Controle(Of CheckBox)(lignes(1), "CBBooleen").Checked = False
                                     Controle(Of TextBox)(lignes(2), "TXTChaineEntier").Text = "30"
@@ -165,6 +179,7 @@ Public Class LibrairiesTests
                                     Controle(Of Button)(f, "BTNValider").PerformClick()
                                 End Sub
             Assert.Equal(DialogResult.OK, f.ShowDialog())
+            Assert.Equal("Cuisine", montre)
             Assert.Equal({"Réserve", False, 30}, f.LesElements.Select(Function(e) e.Valeur))
         End Using
     End Sub
@@ -341,7 +356,7 @@ Public Class LibrairiesTests
     ' The plan panel shows the alarms in progress and acknowledges both levels through its dialog.
     <Fact>
     Public Sub LidePlanControleSimple_AlarmesEtAcquittement()
-        Using f As New Form() With {.ClientSize = New Drawing.Size(300, 600)}
+        Using garde = Gardien(), f As New Form() With {.ClientSize = New Drawing.Size(300, 600)}
             Dim panneau As New Ralsaro.Controles.PlanDeMasse.LidePlanControleSimple() With {.Dock = DockStyle.Fill, .peutAcquitterLesAlarmes = True}
             f.Controls.Add(panneau)
             f.Show()
@@ -377,7 +392,7 @@ Public Class LibrairiesTests
     ' allowed and the text.
     <Fact>
     Public Sub FRMEntrerInformationsAcquittement_DureeTypeEtTexte()
-        Using d As New Ralsaro.Controles.PlanDeMasse.FRMEntrerInformationsAcquittement(5) With {.PeutAcquitterAlarmeA = True}
+        Using garde = Gardien(), d As New Ralsaro.Controles.PlanDeMasse.FRMEntrerInformationsAcquittement(5) With {.PeutAcquitterAlarmeA = True}
             AddHandler d.Shown, Sub()
                                     Controle(Of TextBox)(d, "TXTDureeAcquittement").Text = "12"
                                     Controle(Of TextBox)(d, "TXTDescriptionAcquittement").Text = "Dégivrage"
