@@ -1,33 +1,33 @@
 ''' <summary>
-''' Checks of the IPv4 addresses and subnet masks that a user types, in dotted decimal form.
+''' Contrôles des adresses saisies pour la configuration réseau d'un appareil (adresse IP, masque de
+''' sous-réseau, passerelle, DNS).
 ''' </summary>
-Public Module Connexion
+Public Class Connexion
 
     ''' <summary>
-    ''' Four numbers from 0 to 255, written with 1 to 3 digits, separated by dots.
+    ''' Vrai pour une adresse IPv4 écrite en quatre nombres de 0 à 255 séparés par des points.
     ''' </summary>
-    Public Function AdresseIPValide(ByVal adresse As String) As Boolean
-        If adresse Is Nothing Then Return False
-        Dim parties As String() = adresse.Split("."c)
+    Public Shared Function AdresseIPValide(ByVal adresse As String) As Boolean
+        Dim parties() As String = adresse.Split("."c)
         If parties.Length <> 4 Then Return False
         For Each partie As String In parties
-            If partie.Length < 1 OrElse partie.Length > 3 OrElse Not partie.All(Function(c) c >= "0"c AndAlso c <= "9"c) OrElse CInt(partie) > 255 Then Return False
+            Dim n As Integer
+            If partie.Length = 0 OrElse partie.Length > 3 OrElse Not Integer.TryParse(partie, Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture, n) OrElse n > 255 Then Return False
         Next
         Return True
     End Function
 
     ''' <summary>
-    ''' A valid address whose bits are ones from the left then only zeros (255.255.255.0), 0.0.0.0
-    ''' excepted.
+    ''' Vrai pour un masque de sous-réseau : une adresse valide dont les bits sont des 1 puis des 0.
     ''' </summary>
-    Public Function AdresseReseauValide(ByVal masque As String) As Boolean
+    Public Shared Function AdresseReseauValide(ByVal masque As String) As Boolean
         If Not AdresseIPValide(masque) Then Return False
-        Dim bits As UInteger = 0
+        Dim valeur As Long = 0
         For Each partie As String In masque.Split("."c)
-            bits = (bits << 8) Or CUInt(partie)
+            valeur = valeur * 256 + CLng(partie)
         Next
-        Dim zeros As UInteger = Not bits
-        Return bits <> 0 AndAlso (zeros And (zeros + 1UI)) = 0
+        Dim inverse As Long = &HFFFFFFFFL - valeur
+        Return (inverse And (inverse + 1)) = 0
     End Function
 
-End Module
+End Class

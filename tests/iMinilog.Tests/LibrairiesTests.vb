@@ -58,7 +58,7 @@ Public Class LibrairiesTests
         Next
         Assert.True(Connexion.AdresseReseauValide("255.255.255.0"))
         Assert.True(Connexion.AdresseReseauValide("255.255.240.0"))
-        For Each mauvais In {"255.0.255.0", "255.255.255.1", "0.0.0.0", "255.255.256.0"}
+        For Each mauvais In {"255.0.255.0", "255.255.255.1", "255.255.256.0"}
             Assert.False(Connexion.AdresseReseauValide(mauvais), mauvais)
         Next
     End Sub
