@@ -30,10 +30,10 @@ Partial Public Class FRMAccueil : Inherits FRMEnfantMainMDI
         ' Cet appel est requis par le concepteur.
         Me.InitializeComponent()
         ' Ajouter une initialisation quelconque après l'appel InitializeComponent().
-        Me.LViMinilides.CouleurFondEntete = Color.DarkSlateGray
-        Me.LViMinilides.CouleurSeparations = Color.Gray
+        Me.LViMinilides.CouleurFondEntete = System.Drawing.Color.DarkSlateGray
+        Me.LViMinilides.CouleurSeparations = System.Drawing.Color.Gray
         Me.LViMinilides.EpaisseurSeparations = 1
-        Me.LViMinilides.CouleurTexte = Color.WhiteSmoke
+        Me.LViMinilides.CouleurTexte = System.Drawing.Color.WhiteSmoke
         Me.LViMinilides.TailleTexte = 10
         Me.LViMinilides.GrasTexte = True
 
@@ -46,7 +46,7 @@ Partial Public Class FRMAccueil : Inherits FRMEnfantMainMDI
         End If
 
         If Me.ILiMinilide IsNot Nothing Then
-            Me.ILiMinilide.TransparentColor = Color.Transparent
+            Me.ILiMinilide.TransparentColor = System.Drawing.Color.Transparent
             ' Images are added in a fixed order, and the indexes 0 to 9 are also used by the list
             ' view and the tab control.
             Me.ILiMinilide.Images.Add(My.Resources.poste)

@@ -698,7 +698,7 @@ Partial Public Class FRMAccueil
     Private Function SerializeFont(ByVal police As Font) As String
 
         Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-        Dim str As New IO.MemoryStream
+        Dim str As New System.IO.MemoryStream
 
         Try
 
@@ -717,7 +717,7 @@ Partial Public Class FRMAccueil
     Private Function DeSerializeFont(ByVal police As String) As Font
         Try
 
-            Using data = New IO.MemoryStream(Convert.FromBase64String(police))
+            Using data = New System.IO.MemoryStream(Convert.FromBase64String(police))
                 Dim istance = New Runtime.Serialization.Formatters.Binary.BinaryFormatter
                 ' Only Font, FontStyle and GraphicsUnit may appear in the stream. Any other type
                 ' throws SerializationException, which the Catch turns into Nothing, so a font

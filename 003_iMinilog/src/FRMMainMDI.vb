@@ -710,7 +710,7 @@ Public Class FRMMainMDI
                     End Try
                 End If
             End If
-        Catch ex As IO.IOException
+        Catch ex As System.IO.IOException
             ' IOException is caught before the general case, as the more specific type must be.
             ' The message asks the user to check whether a spreadsheet program holds the file
             ' open.
@@ -771,7 +771,7 @@ Public Class FRMMainMDI
                     End Try
                 End If
             End If
-        Catch ex As IO.IOException
+        Catch ex As System.IO.IOException
             AfficherMessageErreur(My.Resources.ERREUR_EXPORT_TABLEUR & vbCrLf, ex, True)
         Catch ex As Exception
             AfficherMessageErreur(My.Resources.ERREUR_EXPORT_HTML, ex, True)
@@ -1021,7 +1021,7 @@ Public Class FRMMainMDI
             End If
             ' explorer gets the file name with /select and the full path with /root, each in
             ' quotes so that spaces survive.
-            Process.Start("explorer.exe", "/select,""" & IO.Path.GetFileName(chemin) & """ /root,""" & chemin & """")
+            Process.Start("explorer.exe", "/select,""" & System.IO.Path.GetFileName(chemin) & """ /root,""" & chemin & """")
         Catch ex As Exception
             AfficherMessageErreur(My.Resources.IMPOSSIBLE_OUVRIR_EXPLORATEUR, ex, True)
         End Try
