@@ -202,6 +202,11 @@ Public Class FRMMainMDI
         For Each child As Form In Me.MdiChildren
             child.Close()
         Next
+        ' The home window refuses to close (it is not closable): it is disposed, and Load opens a new one.
+        ' Clear below also drops the MDI client area, which InitializeComponent makes again once the
+        ' container is switched off (Mono keeps writing to the old one otherwise).
+        If Me.mFRMAccueil IsNot Nothing Then Me.mFRMAccueil.Dispose()
+        Me.IsMdiContainer = False
         Me.Controls.Clear()
         ' The UI culture must be set before InitializeComponent, whose ApplyResources calls read
         ' the localized texts.
