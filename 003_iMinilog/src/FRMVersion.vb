@@ -23,7 +23,7 @@ Public Class FRMVersion
         Me.LVVersions.Location = New Point(12, 150)
         Me.LVVersions.Size = New Size(436, 136)
         Me.LVVersions.View = View.Details
-        Me.LVVersions.Columns.Add("", 300)
+        Me.LVVersions.Columns.Add("iMinilog", 300)
         Me.LVVersions.Columns.Add("Version", 120)
         Me.BTNOK.Location = New Point(373, 295)
         Me.BTNOK.Text = "OK"
@@ -37,8 +37,9 @@ Public Class FRMVersion
         Me.PBLogo.Image = My.Resources.iminilog_128
         Me.LBLVersion.Text = "SN Ralsaro - iMinilog" & vbCrLf & My.Resources.DETAILS_SUR_LA_VERSION & " : " & Constantes.VersionProduit
         Try
+            ' The program's own libraries, each with its version.
             For Each a As Reflection.AssemblyName In Reflection.Assembly.GetExecutingAssembly().GetReferencedAssemblies()
-                Me.LVVersions.Items.Add(New ListViewItem(New String() {a.Name, a.Version.ToString}))
+                If a.Name.StartsWith("Ralsaro") Then Me.LVVersions.Items.Add(New ListViewItem(New String() {a.Name, a.Version.ToString}))
             Next
         Catch ex As Exception
             AfficherMessageErreur(My.Resources.IMPOSSIBLE_CHARGER_NUMEROS_VERSION_LOGICIEL, ex, True)
