@@ -26,3 +26,8 @@ if command -v cupsd >/dev/null 2>&1; then
   lpstat -v PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
   [ "$(lpstat -d 2>/dev/null)" = "system default destination: PDF" ] || lpadmin -d PDF 2>/dev/null
 fi
+
+# Device search address (README, "Device search address"): every run here sends the UDP search and
+# settings to 127.0.0.1, where the stand-in device listens, never to the broadcast address.
+grep -sA1 '"AdresseBroadcastUDP"' "$HOME/.mono/registry/CurrentUser/software/sn ralsaro/values.xml" | grep -q '>127.0.0.1<' ||
+  csharp -e 'Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@"Software\SN Ralsaro").SetValue("AdresseBroadcastUDP", "127.0.0.1");' >/dev/null 2>&1
