@@ -80,14 +80,22 @@ Public Class AppareilsSimules
             Catch ex As Exception
                 Exit Do
             End Try
-            Try
-                Repondre(ctx, im)
-            Catch ex As Exception
-                Console.WriteLine("Requête " & ctx.Request.Url.ToString() & " : " & ex.Message)
-                ctx.Response.StatusCode = 500
-            End Try
-            ctx.Response.Close()
+            ' Each request on a thread of its own: a client stopped in the middle of its request (the
+            ' program aborts its polling thread) leaves the next ones served.
+            Dim t As New Threading.Thread(Sub() Servir(ctx, im))
+            t.IsBackground = True
+            t.Start()
         Loop
+    End Sub
+
+    Private Sub Servir(ByVal ctx As HttpListenerContext, ByVal im As XElement)
+        Try
+            Repondre(ctx, im)
+        Catch ex As Exception
+            Console.WriteLine("Requête " & ctx.Request.Url.ToString() & " : " & ex.Message)
+            ctx.Response.StatusCode = 500
+        End Try
+        ctx.Response.Close()
     End Sub
 
     Private Sub Repondre(ByVal ctx As HttpListenerContext, ByVal im As XElement)

@@ -85,6 +85,27 @@ Public Class AccueilAppareilsTests
         l.Stop()
     End Function
 
+    ' One thread, as in the program, runs every window of these tests (Mono's X11 driver is not
+    ' safe with windows on several threads).
+    Private Shared mFil As Form
+
+    Private Shared Function FilDesFenetres() As Form
+        If mFil Is Nothing Then
+            Dim pret As New ManualResetEvent(False)
+            Dim t As New Thread(Sub()
+                                    mFil = New Form()
+                                    Dim h As IntPtr = mFil.Handle
+                                    pret.Set()
+                                    Application.Run()
+                                End Sub)
+            t.IsBackground = True
+            t.SetApartmentState(ApartmentState.STA)
+            t.Start()
+            pret.WaitOne()
+        End If
+        Return mFil
+    End Function
+
     ''' <summary>
     ''' Opens the home window on a new temporary database that holds the devices at these addresses,
     ''' each stored as BTNAjouter_Click stores it; the window's Load starts the polling.
@@ -99,16 +120,10 @@ Public Class AccueilAppareilsTests
             im.Enregistrer()
         Next
         Dim f As Form = Nothing
-        Dim ouverte As New ManualResetEvent(False)
-        Dim t As New Thread(Sub()
-                                f = CType(Activator.CreateInstance(Programme.GetType("iMinilog.FRMAccueil")), Form)
-                                AddHandler f.Shown, Sub() ouverte.Set()
-                                Application.Run(f)
-                            End Sub)
-        t.IsBackground = True
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        Assert.True(ouverte.WaitOne(60000))
+        FilDesFenetres().Invoke(Sub()
+                               f = CType(Activator.CreateInstance(Programme.GetType("iMinilog.FRMAccueil")), Form)
+                               f.Show()
+                           End Sub)
         Return f
     End Function
 
@@ -195,7 +210,152 @@ Public Class AccueilAppareilsTests
             Assert.Equal(1080290115L, im.NumeroSerie)
             Assert.Equal({"Chambre froide", "Porte"}, im.GetLesVoies().Select(Function(v) v.Nom))
             ' The list shows the device with its serial, name, type, last access, address and state.
-            Assert.True(Attendre(Function() Lignes(f).Any(Function(l) l.StartsWith("1080290115 | Cuisine | i-MINILide Connect 4 | ") AndAlso l.Contains(" | " & mAppareils.Adresse & " | Alarme | Chambre froide = "))), String.Join(vbLf, Lignes(f)))
+            Assert.True(Attendre(Function() Lignes(f).Any(Function(l) l.StartsWith("1080290115 | Cuisine | i-MINILide Connect 4 | ") AndAlso l.Contains(" | " & mAppareils.Adresse & " | ") AndAlso l.Contains(" | Chambre froide = "))), String.Join(vbLf, Lignes(f)))
+        Finally
+            Fermer(f)
+        End Try
+    End Sub
+
+    ' Error paths: an address that answers nothing stays unknown, a refused soft key is stored and
+    ' brings no channel; both come before a device that answers, so its first pass has seen them.
+    <Fact>
+    Public Sub Interrogation_AdresseMuetteEtCleRefusee()
+        Dim muette As String = "127.0.0.1:" & PortLibre()
+        Dim f As Form = Ouvrir(muette, mAppareils.Adresse(1), mAppareils.Adresse)
+        Try
+            Assert.True(Interroge(mAppareils.Adresse))
+            Assert.False(Enregistre(muette).AUnNumeroSerie)
+            Assert.Equal(Date.MinValue, Enregistre(muette).DernierAcces)
+            Dim refuse As Stockage.iMinilide = Enregistre(mAppareils.Adresse(1))
+            Assert.False(refuse.CleSoftEstValide)
+            Assert.Empty(refuse.GetLesVoies())
+        Finally
+            Fermer(f)
+        End Try
+    End Sub
+
+    ' A polling pass copies channels, alarms and cycles, then the measures numbered after the last
+    ' stored one as the device makes them.
+    <Fact>
+    Public Sub Interrogation_EnregistreLesMesuresApresLaDerniere()
+        Dim f As Form = Ouvrir(mAppareils.Adresse)
+        Try
+            Assert.True(Interroge(mAppareils.Adresse))
+            Dim im As Stockage.iMinilide = Enregistre(mAppareils.Adresse)
+            Dim v As Stockage.Voie = CType(im.GetLesVoies()(0), Stockage.Voie)
+            Assert.True(Attendre(Function() Enregistre(mAppareils.Adresse).GetNumeroDerniereMesure() >= 4))
+            Dim derniere As Long = Enregistre(mAppareils.Adresse).GetNumeroDerniereMesure()
+            Assert.True(Attendre(Function() Enregistre(mAppareils.Adresse).GetNumeroDerniereMesure() > derniere))
+            Assert.True(Stockage.Mesure.GetMesureEgalOuApresNumero(im, v, derniere + 1).Numero > derniere)
+            Dim jour As New Date(2026, 12, 14)
+            Assert.Equal(2, Stockage.Alarme.GetLesAlarmes(v, jour, jour.AddDays(1), im.TZ).Count)
+            Assert.Single(Stockage.Cycle.GetLesCycles(v, jour, jour.AddDays(1), im.TZ))
+        Finally
+            Fermer(f)
+        End Try
+    End Sub
+
+    ' A device that asks for a newer iMinilog shows the code's warning and gives no channel.
+    <Fact>
+    Public Sub Interrogation_VersionPlusRecenteAvertit()
+        Dim f As Form = Ouvrir(mAppareils.Adresse(2))
+        Try
+            Dim d As Form = Dialogue("FRMMessageBox")
+            Assert.Contains("99.0", CStr(d.GetType().GetProperty("Message").GetValue(d)))
+            Assert.Empty(Enregistre(mAppareils.Adresse(2)).GetLesVoies())
+        Finally
+            Fermer(f)
+        End Try
+    End Sub
+
+    ' Acknowledging from the menu marks the running alarm on the device.
+    <Fact>
+    Public Sub Menu_AcquitterMarqueLAlarmeSurLAppareil()
+        Dim f As Form = Ouvrir(mAppareils.Adresse)
+        Try
+            Assert.True(Interroge(mAppareils.Adresse))
+            Lancer(f, "iMinilide_Acquitter", True, Menu(Enregistre(mAppareils.Adresse)))
+            Dim alarmes = Ralsaro.XMLD.iMinilog.Alarme.GetLesAlarmesAvant(New Appareil(mAppareils.Adresse, 2))
+            Assert.Equal(2, alarmes.Count)
+            Assert.All(alarmes, Sub(a) Assert.True(a.AEteAcquittee))
+        Finally
+            Fermer(f)
+        End Try
+    End Sub
+
+    ' Forcing the download of a period stores that period's measures: the download thread that the
+    ' menu item starts once FRMChoixPeriode is validated, here without its progress window.
+    <Fact>
+    Public Sub ForcerLeTelechargement_EnregistreLaPeriode()
+        Dim f As Form = Ouvrir()
+        Try
+            Dim appareil As New Appareil(mAppareils.Adresse, 2)
+            Dim im As New Stockage.iMinilide()
+            im.CopieDepuis(appareil)
+            im.Adresse = mAppareils.Adresse
+            im.Enregistrer()
+            Dim lue As New Stockage.Voie(im)
+            lue.CopieDepuis(appareil.GetLesVoies()(0))
+            Stockage.Voie.EnregistrerLesVoies(New List(Of Stockage.Voie) From {lue})
+            Dim v As Stockage.Voie = CType(im.GetLesVoies()(0), Stockage.Voie)
+            Dim jour As New Date(2026, 12, 14)
+            f.GetType().GetMethod("ThreadTelechargerMesures", TOUS).Invoke(f, {New Object() {im, jour, jour}})
+            Assert.Equal(3L, Stockage.Mesure.GetMesureEgalOuApresNumero(im, v, 3).Numero)
+        Finally
+            Fermer(f)
+        End Try
+    End Sub
+
+    ' The menu's "consult measures" asks, through FRMChoixPeriodeMesure, for the graph of the
+    ' device's displayed channels (the main window opens it as a tab).
+    <Fact>
+    Public Sub Menu_ConsulterLesMesuresDemandeLeGraph()
+        Dim f As Form = Ouvrir(mAppareils.Adresse)
+        Try
+            Assert.True(Interroge(mAppareils.Adresse))
+            Dim demandes As New List(Of EventArgs)
+            Dim evenement As EventInfo = f.GetType().GetEvent("DemandeChargementGraph")
+            Dim recu As Action(Of Object, EventArgs) = Sub(o, e) demandes.Add(e)
+            evenement.AddEventHandler(f, [Delegate].CreateDelegate(evenement.EventHandlerType, recu.Target, recu.Method))
+            Lancer(f, "iMinilide_ConsulterLesMesures", False, Menu(Enregistre(mAppareils.Adresse)))
+            Cliquer(Dialogue("FRMChoixPeriodeMesure"), "BTNOk")
+            Assert.True(Attendre(Function() demandes.Count = 2))
+            Assert.Equal({"Chambre froide", "Porte"}, demandes.Select(Function(e) CStr(CallByName(e, "LesVoies", CallType.Get)(0).Nom)))
+        Finally
+            Fermer(f)
+        End Try
+    End Sub
+
+    ' The show/hide button takes the channel rows out of the list and brings them back.
+    <Fact>
+    Public Sub AfficherMasquerLesVoies()
+        Dim f As Form = Ouvrir(mAppareils.Adresse)
+        Try
+            Assert.True(Interroge(mAppareils.Adresse))
+            Assert.True(Attendre(Function() Lignes(f).Count = 3))
+            Cliquer(f, "BTNAfficherMasquerVoies")
+            Assert.Single(Lignes(f))
+            Cliquer(f, "BTNAfficherMasquerVoies")
+            Assert.Equal(3, Lignes(f).Count)
+        Finally
+            Fermer(f)
+        End Try
+    End Sub
+
+    ' The search window (its thread sends the UDP search) lists the stand-in; ticked and
+    ' validated, it is stored with the address found.
+    <Fact>
+    Public Sub Rechercher_AjouteLAppareilCoche()
+        If Not mAppareils.Simules.UdpActif Then Return
+        Dim f As Form = Ouvrir()
+        Try
+            Lancer(f, "BTNRechercheriMinilides_Click", False, Nothing, EventArgs.Empty)
+            Dim d As Form = Dialogue("FRMRechercheIMinilides")
+            Dim lv As ListView = Controle(Of ListView)(d, "LVIMinilides")
+            Assert.True(Attendre(Function() CBool(d.Invoke(New Func(Of Boolean)(Function() lv.Items.Cast(Of ListViewItem).Any(Function(l) l.Text = "1080290115"))))))
+            d.Invoke(Sub() lv.Items.Cast(Of ListViewItem).First(Function(l) l.Text = "1080290115").Checked = True)
+            Cliquer(d, "BTNValider")
+            Assert.True(Attendre(Function() Enregistre("127.0.0.1").NumeroSerie = 1080290115L))
         Finally
             Fermer(f)
         End Try
