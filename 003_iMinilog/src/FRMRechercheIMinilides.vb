@@ -429,13 +429,12 @@ Public Class FRMRechercheIMinilides
 
 #Region " Arranger la taille des colonnes "
     Private Sub ArrangerTailleColonnes()
-        LVIMinilides.BeginUpdate()
+        ' No BeginUpdate here: Mono gives -1 as a column's width inside it.
         Dim ch As Windows.Forms.ColumnHeader
         For Each ch In LVIMinilides.Columns
             ' Column widths are recomputed after every added row.
             ch.Width = LVIMinilides.TailleOptimale(ch)
         Next
-        LVIMinilides.EndUpdate()
     End Sub
 #End Region
 

@@ -155,11 +155,11 @@ Public Class AppareilsSimules
                 Return im.<voie>.Select(Function(v) LigneVoie(im, v)).ToList()
             Case "acquitter"
                 ' Only alarms not yet acknowledged get the time; the others keep theirs. A channel
-                ' or the device in alarm (state 1, 3 or 4) becomes acknowledged (2).
+                ' in alarm (state 1, 3 or 4) becomes acknowledged (2).
                 For Each a In im.<alarme>.Where(Function(x) x.@A Is Nothing)
                     a.@A = Now.ToString(FORMAT_DATE)
                 Next
-                For Each v In im.<voie>.Concat({im}).Where(Function(x) {"1", "3", "4"}.Contains(x.@E))
+                For Each v In im.<voie>.Where(Function(x) {"1", "3", "4"}.Contains(x.@E))
                     v.@E = "2"
                 Next
                 Return New List(Of XElement)
