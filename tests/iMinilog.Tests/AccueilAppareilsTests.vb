@@ -132,7 +132,7 @@ Public Class AccueilAppareilsTests
     ''' </summary>
     Private Shared Sub Fermer(ByVal f As Form)
         For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot f AndAlso x.GetType.Assembly Is Programme OrElse x.GetType.Name = "FRMMessageBox").ToList()
-            d.BeginInvoke(New Action(AddressOf d.Dispose))
+            d.BeginInvoke(New Action(AddressOf d.Close))
         Next
         f.Invoke(New Action(AddressOf f.Close))
     End Sub
@@ -356,6 +356,29 @@ Public Class AccueilAppareilsTests
             d.Invoke(Sub() lv.Items.Cast(Of ListViewItem).First(Function(l) l.Text = "1080290115").Checked = True)
             Cliquer(d, "BTNValider")
             Assert.True(Attendre(Function() Enregistre("127.0.0.1").NumeroSerie = 1080290115L))
+        Finally
+            Fermer(f)
+        End Try
+    End Sub
+
+    ' From the search window, "Paramétrer" (FRMParametreIMinilide) sends the name typed to the
+    ' device (the 0x03 datagram).
+    <Fact>
+    Public Sub Rechercher_ParametrerEnvoieLeNom()
+        If Not mAppareils.Simules.UdpActif Then Return
+        Dim f As Form = Ouvrir()
+        Try
+            Lancer(f, "BTNRechercheriMinilides_Click", False, Nothing, EventArgs.Empty)
+            Dim d As Form = Dialogue("FRMRechercheIMinilides")
+            Dim lv As ListView = Controle(Of ListView)(d, "LVIMinilides")
+            Dim trouve As Func(Of ListViewItem) = Function() CType(d.Invoke(New Func(Of ListViewItem)(Function() lv.Items.Cast(Of ListViewItem).FirstOrDefault(Function(l) l.Text = "1080290315"))), ListViewItem)
+            Assert.True(Attendre(Function() trouve() IsNot Nothing))
+            d.Invoke(Sub() trouve().Selected = True)
+            d.BeginInvoke(New Action(AddressOf Controle(Of Button)(d, "BTNParametrer").PerformClick))
+            Dim p As Form = Dialogue("FRMParametreIMinilide")
+            p.Invoke(Sub() Controle(Of TextBox)(p, "TXTNom1").Text = "Cave 2")
+            Cliquer(p, "BTNValider")
+            Assert.True(Attendre(Function() New Appareil(mAppareils.Adresse(2), 2).Nom = "Cave 2"))
         Finally
             Fermer(f)
         End Try
