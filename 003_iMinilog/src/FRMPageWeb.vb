@@ -63,9 +63,16 @@ Public Class FRMPageWeb
 
     Private Sub BTNOuvrirNavigateurExterne_Click(sender As Object, e As EventArgs) Handles BTNOuvrirNavigateurExterne.Click
         Try
-            ' Opens the page currently shown in the control, not necessarily the initial one. Any
+            ' Opens the page currently shown in the control, not necessarily the initial one, or the
+            ' page asked for when the control shows none (Mono here has no browser engine). Any
             ' launch error is ignored.
-            Process.Start(mWebBrowser.Url.ToString())
+            Dim url As String = If(mWebBrowser.Url, New Uri("http://" & mIminilide.Adresse & "/" & ePageToString(mPage, mVoie))).ToString()
+            Try
+                Process.Start(url)
+            Catch ex As System.ComponentModel.Win32Exception
+                ' Mono's shell start does not hand a URL on; the desktop's opener does.
+                Process.Start("xdg-open", url)
+            End Try
         Catch ex As Exception
 
         End Try

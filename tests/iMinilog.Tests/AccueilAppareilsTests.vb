@@ -384,4 +384,31 @@ Public Class AccueilAppareilsTests
         End Try
     End Sub
 
+    ' FRMPageWeb opens on the device's page (Mono has no engine to show it) and its "external
+    ' browser" button hands the page's address to the system's opener (here a script on PATH).
+    <Fact>
+    Public Sub PageWeb_NavigateurExterneRecoitLAdresse()
+        Dim rep As String = Path.Combine(Path.GetTempPath(), "iminilog_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(rep)
+        Dim recu As String = Path.Combine(rep, "url")
+        File.WriteAllText(Path.Combine(rep, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > '" & recu & "'" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(rep, "xdg-open")).WaitForExit()
+        Dim chemin As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", rep & ":" & chemin)
+        Try
+            Dim im As New Stockage.iMinilide()
+            im.Adresse = mAppareils.Adresse
+            Dim type As Type = Programme.GetType("iMinilog.FRMPageWeb")
+            FilDesFenetres().Invoke(Sub()
+                                        Dim f As Form = CType(Activator.CreateInstance(type, im, [Enum].ToObject(type.GetNestedType("ePage"), 1), Nothing), Form)
+                                        f.Show()
+                                        Controle(Of Button)(f, "BTNOuvrirNavigateurExterne").PerformClick()
+                                        f.Close()
+                                    End Sub)
+            Assert.True(Attendre(Function() File.ReadAllText(recu).Trim() = "http://" & mAppareils.Adresse & "/?configuration_iminilide", 10))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", chemin)
+        End Try
+    End Sub
+
 End Class
