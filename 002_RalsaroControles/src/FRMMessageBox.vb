@@ -158,8 +158,11 @@ Public Class FRMMessageBox
             BTNAfficherMasquerDetails.Hide()
         End If
         ' The table grows and shrinks with its content, so copying its size makes the window
-        ' follow the details panel being shown or hidden.
+        ' follow the details panel being shown or hidden. The client area then takes the table and
+        ' the padding around it, as AutoSize does (Mono's form does not grow by itself, which hid
+        ' the buttons at the table's bottom).
         Me.Size = TableLayoutPanel.Size
+        Me.ClientSize = New Size(TableLayoutPanel.Right + Padding.Right, TableLayoutPanel.Bottom + Padding.Bottom)
     End Sub
 
     ''' <summary>
