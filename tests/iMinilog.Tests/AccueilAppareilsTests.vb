@@ -66,6 +66,9 @@ Public Class AccueilAppareilsTests
 
         Public Sub Dispose() Implements IDisposable.Dispose
             Simules.Arreter()
+            ' The windows' thread ends with the tests, so the test domain can be unloaded.
+            If mFil IsNot Nothing Then mFil.Invoke(New Action(AddressOf Application.ExitThread))
+            mFil = Nothing
         End Sub
     End Class
 
@@ -128,10 +131,11 @@ Public Class AccueilAppareilsTests
     End Function
 
     ''' <summary>
-    ''' Closing the window stops its polling threads, and any dialog still open is closed first.
+    ''' Closing the window stops its polling threads, and any dialog still open is closed first (the
+    ''' other windows, such as the main window of the program tests, stay).
     ''' </summary>
     Private Shared Sub Fermer(ByVal f As Form)
-        For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot f AndAlso x.GetType.Assembly Is Programme OrElse x.GetType.Name = "FRMMessageBox").ToList()
+        For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
             d.BeginInvoke(New Action(AddressOf d.Close))
         Next
         f.Invoke(New Action(AddressOf f.Close))
