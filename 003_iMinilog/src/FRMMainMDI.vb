@@ -380,14 +380,15 @@ Public Class FRMMainMDI
             Next
             ' If a tab's Tag is not an FRMEnfantMainMDI, every tab is left unchecked.
             If TypeOf (sender) Is ToolStripButton AndAlso TypeOf (DirectCast(sender, ToolStripButton).Tag) Is FRMEnfantMainMDI Then
-                ' A hidden or minimized child is made visible and restored before it gets focus.
+                ' A hidden or minimized child is made visible and restored before it is activated
+                ' (Mono brings an MDI child forward on Activate, not on Focus).
                 If Not DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).Visible Then
                     DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).Visible = True
                 End If
                 If DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).WindowState = FormWindowState.Minimized Then
                     DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).WindowState = FormWindowState.Normal
                 End If
-                DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).Focus()
+                DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).Activate()
                 DirectCast(sender, ToolStripButton).Checked = True
             End If
         Catch ex As Exception
