@@ -30,10 +30,10 @@ Public Class FRMChoixImportProduit
 	End Function
 
 	Function GetEncoding() As Encoding
-		' Index 1 selects the system ANSI code page. Any other index, including 0 set at load,
-		' gives UTF-8.
+		' Index 1 selects the ANSI code page of the culture (Encoding.Default is UTF-8 under Mono).
+		' Any other index, including 0 set at load, gives UTF-8.
 		If CBOX_Encoding.SelectedIndex = 1 Then
-			GetEncoding = Encoding.Default
+			GetEncoding = Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage)
 		Else
 			GetEncoding = Encoding.UTF8
 		End If

@@ -123,8 +123,14 @@ namespace Ralsaro.IO
             if (encoding == null)
                 encoding = mEncodageParDefaut;
             // Sauter les marques d'encodage pour ne pas qu'elles soient choisies comme première ligne (BOM, UTF7, UTF8, UTF32, codes page 949 et spécifiques à une langue...).
+            // A file without the mark is read from its first byte.
             if (mFileStream.Position <= 0 && encoding.GetPreamble().Length > 0)
-                mFileStream.Read(new byte[encoding.GetPreamble().Length + 1], 0, encoding.GetPreamble().Length);
+            {
+                byte[] marque = new byte[encoding.GetPreamble().Length];
+                mFileStream.Read(marque, 0, marque.Length);
+                if (!System.Linq.Enumerable.SequenceEqual(marque, encoding.GetPreamble()))
+                    mFileStream.Position = 0;
+            }
 
             switch (mTypeOuvertureFichier)
             {
