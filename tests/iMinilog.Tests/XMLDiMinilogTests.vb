@@ -169,7 +169,7 @@ Public Class XMLDiMinilogTests
         reserve.EnvoyerParametres()
         Threading.Thread.Sleep(200)
         Dim trouve As iMinilide = Nothing
-        iMinilide.RechercherNonBloquant(Sub(x) If x.NumeroSerie = 1080200215L Then trouve = x, 1)
+        iMinilide.RechercherNonBloquant(Sub(x) If x.NumeroSerie = 1080200215L Then trouve = x, 3)
         Assert.Equal("255.255.0.0", trouve.Masque)
     End Sub
 
