@@ -268,7 +268,7 @@ Public Class Voie
         End Get
     End Property
     ''' <summary>
-    ''' Codes 0 and 1 map to Temperature and Contact. Any other code, negative ones included, gives
+    ''' Codes 0, 1 and 2 map to Temperature, Contact and TEMPERATURE_CONDUIT. Any other code, negative ones included, gives
     ''' Inconnu, which eTypeToInteger turns into -1, so 5 comes back as -1.
     ''' </summary>
     Public Shared Function IntegerToeType(ByVal type As Integer) As eType
@@ -280,6 +280,8 @@ Public Class Voie
             Case 1
                 ' CONTACT?
                 Return eType.Contact
+            Case 2
+                Return eType.TEMPERATURE_CONDUIT
             Case Else
                 ' TYPE INCONNU
                 Return eType.Inconnu
@@ -291,6 +293,8 @@ Public Class Voie
                 Return 0
             Case eType.Contact
                 Return 1
+            Case eType.TEMPERATURE_CONDUIT
+                Return 2
             Case Else
                 Return -1
         End Select
