@@ -448,8 +448,6 @@ Public Class FRMAlarmes
     ''' content 80, header 120 and current 150 give 150, or 120 without the flag.
     ''' </summary>
     Private Sub RedimensionnerColonnes(Optional ByVal seulement_agrandir As Boolean = False)
-        ' Layout updates are suspended while the columns are measured and resized.
-        LVAlarmes.BeginUpdate()
         For Each col As ColumnHeader In LVAlarmes.Columns
             Dim largeur_avant As Integer = 0
             If seulement_agrandir Then
@@ -465,7 +463,6 @@ Public Class FRMAlarmes
             End If
             col.Width = largeur_avant
         Next
-        LVAlarmes.EndUpdate()
     End Sub
 
     Private Sub ChargerEtRemplirLesAlarmes()

@@ -548,7 +548,6 @@ Public Class FRMConstat
     ''' column also never ends narrower than its current width.
     ''' </summary>
     Private Sub RedimensionnerColonnes(Optional seulement_agrandir As Boolean = False)
-        LVConstat.BeginUpdate()
         For Each columnHeader As ColumnHeader In LVConstat.Columns
             Dim largeur_courante As Integer = 0
             If seulement_agrandir Then
@@ -565,7 +564,6 @@ Public Class FRMConstat
             columnHeader.Width = largeur_courante
 
         Next
-        LVConstat.EndUpdate()
     End Sub
 
     ''' <summary>
@@ -605,7 +603,7 @@ Public Class FRMConstat
 
     ''' <summary>
     ''' This may run on the worker thread, so every ListView call goes through Invoke. The
-    ''' BeginUpdate here pairs with the EndUpdate at the end of RemplirListe.
+    ''' BeginUpdate here pairs with the EndUpdate in RemplirListe.
     ''' </summary>
     Private Sub tChargerEtRemplirLesLignesConstats()
         Me.Invoke(New Action(AddressOf LVConstat.BeginUpdate))
@@ -729,6 +727,7 @@ Public Class FRMConstat
             End With
         Next
 
+        Me.Invoke(New Action(AddressOf LVConstat.EndUpdate))
         ' Each column ends at the wider of its content and its header.
         For Each columnHeader As ColumnHeader In LVConstat.Columns
             Dim largeur_courante As Integer = 0
@@ -743,7 +742,6 @@ Public Class FRMConstat
             columnHeader.Width = largeur_courante
 
         Next
-        Me.Invoke(New Action(AddressOf LVConstat.EndUpdate))
 
     End Sub
 

@@ -514,10 +514,8 @@ Partial Public Class FRMCycles
     ''' <summary>
     ''' Each column ends at the larger of its content width and header width. With
     ''' seulement_agrandir, the current width also counts, so columns never shrink.
-    ''' BeginUpdate/EndUpdate avoid a repaint per resize.
     ''' </summary>
     Private Sub RedimensionnerColonnes(Optional seulement_agrandir As Boolean = False)
-        Me.LVCycles.BeginUpdate()
         For Each colonne As ColumnHeader In Me.LVCycles.Columns
             Dim largeur_maxi As Integer = 0
             If (seulement_agrandir = True) Then
@@ -533,7 +531,6 @@ Partial Public Class FRMCycles
             End If
             colonne.Width = largeur_maxi
         Next
-        Me.LVCycles.EndUpdate()
     End Sub
 
     Private Sub ChargerEtRemplirLesCycles()

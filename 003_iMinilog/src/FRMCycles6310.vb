@@ -439,8 +439,6 @@ Public Class FRMCycles6310
     ''' current width is also a minimum, so columns never shrink.
     ''' </summary>
     Private Sub RedimensionnerColonnes(Optional ByVal seulement_agrandir As Boolean = False)
-        ' BeginUpdate holds back repainting until every column has been resized.
-        LVCycles.BeginUpdate()
         For Each Col As ColumnHeader In LVCycles.Columns
             Dim largeurmin As Integer = 0
             If seulement_agrandir = True Then
@@ -456,7 +454,6 @@ Public Class FRMCycles6310
             End If
             Col.Width = largeurmin
         Next
-        LVCycles.EndUpdate()
     End Sub
 
     Private mLesCycles As List(Of Ralsaro.iMinilog.Cycle)

@@ -448,7 +448,16 @@ Public Class FRMGraph
             lg.Ajouter_Marqueur(marqueur, id_ligne_ajout1, id_ligne_ajout2)
         Next
 
-
+        ' The graphs of one window follow each other's scales, steps, display options and zoom mode.
+        AddHandler lg.OnEchelleModifiee, AddressOf LesSelviLins_OnEchelleModifiee
+        AddHandler lg.OnPasModifie, AddressOf LesSelviLins_OnPasModifie
+        AddHandler lg.OnAffichageCommentairesModifie, AddressOf LesSelviLins_OnAffichageCommentairesModifie
+        AddHandler lg.OnAffichageDelimitationsJoursModifie, AddressOf LesSelviLins_OnAffichageDelimitationsJoursModifie
+        AddHandler lg.OnAffichageGrilleModifie, AddressOf LesSelviLins_OnAffichageGrilleModifie
+        AddHandler lg.OnAffichageLegendeModifie, AddressOf LesSelviLins_OnAffichageLegendeModifie
+        AddHandler lg.OnAffichageLigneModifie, AddressOf LesSelviLins_OnAffichageLigneModifie
+        AddHandler lg.OnAffichagePointsDeMesuresModifie, AddressOf LesSelviLins_OnAffichagePointsDeMesuresModifie
+        AddHandler lg.OnModeZoomChange, AddressOf LesSelviLins_OnModeZoomChange
         mLesGraph.Add(lg)
         Return lg
     End Function
@@ -1816,7 +1825,7 @@ Public Class FRMGraph
 
     Private Sub LesSelviLins_OnAffichageDelimitationsJoursModifie(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            If mRedimensionnementEnCours = False Then Return
+            If mRedimensionnementEnCours = True Then Return
             mRedimensionnementEnCours = True
             If TypeOf sender Is SelviLin Then
                 For Each l As SelviLin In mLesGraph

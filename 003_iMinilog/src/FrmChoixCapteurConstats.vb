@@ -325,6 +325,7 @@ Public Class FrmChoixCapteurConstats
         End If
 
         TVPostesCapteursSelectionnes.EndUpdate()
+        LVParametresCalcul.EndUpdate()
 
         ' Each column gets the larger of its content width and header width: content 80 px and
         ' header 120 px gives 120 px.
@@ -336,8 +337,6 @@ Public Class FrmChoixCapteurConstats
             If ch.Width > max Then max = ch.Width
             ch.Width = max
         Next
-
-        LVParametresCalcul.EndUpdate()
 
     End Sub
 
@@ -722,6 +721,7 @@ Public Class FrmChoixCapteurConstats
                             End If
                         Next
                     Next
+                    LVParametresCalcul.EndUpdate()
                     For Each ch As ColumnHeader In LVParametresCalcul.Columns
                         Dim max As Integer = 0
                         ch.AutoResize(ColumnHeaderAutoResizeStyle.ColumnContent)
@@ -730,8 +730,6 @@ Public Class FrmChoixCapteurConstats
                         If ch.Width > max Then max = ch.Width
                         ch.Width = max
                     Next
-
-                    LVParametresCalcul.EndUpdate()
 
                 End If
             End If
