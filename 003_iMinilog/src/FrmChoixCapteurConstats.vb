@@ -788,6 +788,8 @@ Public Class FrmChoixCapteurConstats
                 If TypeOf CBListePredefinie.SelectedItem Is ListePredefinieConstat Then
                     MsgBox("maj : " & CBListePredefinie.Text)
                     Dim lp As ListePredefinieConstat = CBListePredefinie.SelectedItem
+                    ' The saved lines are replaced by the rows shown, as a new list is built.
+                    lp.LesLignesListePredefinieConstat.Clear()
                     For Each lvi As ListViewItem In LVParametresCalcul.Items
                         If TypeOf lvi.Tag Is sParametresCalculConstats Then
                             Dim plc As sParametresCalculConstats = lvi.Tag
