@@ -114,6 +114,29 @@ Public Class VuesTests
         Return lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray()).ToList()
     End Function
 
+    ''' <summary>
+    ''' Closes each message box as it opens and keeps its title.
+    ''' </summary>
+    Private Shared Function FermerLesMessages(titres As List(Of String)) As Timer
+        Dim minuteur As New Timer() With {.Interval = 100}
+        AddHandler minuteur.Tick, Sub()
+                                      For Each m In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                                          titres.Add(m.Text)
+                                          m.Close()
+                                      Next
+                                  End Sub
+        minuteur.Start()
+        Return minuteur
+    End Function
+
+    ''' <summary>
+    ''' Ticks or unticks a channel of a choice dialog's tree as a click does.
+    ''' </summary>
+    Private Shared Sub Cocher(f As Form, noeud As TreeNode, coche As Boolean)
+        noeud.Checked = coche
+        f.GetType().GetMethod("TVPostesCapteurs_AfterCheck", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {noeud.TreeView, New TreeViewEventArgs(noeud, TreeViewAction.ByMouse)})
+    End Sub
+
     Private Shared Sub Attendre(condition As Func(Of Boolean))
         Dim limite As Date = Now.AddSeconds(30)
         While Not condition() AndAlso Now < limite
@@ -217,26 +240,43 @@ Public Class VuesTests
         End Using
     End Sub
 
+    ' A predefined list saved from the chosen channels, then updated with one channel less, keeps
+    ' the rows shown; choosing it ticks its channels again.
+    <Fact>
+    Public Sub UneListePredefinieDeConstatSEnregistreSeMetAJourEtSApplique()
+        NouvelleBase({New VoieLue(1, Base.Voie.eType.Temperature, Base.iMinilide.eEtat.Normal), New VoieLue(2, Base.Voie.eType.Temperature, Base.iMinilide.eEtat.Normal)}, {0, 3}, {0, 3})
+        Using minuteur = FermerLesMessages(New List(Of String)), f = Vue("FrmChoixCapteurConstats", True, False)
+            f.Show()
+            Dim voies = Controle(Of TreeView)(f, "TVPostesCapteurs").Nodes(0).Nodes.Cast(Of TreeNode).ToList()
+            Cocher(f, voies(0), True)
+            Cocher(f, voies(1), True)
+            Dim liste = Controle(Of ComboBox)(f, "CBListePredefinie")
+            liste.Text = "Froid"
+            Controle(Of Button)(f, "BTNAjouterLP").PerformClick()
+            Cocher(f, voies(1), False)
+            Controle(Of Button)(f, "BTNAjouterLP").PerformClick()
+            Dim lp = ListePredefinieConstat.GetLesListesPredefiniesConstat().Single()
+            Assert.Equal("Froid", lp.Nom)
+            Assert.Equal({1}, lp.LesLignesListePredefinieConstat.Select(Function(l) l.NumeroVoie))
+
+            Cocher(f, voies(1), True)
+            liste.SelectedIndex = -1
+            liste.SelectedIndex = 0
+            Assert.Equal({True, False}, voies.Select(Function(n) n.Checked))
+        End Using
+    End Sub
+
     ' OK refuses an empty selection, then an end before the start, each with its message, and
     ' hands on the chosen channel and the whole days once both are right.
     <Fact>
     Public Sub LeChoixDesVoiesRefuseUneSelectionVideEtUneFinAvantLeDebut()
         NouvelleBase({New VoieLue(1, Base.Voie.eType.Temperature, Base.iMinilide.eEtat.Normal)}, {0, 3})
         Dim messages As New List(Of String)
-        Using minuteur As New Timer() With {.Interval = 100}, f = Vue("FrmChoixCapteur", True, True, True, False, Nothing)
-            AddHandler minuteur.Tick, Sub()
-                                          For Each m In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
-                                              messages.Add(m.Text)
-                                              m.Close()
-                                          Next
-                                      End Sub
-            minuteur.Start()
+        Using minuteur = FermerLesMessages(messages), f = Vue("FrmChoixCapteur", True, True, True, False, Nothing)
             f.Show()
             Dim ok = Controle(Of Button)(f, "BTNOk")
             ok.PerformClick()
-            Dim noeud = Controle(Of TreeView)(f, "TVPostesCapteurs").Nodes(0).Nodes(0)
-            noeud.Checked = True
-            f.GetType().GetMethod("TVPostesCapteurs_AfterCheck", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {noeud.TreeView, New TreeViewEventArgs(noeud, TreeViewAction.ByMouse)})
+            Cocher(f, Controle(Of TreeView)(f, "TVPostesCapteurs").Nodes(0).Nodes(0), True)
             Controle(Of DateTimePicker)(f, "DTPFin").Value = Jour
             Controle(Of DateTimePicker)(f, "DTPDebut").Value = Jour.AddDays(1)
             ok.PerformClick()
