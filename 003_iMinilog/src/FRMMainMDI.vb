@@ -387,7 +387,8 @@ Public Class FRMMainMDI
                 If DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).WindowState = FormWindowState.Minimized Then
                     DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).WindowState = FormWindowState.Normal
                 End If
-                DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).Focus()
+                ' Activate brings the child forward (Focus does not under Mono).
+                DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).Activate()
                 DirectCast(sender, ToolStripButton).Checked = True
             End If
         Catch ex As Exception
