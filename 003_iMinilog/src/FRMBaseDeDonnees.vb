@@ -118,7 +118,9 @@ Public Class FRMBaseDeDonnees
                     LVFichiersMesures.Items.Add(lvi_item)
                 End If
 
-                ' Each column gets the larger of its content width and its header width.
+                ' Each column gets the larger of its content width and its header width, once the
+                ' update is ended (Mono gives -1 as a column's width inside BeginUpdate).
+                LVFichiersMesures.EndUpdate()
                 For Each c As ColumnHeader In LVFichiersMesures.Columns
                     Dim w As Integer = 0
                     c.AutoResize(ColumnHeaderAutoResizeStyle.ColumnContent)
@@ -130,7 +132,6 @@ Public Class FRMBaseDeDonnees
                     c.Width = w
                 Next
 
-                LVFichiersMesures.EndUpdate()
                 TXTTotalTailleFichiers.Text = Ralsaro.Conversion.Conversion.OctetsToString(TailleTotaleFichiersMesures)
 
                 PANFichiersMesures.Show()
