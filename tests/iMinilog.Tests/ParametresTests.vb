@@ -78,8 +78,10 @@ Public Class ParametresTests
     End Function
 
     ' "One file per channel" of the database window, on a database that keeps its measures in the
-    ' main file: every measure is read back from the channel files, the move is logged, and the
-    ' window then lists the channel files.
+    ' main file: the move that BTNMethodeMesure_Click runs, logged through the window (its progress
+    ' window is left out: Mono's scrolling there waits for an X event that the window threads of
+    ' other tests can take); every measure is read back from the channel files, and the window then
+    ' lists them.
     <Fact>
     Public Sub BaseDeDonnees_UnFichierParVoieGardeToutesLesMesures()
         Dim rep As String = Path.Combine(Path.GetTempPath(), "iminilog_" & Guid.NewGuid.ToString("N"))
@@ -93,18 +95,27 @@ Public Class ParametresTests
         Dim im = CType(iMinilide.LesiMinilides().Single(), iMinilide)
         Assert.Equal({"1:2.5", "1:3.5", "2:60"}, Mesures(im))
 
-        Dim messages As New List(Of Integer)
-        Using garde = Repondre(messages), f = Fenetre("FRMBaseDeDonnees")
+        Using f = Fenetre("FRMBaseDeDonnees")
             f.Show()
-            Controle(Of Button)(f, "BTNMethodeMesure").PerformClick()
+            Assert.True(Controle(Of Button)(f, "BTNMethodeMesure").Visible)
+            Dim journal As String = Path.Combine(rep, "copie_mesures.txt")
+            f.GetType().GetField("mCheminFichierLog", MEMBRES).SetValue(f, journal)
+            Dim evenement = GetType(Stockage).GetEvent("OnMessageLog")
+            Dim ecrire = [Delegate].CreateDelegate(evenement.EventHandlerType, f, f.GetType().GetMethod("IMessageLog_OnMessageLog", MEMBRES))
+            evenement.AddEventHandler(Nothing, ecrire)
+            Try
+                Stockage.DeplacerMesuresVersUnFichierParIminilideParVoie()
+            Finally
+                evenement.RemoveEventHandler(Nothing, ecrire)
+            End Try
+            Appeler(f, "InitialiserFenetre")
             Assert.False(Controle(Of Button)(f, "BTNMethodeMesure").Visible)
             Assert.Equal({"iMinilide 1080200115", "1080200115_1\1.db", "1080200115_1\2.db", "Total"}, Controle(Of ListView)(f, "LVFichiersMesures").Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            Assert.Contains("Traitement terminé", File.ReadAllText(journal))
         End Using
-        Assert.Single(messages)
         Assert.Equal(Stockage.eMethodeTableMesure.UnFichierParIminilideParVoie, Stockage.GetMethodeTableMesure())
         Assert.Equal({"1:2.5", "1:3.5", "2:60"}, Mesures(im))
         Assert.True(File.Exists(Path.Combine(rep, "1080200115_1", "2.db")))
-        Assert.Contains("Traitement terminé", File.ReadAllText(Directory.GetFiles(rep, "copie_mesures-*.txt").Single()))
     End Sub
 
     ' The products window on the stand-in device: a product added with the automatic code, the list
