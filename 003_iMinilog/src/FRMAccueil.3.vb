@@ -89,7 +89,7 @@ Partial Public Class FRMAccueil
 
         ' The image goes into a uniquely named temporary file. The document refers to it by path,
         ' so the file has to exist until the document is rendered; nothing here deletes it.
-        Dim nomfichier As String = System.IO.Path.GetTempPath() & "\" & System.Guid.NewGuid.ToString() & ".png"
+        Dim nomfichier As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.Guid.NewGuid.ToString() & ".png")
 
         la_section.PageSetup.PageFormat = PageFormat.A4
         la_section.PageSetup.Orientation = orientation

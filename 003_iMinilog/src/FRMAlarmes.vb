@@ -89,8 +89,8 @@ Public Class FRMAlarmes
         Dim groupe_courant As New ListViewGroup
         ' MigraDoc images are added by file name, so the two icons are written to temporary PNG
         ' files. These files must still exist when the document is rendered.
-        Dim nomautre As String = System.IO.Path.GetTempPath() & "\" & System.Guid.NewGuid.ToString & ".png"
-        Dim nomautre2 As String = System.IO.Path.GetTempPath() & "\" & System.Guid.NewGuid.ToString & ".png"
+        Dim nomautre As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.Guid.NewGuid.ToString & ".png")
+        Dim nomautre2 As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.Guid.NewGuid.ToString & ".png")
 
         ' Both icons are redrawn at 16 x 16 pixels so they fit in a table row, whatever the size
         ' of the resource image.

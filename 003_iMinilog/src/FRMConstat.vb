@@ -138,8 +138,8 @@ Public Class FRMConstat
         ' MigraDoc's AddImage takes a file path, so the two status icons are written as PNG files
         ' under unique names in the temp folder. These paths must still be readable when the
         ' document is rendered.
-        Dim filename_image As String = System.IO.Path.GetTempPath & "\" & Guid.NewGuid.ToString & ".png"
-        Dim filename_image_2 As String = System.IO.Path.GetTempPath & "\" & Guid.NewGuid.ToString & ".png"
+        Dim filename_image As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, Guid.NewGuid.ToString & ".png")
+        Dim filename_image_2 As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, Guid.NewGuid.ToString & ".png")
 
         Dim vignette As New Bitmap(16, 16)
         Dim g As Graphics = Graphics.FromImage(vignette)

@@ -115,8 +115,8 @@ Partial Public Class FRMCycles
 
         ' GUID file names keep two exports from overwriting each other's icons. The document only
         ' holds these paths, so the files must still exist when it is rendered.
-        chemin_sans_ack = System.IO.Path.GetTempPath & "\" & System.Guid.NewGuid.ToString & ".png"
-        chemin_ack = System.IO.Path.GetTempPath & "\" & System.Guid.NewGuid.ToString & ".png"
+        chemin_sans_ack = System.IO.Path.Combine(System.IO.Path.GetTempPath, System.Guid.NewGuid.ToString & ".png")
+        chemin_ack = System.IO.Path.Combine(System.IO.Path.GetTempPath, System.Guid.NewGuid.ToString & ".png")
 
         Dim bmimage As Bitmap
         ' Redrawing into 16x16 keeps the printed icon at list-icon size whatever the resource's

@@ -93,8 +93,8 @@ Public Class FRMCycles6310
         Dim groupeSav As New ListViewGroup
         ' AddImage takes a file path, so both icons are redrawn at 16 × 16 and saved as PNG files
         ' in the temp folder.
-        Dim FichierAlarmeNonAcquittee As String = System.IO.Path.GetTempPath & "\" & System.Guid.NewGuid.ToString & ".png"
-        Dim FichierAlarmeAcquittee As String = System.IO.Path.GetTempPath & "\" & System.Guid.NewGuid.ToString & ".png"
+        Dim FichierAlarmeNonAcquittee As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, System.Guid.NewGuid.ToString & ".png")
+        Dim FichierAlarmeAcquittee As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, System.Guid.NewGuid.ToString & ".png")
         Dim Bmp As System.Drawing.Bitmap = New System.Drawing.Bitmap(16, 16)
         Dim Graphique As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Bmp)
         Graphique.DrawImage(My.Resources.alarme, New System.Drawing.RectangleF(0, 0, Bmp.Width, Bmp.Height), New System.Drawing.RectangleF(0, 0, My.Resources.alarme.Width, My.Resources.alarme.Height), System.Drawing.GraphicsUnit.Pixel)

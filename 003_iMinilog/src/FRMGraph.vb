@@ -197,7 +197,7 @@ Public Class FRMGraph
         Dim width_max_page As Double
 
         ' Création d'un fichier image temporaire
-        Dim nom_fichier_export As String = System.IO.Path.GetTempPath() & "\" & Guid.NewGuid.ToString & ".png"
+        Dim nom_fichier_export As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Guid.NewGuid.ToString & ".png")
 
         ' Définition de la page d'aperçu
         section.PageSetup.PageFormat = PageFormat.A4
@@ -245,6 +245,15 @@ Public Class FRMGraph
         TLPGraph.Width = bitmap.Width
         TLPGraph.Height = bitmap.Height
         TLPGraph.DrawToBitmap(bitmap, New System.Drawing.Rectangle(0, 0, bitmap.Width, bitmap.Height))
+        ' Mono's DrawToBitmap draws the panel without its graphs: each graph is painted at its place.
+        Using g_graphs As Graphics = Graphics.FromImage(bitmap)
+            For Each graphique As Control In TLPGraph.Controls
+                g_graphs.ResetTransform()
+                g_graphs.SetClip(graphique.Bounds)
+                g_graphs.TranslateTransform(graphique.Left, graphique.Top)
+                InvokePaint(graphique, New PaintEventArgs(g_graphs, New System.Drawing.Rectangle(0, 0, graphique.Width, graphique.Height)))
+            Next
+        End Using
 
         ' On remet le TLPGraph en Dock = Fill et on remet la taille précédente
         TLPGraph.Dock = dock_original

@@ -601,6 +601,8 @@ Public Class FRMMainMDI
                 renderer.Document = doc
                 renderer.RenderDocument()
                 renderer.Save(s.FileName)
+                ' Says where the file is, whether or not a program opens it.
+                MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Try
                     ' The file is already saved, so a missing viewer for the extension is ignored.
                     Process.Start(s.FileName)
@@ -623,6 +625,7 @@ Public Class FRMMainMDI
             s.Filter = My.Resources.FORMAT_PNG & " (*.png)|*.png|" & My.Resources.FORMAT_JPG & " (*.jpg)|*.jpg;*.jpeg|" & My.Resources.FORMAT_BMP & " (*.bmp)|*.bmp|" & My.Resources.AUTRE & " (" & My.Resources.SELON_EXTENSION & ")|*.*"
             If s.ShowDialog = DialogResult.OK Then
                 DirectCast(Me.ActiveMdiChild, IFenetreExportableImage).CreerFichierImage(s.FileName)
+                MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Try
                     Process.Start(s.FileName)
                 Catch ex As Exception
@@ -647,6 +650,7 @@ Public Class FRMMainMDI
                 Dim renderer As RtfDocumentRenderer = New RtfDocumentRenderer
                 doc = DirectCast(Me.ActiveMdiChild, IFenetreExportable).GenererDocumentExport(DirectCast(Me.ActiveMdiChild, IFenetreExportable).OrientationPourTraitementDeTexte)
                 renderer.Render(doc, s.FileName, Nothing)
+                MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Try
                     Process.Start(s.FileName)
                 Catch ex As Exception
@@ -698,6 +702,7 @@ Public Class FRMMainMDI
                         End Select
 
                         DirectCast(Me.ActiveMdiChild, IExportableExcelHtml).GenererFichierExcel(s.FileName, interval, decalage)
+                        MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Try
                             Process.Start(s.FileName)
                         Catch ex As Exception
@@ -708,6 +713,7 @@ Public Class FRMMainMDI
                 Else
                     ' Views other than FRMGraph are exported with interval 1 and no offset.
                     DirectCast(Me.ActiveMdiChild, IExportableExcelHtml).GenererFichierExcel(s.FileName, 1, 0)
+                    MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Try
                         Process.Start(s.FileName)
                     Catch ex As Exception
@@ -761,6 +767,7 @@ Public Class FRMMainMDI
                         End Select
 
                         DirectCast(Me.ActiveMdiChild, IExportableExcelHtml).GenererFichierHtml(s.FileName, interval, decalage)
+                        MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Try
                             Process.Start(s.FileName)
                         Catch ex As Exception
@@ -769,6 +776,7 @@ Public Class FRMMainMDI
                     End If
                 Else
                     DirectCast(Me.ActiveMdiChild, IExportableExcelHtml).GenererFichierHtml(s.FileName, 1, 0)
+                    MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Try
                         Process.Start(s.FileName)
                     Catch ex As Exception

@@ -58,9 +58,12 @@ namespace MigraDoc.Rendering.Printing
             int dpi = Math.Max(72, Math.Min(300, e.PageSettings.PrinterResolution.X));
             using (Bitmap image = mPages.Page(mPage, dpi))
             {
+                // Mono lays a landscape sheet out landscape but keeps its PageBounds portrait.
+                Rectangle bounds = e.PageBounds;
+                if (e.PageSettings.Landscape && bounds.Width < bounds.Height) bounds = new Rectangle(bounds.X, bounds.Y, bounds.Height, bounds.Width);
                 // A landscape page on a portrait sheet (or the reverse) is turned, as printers do.
-                if ((image.Width > image.Height) != (e.PageBounds.Width > e.PageBounds.Height)) image.RotateFlip(RotateFlipType.Rotate90FlipNone);
-                e.Graphics.DrawImage(image, e.PageBounds);
+                if ((image.Width > image.Height) != (bounds.Width > bounds.Height)) image.RotateFlip(RotateFlipType.Rotate90FlipNone);
+                e.Graphics.DrawImage(image, bounds);
             }
             mPage++;
             e.HasMorePages = mPage <= mLastPage;
