@@ -17,6 +17,8 @@ Public Class FRMMainMDI
         ' Preference failures are ignored so the program can still start.
         Try
             'init des preferences - stockées dans l'appdata de l'utilisateur
+            ' The reports' fonts (README, "Reports") for every path that lays a document out, printing too.
+            MigraDoc.Rendering.FontResolution.Install()
             Ralsaro.Controles.Graph.Graph.Init("iMinilog")
         Catch ex As Exception
 
