@@ -38,7 +38,7 @@ Partial Public Class FRMAccueil
             End SyncLock
 
             ' Plan images are kept in a PM folder next to the database file.
-            Dim dirPM As String = Path.GetDirectoryName(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, True)) + "\PM\"
+            Dim dirPM As String = Path.Combine(Path.GetDirectoryName(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, True)), "PM") & Path.DirectorySeparatorChar
 
             LidePlan2.LesPMEcrans.Clear()
             Dim LesPlanEcrans As List(Of PlanEcran) = Ralsaro.SQLite.iMinilog.PlanEcran.GetLesPlanEcrans
@@ -529,7 +529,7 @@ Partial Public Class FRMAccueil
     ''' <remarks></remarks>
     Private Sub SupprimerImageNonUtiliseeSurLePlan()
 
-        Dim dirPM As String = Path.GetDirectoryName(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, True)) + "\PM\"
+        Dim dirPM As String = Path.Combine(Path.GetDirectoryName(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, True)), "PM") & Path.DirectorySeparatorChar
 
         If Directory.Exists(dirPM) Then
 
@@ -600,7 +600,7 @@ Partial Public Class FRMAccueil
             pe.CouleurFond = pme.CouleurFond.ToArgb
             pe.CouleurBord = pme.CouleurBord.ToArgb
 
-            Dim dirPM As String = Path.GetDirectoryName(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, True)) + "\PM\"
+            Dim dirPM As String = Path.Combine(Path.GetDirectoryName(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, True)), "PM") & Path.DirectorySeparatorChar
 
             ' One file per screen number, e.g. screen 3 gives "Ecran_3.png". Saving overwrites the
             ' previous image of that screen.
@@ -666,7 +666,7 @@ Partial Public Class FRMAccueil
                 pv.Icone = pc.NomIcone
             Else
 
-                Dim dirPM As String = Path.GetDirectoryName(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, True)) + "\PM\"
+                Dim dirPM As String = Path.Combine(Path.GetDirectoryName(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, True)), "PM") & Path.DirectorySeparatorChar
 
                 If pc.Icone IsNot Nothing Then
 

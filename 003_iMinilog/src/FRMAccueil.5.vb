@@ -36,7 +36,7 @@ Partial Public Class FRMAccueil
 
 
             ' The PM folder sits beside the database file and is created when missing.
-            Dim chemin As String = System.IO.Path.GetDirectoryName(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, True)) & "\PM\"
+            Dim chemin As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, True)), "PM") & System.IO.Path.DirectorySeparatorChar
             If Not IO.Directory.Exists(chemin) Then
                 IO.Directory.CreateDirectory(chemin)
             End If
