@@ -290,6 +290,9 @@ Public Class LidePlan2
     'objet : gestion des elements du plan grace a la souris
     '-------------------------------------------------------------------------------------
     Private Sub LidePlan_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+        ' A press gives the plan the keyboard and the wheel (Mono leaves them elsewhere after a
+        ' message box).
+        Focus()
         ' Mouse, keyboard and wheel input are ignored while no screen is current (-1).
         If mNumEcranEnCours <> -1 Then
             Select Case e.Button
