@@ -98,12 +98,12 @@ Partial Public Class FRMAccueil
     Private Sub CollerObjetSurPlan(ByVal lp As LidePlan2, ByRef objet_copie As Object, ByRef objet_colle As Object) Handles LidePlan2.CollerObjet
         Try
             If TypeOf objet_colle Is PMCapteur2 Then ' d'un capteur à un autre
-                Dim pmc As Object = CType(objet_colle, PMCapteur2)
-                If pmc.GetType() Is GetType(PlanVoie) Then
-                    Dim o As Object = ((CType(pmc, PlanVoie)).Clone())
+                Dim pmc As PMCapteur2 = CType(objet_colle, PMCapteur2)
+                If pmc.Tag.GetType() Is GetType(PlanVoie) Then
+                    Dim o As Object = ((CType(pmc.Tag, PlanVoie)).Clone())
                     Dim p As PlanVoie = CType(o, PlanVoie)
                     p.Id = -1
-                    pmc = o
+                    pmc.Tag = o
                 End If
             End If
         Catch ex As Exception
