@@ -574,10 +574,10 @@ Public Class FRMConstat
 
         If mLesLignesConstatsiMinilidesVoies Is Nothing Then
             Dim trd_chargement As New Threading.Thread(AddressOf ThreadChargerEtRemplirLesLignesConstats)
-            trd_chargement.Start()
 
             mFRMDetailsDetailsChargements = New Ralsaro.Controles.FRMDetailsChargements(Me.Text)
             mFRMDetailsDetailsChargements.Width = (Windows.Forms.Screen.PrimaryScreen.WorkingArea.Width * 0.8)
+            trd_chargement.Start()
             mFRMDetailsDetailsChargements.ShowDialog()
 
             Try
