@@ -314,6 +314,8 @@ Public Class FrmApercu
                 ' its associated program, and failures there are ignored so a saved file is not
                 ' reported as an export error.
                 rendu.Render(DPPrincipal.Document.Clone, SFDPDF.FileName, Nothing)
+                ' Says where the file is, whether or not a program opens it.
+                MessageBox.Show(SFDPDF.FileName, SFDPDF.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Try
                     System.Diagnostics.Process.Start(SFDPDF.FileName)
                 Catch ex As Exception
@@ -343,6 +345,7 @@ Public Class FrmApercu
                 pdfRenderer.Document = DPPrincipal.Document.Clone
                 pdfRenderer.RenderDocument()
                 pdfRenderer.Save(SFDPDF.FileName)
+                MessageBox.Show(SFDPDF.FileName, SFDPDF.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Try
                     System.Diagnostics.Process.Start(SFDPDF.FileName)
                 Catch ex As Exception
