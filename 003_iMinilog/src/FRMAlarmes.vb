@@ -89,8 +89,8 @@ Public Class FRMAlarmes
         Dim groupe_courant As New ListViewGroup
         ' MigraDoc images are added by file name, so the two icons are written to temporary PNG
         ' files. These files must still exist when the document is rendered.
-        Dim nomautre As String = System.IO.Path.GetTempPath() & "\" & System.Guid.NewGuid.ToString & ".png"
-        Dim nomautre2 As String = System.IO.Path.GetTempPath() & "\" & System.Guid.NewGuid.ToString & ".png"
+        Dim nomautre As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.Guid.NewGuid.ToString & ".png")
+        Dim nomautre2 As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.Guid.NewGuid.ToString & ".png")
 
         ' Both icons are redrawn at 16 x 16 pixels so they fit in a table row, whatever the size
         ' of the resource image.
@@ -448,8 +448,6 @@ Public Class FRMAlarmes
     ''' content 80, header 120 and current 150 give 150, or 120 without the flag.
     ''' </summary>
     Private Sub RedimensionnerColonnes(Optional ByVal seulement_agrandir As Boolean = False)
-        ' Layout updates are suspended while the columns are measured and resized.
-        LVAlarmes.BeginUpdate()
         For Each col As ColumnHeader In LVAlarmes.Columns
             Dim largeur_avant As Integer = 0
             If seulement_agrandir Then
@@ -465,7 +463,6 @@ Public Class FRMAlarmes
             End If
             col.Width = largeur_avant
         Next
-        LVAlarmes.EndUpdate()
     End Sub
 
     Private Sub ChargerEtRemplirLesAlarmes()

@@ -17,6 +17,8 @@ Public Class FRMMainMDI
         ' Preference failures are ignored so the program can still start.
         Try
             'init des preferences - stockées dans l'appdata de l'utilisateur
+            ' The reports' fonts (README, "Reports") for every path that lays a document out, printing too.
+            MigraDoc.Rendering.FontResolution.Install()
             Ralsaro.Controles.Graph.Graph.Init("iMinilog")
         Catch ex As Exception
 
@@ -387,7 +389,8 @@ Public Class FRMMainMDI
                 If DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).WindowState = FormWindowState.Minimized Then
                     DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).WindowState = FormWindowState.Normal
                 End If
-                DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).Focus()
+                ' Activate brings the child forward (Focus does not under Mono).
+                DirectCast(DirectCast(sender, ToolStripButton).Tag, FRMEnfantMainMDI).Activate()
                 DirectCast(sender, ToolStripButton).Checked = True
             End If
         Catch ex As Exception
@@ -601,6 +604,8 @@ Public Class FRMMainMDI
                 renderer.Document = doc
                 renderer.RenderDocument()
                 renderer.Save(s.FileName)
+                ' Says where the file is, whether or not a program opens it.
+                MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Try
                     ' The file is already saved, so a missing viewer for the extension is ignored.
                     Process.Start(s.FileName)
@@ -623,6 +628,7 @@ Public Class FRMMainMDI
             s.Filter = My.Resources.FORMAT_PNG & " (*.png)|*.png|" & My.Resources.FORMAT_JPG & " (*.jpg)|*.jpg;*.jpeg|" & My.Resources.FORMAT_BMP & " (*.bmp)|*.bmp|" & My.Resources.AUTRE & " (" & My.Resources.SELON_EXTENSION & ")|*.*"
             If s.ShowDialog = DialogResult.OK Then
                 DirectCast(Me.ActiveMdiChild, IFenetreExportableImage).CreerFichierImage(s.FileName)
+                MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Try
                     Process.Start(s.FileName)
                 Catch ex As Exception
@@ -647,6 +653,7 @@ Public Class FRMMainMDI
                 Dim renderer As RtfDocumentRenderer = New RtfDocumentRenderer
                 doc = DirectCast(Me.ActiveMdiChild, IFenetreExportable).GenererDocumentExport(DirectCast(Me.ActiveMdiChild, IFenetreExportable).OrientationPourTraitementDeTexte)
                 renderer.Render(doc, s.FileName, Nothing)
+                MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Try
                     Process.Start(s.FileName)
                 Catch ex As Exception
@@ -698,6 +705,7 @@ Public Class FRMMainMDI
                         End Select
 
                         DirectCast(Me.ActiveMdiChild, IExportableExcelHtml).GenererFichierExcel(s.FileName, interval, decalage)
+                        MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Try
                             Process.Start(s.FileName)
                         Catch ex As Exception
@@ -708,6 +716,7 @@ Public Class FRMMainMDI
                 Else
                     ' Views other than FRMGraph are exported with interval 1 and no offset.
                     DirectCast(Me.ActiveMdiChild, IExportableExcelHtml).GenererFichierExcel(s.FileName, 1, 0)
+                    MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Try
                         Process.Start(s.FileName)
                     Catch ex As Exception
@@ -761,6 +770,7 @@ Public Class FRMMainMDI
                         End Select
 
                         DirectCast(Me.ActiveMdiChild, IExportableExcelHtml).GenererFichierHtml(s.FileName, interval, decalage)
+                        MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Try
                             Process.Start(s.FileName)
                         Catch ex As Exception
@@ -769,6 +779,7 @@ Public Class FRMMainMDI
                     End If
                 Else
                     DirectCast(Me.ActiveMdiChild, IExportableExcelHtml).GenererFichierHtml(s.FileName, 1, 0)
+                    MessageBox.Show(s.FileName, s.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Try
                         Process.Start(s.FileName)
                     Catch ex As Exception
