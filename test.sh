@@ -1,18 +1,27 @@
 #!/usr/bin/env bash
-# Builds the whole solution and runs the xunit tests under Mono (Xvfb for the Forms).
+# Builds the whole solution and runs the xunit tests under Mono (Xvfb for the Forms). Each test class
+# runs in a Mono process of its own, since Mono's X11 driver is shared by every window thread of a
+# process; a class that runs longer than 10 minutes counts as failed. Arguments go to the xunit runner.
 set -o pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 . ./stubs/env.sh 2>/dev/null
 dotnet build iMinilog.sln -nologo -v q || exit 1
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-log=$(mktemp)
-xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" tests/iMinilog.Tests/bin/Debug/iMinilog.Tests.dll -noshadow -parallel none "$@" 2>&1 | tee "$log"
-rc=$?
-total=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' "$log" | tail -1)
-t=$(echo "$total" | sed -E 's/Total: ([0-9]+).*/\1/'); e=$(echo "$total" | sed -E 's/.*Errors: ([0-9]+).*/\1/')
-f=$(echo "$total" | sed -E 's/.*Failed: ([0-9]+).*/\1/'); s=$(echo "$total" | sed -E 's/.*Skipped: ([0-9]+).*/\1/')
-rm -f "$log"
-[ -n "$total" ] || { echo "0 passed, 1 failed"; exit 1; }
-echo "$((t - f - s)) passed, $((f + e)) failed"
-[ "$rc" -eq 0 ] && [ "$((f + e))" -eq 0 ]
+classes=$(grep -ho '^Public Class [A-Za-z]*Tests' tests/iMinilog.Tests/*.vb | sed 's/Public Class /iMinilog.Tests./')
+passed=0; failed=0
+for c in $classes; do
+  log=$(mktemp)
+  timeout 600 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" tests/iMinilog.Tests/bin/Debug/iMinilog.Tests.dll \
+    -noshadow -parallel none -class "$c" "$@" 2>&1 | tee "$log"
+  rc=$?
+  total=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' "$log" | tail -1)
+  rm -f "$log"
+  if [ -z "$total" ]; then echo "$c: no result (exit $rc)"; failed=$((failed + 1)); continue; fi
+  t=$(echo "$total" | sed -E 's/Total: ([0-9]+).*/\1/'); e=$(echo "$total" | sed -E 's/.*Errors: ([0-9]+).*/\1/')
+  f=$(echo "$total" | sed -E 's/.*Failed: ([0-9]+).*/\1/'); s=$(echo "$total" | sed -E 's/.*Skipped: ([0-9]+).*/\1/')
+  passed=$((passed + t - f - s)); failed=$((failed + f + e))
+  [ "$rc" -eq 0 ] || [ "$((f + e))" -gt 0 ] || failed=$((failed + 1))
+done
+echo "$passed passed, $failed failed"
+[ "$failed" -eq 0 ]
