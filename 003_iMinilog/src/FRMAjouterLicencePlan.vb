@@ -213,7 +213,13 @@ Public Class FRMAjouterLicencePlan
             Dim fileversion As FileVersionInfo = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly().Location)
 
             ' Any failure to start a mail client is ignored and the dialog stays open.
-            Process.Start("mailto://sales@vendor.example?subject=iMinilog" & fileversion.ProductVersion)
+            Dim url As String = "mailto://sales@vendor.example?subject=iMinilog" & fileversion.ProductVersion
+            Try
+                Process.Start(url)
+            Catch ex As System.ComponentModel.Win32Exception
+                ' Mono's shell start does not hand a URL on; the desktop's opener does.
+                Process.Start("xdg-open", url)
+            End Try
         Catch ex As Exception
 
         End Try
