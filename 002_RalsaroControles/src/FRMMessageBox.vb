@@ -159,8 +159,9 @@ Public Class FRMMessageBox
         End If
         ' The table grows and shrinks with its content, so copying its size makes the window
         ' follow the details panel being shown or hidden. The client area then takes the table and
-        ' the padding around it, as AutoSize does (Mono's form does not grow by itself, which hid
-        ' the buttons at the table's bottom).
+        ' the padding around it, as AutoSize does (Mono's form does not grow by itself, and its
+        ' table may end above its last row, which hid the buttons: the table reaches that row).
+        TableLayoutPanel.MinimumSize = New Size(TableLayoutPanel.MinimumSize.Width, FLPButtons.Bottom + FLPButtons.Margin.Bottom)
         Me.Size = TableLayoutPanel.Size
         Me.ClientSize = New Size(TableLayoutPanel.Right + Padding.Right, TableLayoutPanel.Bottom + Padding.Bottom)
     End Sub
