@@ -45,6 +45,10 @@ Public Class AccueilAppareilsTests
             ' The preferences that the main window sets up at the program's start.
             Ralsaro.Controles.Graph.Graph.Init("iMinilog")
             Ralsaro.Sys.Preference.Init("iMinilog")
+            ' Under Mono a polling thread aborted in the middle of a request (the window aborts it
+            ' at each restart) keeps its connection to the device: the tests' many windows would
+            ' use up the two connections allowed by default.
+            ServicePointManager.DefaultConnectionLimit = 100
             Ralsaro.Sys.Preference.SetPreferenceGenerale(Ralsaro.XMLD.iMinilog.Constantes.NOM_PREFERENCE_ADRESSE_BROADCAST, "127.0.0.1")
             Dim fichier As String = Path.GetTempFileName()
             DONNEES.Save(fichier)
