@@ -214,12 +214,7 @@ Public Class FRMAjouterLicencePlan
 
             ' Any failure to start a mail client is ignored and the dialog stays open.
             Dim url As String = "mailto://sales@vendor.example?subject=iMinilog" & fileversion.ProductVersion
-            Try
-                Process.Start(url)
-            Catch ex As System.ComponentModel.Win32Exception
-                ' Mono's shell start does not hand a URL on; the desktop's opener does.
-                Process.Start("xdg-open", url)
-            End Try
+            OuvrirAdresse(url)
         Catch ex As Exception
 
         End Try

@@ -1131,12 +1131,7 @@ Public Class FRMMainMDI
 
     Private Sub AccéderAuPortailInternetDaccèsAuxIMinilideHttpiminilideralsarocomToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AccéderAuPortailInternetDaccèsAuxIMinilidesHttpiminilideralsarocomToolStripMenuItem.Click
         Try
-            Try
-                Process.Start("http://portail-capteurs.example/")
-            Catch ex As System.ComponentModel.Win32Exception
-                ' Mono's shell start does not hand a URL on; the desktop's opener does.
-                Process.Start("xdg-open", "http://portail-capteurs.example/")
-            End Try
+            OuvrirAdresse("http://portail-capteurs.example/")
         Catch ex As Exception
             AfficherMessageErreur(My.Resources.IMPOSIBLE_OUVRIR_LIEN & " http://portail-capteurs.example/", ex, True)
         End Try

@@ -67,12 +67,7 @@ Public Class FRMPageWeb
             ' page asked for when the control shows none (Mono here has no browser engine). Any
             ' launch error is ignored.
             Dim url As String = If(mWebBrowser.Url, New Uri("http://" & mIminilide.Adresse & "/" & ePageToString(mPage, mVoie))).ToString()
-            Try
-                Process.Start(url)
-            Catch ex As System.ComponentModel.Win32Exception
-                ' Mono's shell start does not hand a URL on; the desktop's opener does.
-                Process.Start("xdg-open", url)
-            End Try
+            OuvrirAdresse(url)
         Catch ex As Exception
 
         End Try

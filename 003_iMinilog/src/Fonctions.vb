@@ -8,6 +8,18 @@ Public Module Fonctions
     Private Const LANGUE_PAR_DEFAUT As String = "fr"
 
     ''' <summary>
+    ''' Confie une adresse (page web, mailto:) au système. Le démarrage par le shell de Mono ne la
+    ''' transmet pas : elle passe alors à l'ouvreur du bureau (xdg-open).
+    ''' </summary>
+    Public Sub OuvrirAdresse(ByVal url As String)
+        Try
+            Process.Start(url)
+        Catch ex As System.ComponentModel.Win32Exception
+            Process.Start("xdg-open", url)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Affiche un message d'erreur (ou d'avertissement si erreur vaut False), avec le détail de
     ''' l'exception quand il y en a une. Appelée depuis un thread de travail, l'affichage passe
     ''' par le thread de la fenêtre principale.
