@@ -89,13 +89,18 @@ Public Class AppareilsSimules
     End Sub
 
     Private Sub Servir(ByVal ctx As HttpListenerContext, ByVal im As XElement)
+        ' A client that went away mid-request (the program aborts its polling thread) leaves a
+        ' response that can no longer be answered: an error escaping this thread would end the process.
         Try
-            Repondre(ctx, im)
+            Try
+                Repondre(ctx, im)
+            Catch ex As Exception
+                Console.WriteLine("Requête " & ctx.Request.Url.ToString() & " : " & ex.Message)
+                ctx.Response.StatusCode = 500
+            End Try
+            ctx.Response.Close()
         Catch ex As Exception
-            Console.WriteLine("Requête " & ctx.Request.Url.ToString() & " : " & ex.Message)
-            ctx.Response.StatusCode = 500
         End Try
-        ctx.Response.Close()
     End Sub
 
     Private Sub Repondre(ByVal ctx As HttpListenerContext, ByVal im As XElement)
