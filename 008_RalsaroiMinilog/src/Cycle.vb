@@ -1,5 +1,5 @@
 ''' <summary>
-''' Un cycle d'une voie : début, fin (Date.MinValue tant qu'il dure), libellé, type et valeurs.
+''' Un cycle d'une voie : début, fin (l'heure présente tant qu'il dure), libellé, type et valeurs.
 ''' </summary>
 Public Class Cycle
 
@@ -62,9 +62,14 @@ Public Class Cycle
         End Get
     End Property
 
+    ''' <summary>
+    ''' Tant que le cycle dure (fin enregistrée NULL), l'heure présente, dans la base de temps de
+    ''' son début : UTC quand le début l'est, sinon l'heure de la machine.
+    ''' </summary>
     Public ReadOnly Property DateHeureFin() As Date
         Get
-            Return mDateHeureFin
+            If EstTermine Then Return mDateHeureFin
+            Return If(mDateHeureDebut.Kind = DateTimeKind.Utc, Date.UtcNow, Date.Now)
         End Get
     End Property
 

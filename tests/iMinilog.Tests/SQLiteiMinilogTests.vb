@@ -180,6 +180,10 @@ Public Class SQLiteiMinilogTests
         Assert.Equal(3.5, cy(0).ValeurFin)
         Assert.False(cy(1).EstTermine)
         Assert.True(Double.IsNaN(cy(1).ValeurFin))
+        ' The running cycle ends now, in the time of its start, and is saved again still running.
+        Assert.InRange(cy(1).DateHeureFin, Now.AddMinutes(-1), Now)
+        CType(cy(1), Cycle).Enregistrer()
+        Assert.False(v.GetLesCycle(New Date(2024, 1, 10), New Date(2024, 1, 11), im.TZ)(1).EstTermine)
 
         Stockage.DeplacerMesuresVersUnFichierParIminilideParVoie()
         Assert.Equal(Stockage.eMethodeTableMesure.UnFichierParIminilideParVoie, Stockage.GetMethodeTableMesure())
