@@ -196,12 +196,12 @@ Public Class Mesure
                 " id_iminilide='" & iMinilog.toSQLTxt(v.IdiMinilide) & "'" & _
                 " AND numero_voie='" & iMinilog.toSQLTxt(v.Numero.ToString()) & "'" & _
                 " AND dateheure_mesure BETWEEN '" & iMinilog.toSQLTxt(date_debut.ToUniversalTime()) & "'" & _
-                                                " AND '" & iMinilog.toSQLTxt(date_fin) & "'"
+                                                " AND '" & iMinilog.toSQLTxt(date_fin.ToUniversalTime()) & "'"
         ElseIf methode_table = iMinilog.eMethodeTableMesure.UnFichierParIminilideParVoie Then
             ' A per-channel file holds one channel, so only the time range is filtered here.
             req = req & " WHERE" & _
                 " dateheure_mesure BETWEEN '" & iMinilog.toSQLTxt(date_debut.ToUniversalTime()) & "'" & _
-                                " AND '" & iMinilog.toSQLTxt(date_fin) & "'"
+                                " AND '" & iMinilog.toSQLTxt(date_fin.ToUniversalTime()) & "'"
         End If
         ' Cap on future timestamps. If the local time is 10:00, rows up to 11:00 local time (as
         ' UTC) are still accepted.

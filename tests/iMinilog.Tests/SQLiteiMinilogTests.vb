@@ -55,6 +55,19 @@ Public Class SQLiteiMinilogTests
         Return chemin
     End Function
 
+    ''' <summary>
+    ''' Runs the check with this process in the zone tz, as on a PC of that zone, then goes back.
+    ''' </summary>
+    Private Shared Sub DansLeFuseau(tz As String, verification As Action)
+        Dim avant As String = Environment.GetEnvironmentVariable("TZ")
+        Environment.SetEnvironmentVariable("TZ", tz) : TimeZoneInfo.ClearCachedData()
+        Try
+            verification()
+        Finally
+            Environment.SetEnvironmentVariable("TZ", avant) : TimeZoneInfo.ClearCachedData()
+        End Try
+    End Sub
+
     Private Shared Sub ExecuterSQL(chemin As String, sql As String)
         Using c As New SQLiteConnection("Data Source=" & chemin)
             c.Open()
@@ -196,6 +209,18 @@ Public Class SQLiteiMinilogTests
     Public Sub UnFichierParVoie_MesuresEnregistreesEtRelues()
         NouvelleBase()
         VerifierMesures(EnregistrerAppareilEtMesures())
+    End Sub
+
+    ' On a PC in Paris, measures saved at 10:01, 10:02 and 10:03: a period that ends at 10:02
+    ' holds two.
+    <Fact>
+    Public Sub EnHeureDeParis_FinDePeriodeEtCycleEnCoursEnUTC()
+        DansLeFuseau("Europe/Paris", Sub()
+                                         NouvelleBase()
+                                         Dim im = EnregistrerAppareilEtMesures()
+                                         Dim voies = Voie.GetLesVoies(im).Cast(Of Voie).ToList()
+                                         Assert.Equal(2, voies(1).GetLesMesures(New Date(2024, 1, 10), New Date(2024, 1, 10, 10, 2, 0), im.TZ).Count)
+                                     End Sub)
     End Sub
 
     <Fact>
