@@ -214,8 +214,9 @@ Partial Public Class FRMAccueil
                 End If
             End If
 
-            ' Elapsed time is measured from UTC now, so DateHeureDebut is expected in UTC.
-            ss(6) &= " " & My.Resources.CYCLE_EN_COURS & " " & str_libelle & str_demarrage_par & str_fin_par & " " & DelaiToString(Now.ToUniversalTime.Subtract(v.CycleEnCours.DateHeureDebut), v.CycleEnCours.DateHeureDebut)
+            ' Elapsed time is measured from UTC now, as DateHeureDebut is in UTC; a start over a
+            ' day old is shown in local time.
+            ss(6) &= " " & My.Resources.CYCLE_EN_COURS & " " & str_libelle & str_demarrage_par & str_fin_par & " " & DelaiToString(Now.ToUniversalTime.Subtract(v.CycleEnCours.DateHeureDebut), v.CycleEnCours.DateHeureDebut.ToLocalTime)
         End If
         Dim t As New ListViewItem(ss)
         t.ImageIndex = 1

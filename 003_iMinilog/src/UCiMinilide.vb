@@ -134,8 +134,9 @@ Public Class UCiMinilide
             End Select
             If uneVoie.CycleEnCours IsNot Nothing Then
                 cm.Details1 = My.Resources.CYCLE_EN_COURS
-                ' Elapsed time is measured from UTC now, so the cycle start is treated as UTC.
-                cm.Details2 = DelaiToString(Now.ToUniversalTime.Subtract(uneVoie.CycleEnCours.DateHeureDebut), uneVoie.CycleEnCours.DateHeureDebut)
+                ' Elapsed time is measured from UTC now, as the cycle start is in UTC; a start over
+                ' a day old is shown in local time.
+                cm.Details2 = DelaiToString(Now.ToUniversalTime.Subtract(uneVoie.CycleEnCours.DateHeureDebut), uneVoie.CycleEnCours.DateHeureDebut.ToLocalTime)
                 cm.Details3 = uneVoie.CycleEnCours.Libelle
             End If
             cm.Dock = DockStyle.Fill

@@ -382,8 +382,9 @@ Public Class Voie
         End If
         ' A cycle in progress exists only when all three cycle columns are non-null.
         ' Enregistrer writes all three as NULL when there is no cycle, which keeps this rule.
+        ' The start is stored in UTC, as the device layer gives it, and read back as UTC.
         If Not dr.IsDBNull(14) AndAlso Not dr.IsDBNull(15) AndAlso Not dr.IsDBNull(16) Then
-            v.mCycleEnCours = New Cycle(dr.GetDateTime(14), dr.GetString(15), dr.GetDouble(16))
+            v.mCycleEnCours = New Cycle(New DateTime(dr.GetDateTime(14).Ticks, DateTimeKind.Utc), dr.GetString(15), dr.GetDouble(16))
         Else
             v.mCycleEnCours = Nothing
         End If

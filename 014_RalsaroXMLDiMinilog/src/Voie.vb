@@ -67,7 +67,8 @@ Public Class Voie
             Next
 
             If (cycleEnCours) Then
-                aVoie.mCycleEnCours = New Cycle(cyDate, cyNo, cyEnc)
+                ' The device gives the start in its own zone; the cycle holds it in UTC.
+                aVoie.mCycleEnCours = New Cycle(TimeZoneInfo.ConvertTimeToUtc(cyDate, iMinilide.UnixTZToTimeZoneInfo(im.TZ)), cyNo, cyEnc)
             End If
 
             ' Every record is added, even one without a channel number.

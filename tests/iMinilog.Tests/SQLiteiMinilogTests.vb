@@ -18,10 +18,14 @@ Public Class SQLiteiMinilogTests
         End Sub
     End Class
 
+    ''' <summary>
+    ''' Channel 1 has a cycle running since 09:30 UTC, as the device layer gives it.
+    ''' </summary>
     Private Class VoieLue
         Inherits Base.Voie
         Public Sub New(numero As Integer)
             mNumero = numero : mNom = "Voie " & numero
+            If numero = 1 Then mCycleEnCours = New Base.Cycle(New Date(2024, 1, 10, 9, 30, 0, DateTimeKind.Utc), "Lot 3", 65)
         End Sub
     End Class
 
@@ -212,7 +216,7 @@ Public Class SQLiteiMinilogTests
     End Sub
 
     ' On a PC in Paris, measures saved at 10:01, 10:02 and 10:03: a period that ends at 10:02
-    ' holds two.
+    ' holds two. A running cycle's start, given in UTC, comes back in UTC and ends now in UTC.
     <Fact>
     Public Sub EnHeureDeParis_FinDePeriodeEtCycleEnCoursEnUTC()
         DansLeFuseau("Europe/Paris", Sub()
@@ -220,6 +224,8 @@ Public Class SQLiteiMinilogTests
                                          Dim im = EnregistrerAppareilEtMesures()
                                          Dim voies = Voie.GetLesVoies(im).Cast(Of Voie).ToList()
                                          Assert.Equal(2, voies(1).GetLesMesures(New Date(2024, 1, 10), New Date(2024, 1, 10, 10, 2, 0), im.TZ).Count)
+                                         Assert.Equal(New Date(2024, 1, 10, 9, 30, 0), voies(0).CycleEnCours.DateHeureDebut)
+                                         Assert.InRange(voies(0).CycleEnCours.DateHeureFin, Date.UtcNow.AddMinutes(-1), Date.UtcNow)
                                      End Sub)
     End Sub
 

@@ -85,6 +85,8 @@ Public Class XMLDiMinilogTests
         Assert.Equal(4.6, voies(0).ValeurEnCours, 3)
         Assert.Equal(4.0F, voies(0).AlarmeSeuilHaut)
         Assert.Equal("Lot 42", voies(0).CycleEnCours.Libelle)
+        ' Started at 08:30 in the device's zone (MET), held in UTC.
+        Assert.Equal(New Date(2026, 12, 14, 7, 30, 0), voies(0).CycleEnCours.DateHeureDebut)
         Assert.Equal(Ralsaro.iMinilog.Voie.eType.Contact, voies(1).Type)
         Assert.False(voies(1).Affichee)
         Assert.Equal("Ouverte", voies(1).ValeurEnCoursToString)
