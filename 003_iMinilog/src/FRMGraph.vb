@@ -1216,9 +1216,9 @@ Public Class FRMGraph
         Dim alarmes As List(Of Ralsaro.iMinilog.Alarme) = v.GetLesAlarmes(mDateDebut, date_fin, im.TZ)
         Dim une_alarme_a_changee As Boolean = False
         For Each a As Ralsaro.SQLite.iMinilog.Alarme In alarmes
-            ' Markers are looked up by alarm Numero across every graph. A given number gets one
-            ' marker, on the graph where it was first seen; later passes only update its Alarme
-            ' and move its lines.
+            ' Markers are looked up by device, channel and alarm Numero across every graph. An
+            ' alarm gets one marker, on the graph where it was first seen; later passes only
+            ' update its Alarme and move its lines.
             Dim lgm As LGMarqueurAlarme = GetLGMarqueurAlarme(a)
             If lgm Is Nothing Then
 
@@ -1294,8 +1294,8 @@ Public Class FRMGraph
         If mTempsReel Then
             date_fin = New DateTime(Now.Date.AddDays(1).Ticks, DateTimeKind.Unspecified)
         End If
-        ' Same end-bound rule as for alarms. Cycles are matched by Numero through
-        ' GetLGMarqueurCycle.
+        ' Same end-bound rule as for alarms. Cycles are matched by device, channel and Numero
+        ' through GetLGMarqueurCycle.
         Dim cycles As List(Of Ralsaro.iMinilog.Cycle) = v.GetLesCycle(mDateDebut, date_fin, im.TZ)
         Dim un_changement As Boolean = False
         For Each c As Ralsaro.SQLite.iMinilog.Cycle In cycles
@@ -1724,7 +1724,7 @@ Public Class FRMGraph
     Private Function GetLGMarqueurAlarme(ByVal a As Ralsaro.SQLite.iMinilog.Alarme) As LGMarqueurAlarme
         Dim reussite As LGMarqueurAlarme = Nothing
         For Each lgm As LGMarqueurAlarme In mLesLGMarqueursAlarmes
-            If lgm.Alarme.Numero = a.Numero Then
+            If lgm.Alarme.IdiMinilide = a.IdiMinilide AndAlso lgm.Alarme.NumeroVoie = a.NumeroVoie AndAlso lgm.Alarme.Numero = a.Numero Then
                 reussite = lgm
                 Exit For
             End If
@@ -1735,7 +1735,7 @@ Public Class FRMGraph
     Private Function GetLGMarqueurCycle(ByVal c As Ralsaro.SQLite.iMinilog.Cycle) As LGMarqueurCycle
         Dim reussite As LGMarqueurCycle = Nothing
         For Each lgm As LGMarqueurCycle In mLesLGMarqueursCycles
-            If lgm.Cycle.Numero = c.Numero Then
+            If lgm.Cycle.IdiMinilide = c.IdiMinilide AndAlso lgm.Cycle.NumeroVoie = c.NumeroVoie AndAlso lgm.Cycle.Numero = c.Numero Then
                 reussite = lgm
                 Exit For
             End If
@@ -2262,8 +2262,8 @@ Public Class FRMGraph
 
 
     ''' <summary>
-    ''' One entry per alarm number. It keeps the marker so that later passes can move its lines and
-    ''' the checkbox can hide it.
+    ''' One entry per alarm (device, channel and number). It keeps the marker so that later passes
+    ''' can move its lines and the checkbox can hide it.
     ''' </summary>
     Private Class LGMarqueurAlarme
         Public LGMarqueur As Ralsaro.Controles.Graph.LGMarqueur
@@ -2277,7 +2277,8 @@ Public Class FRMGraph
     End Class
 
     ''' <summary>
-    ''' One entry per cycle number, so later passes can update its text, colour and dates.
+    ''' One entry per cycle (device, channel and number), so later passes can update its text,
+    ''' colour and dates.
     ''' </summary>
     Private Class LGMarqueurCycle
         Public LGMarqueur As Ralsaro.Controles.Graph.LGMarqueur

@@ -15,8 +15,8 @@ Public Class VuesTests
 
     Private Class AppareilLu
         Inherits Base.iMinilide
-        Public Sub New()
-            mNumeroSerie = 1080200115 : mNom = "Cuisine" : mTZ = "UTC0" : mDernierAcces = New Date(2030, 1, 1)
+        Public Sub New(numero_serie As Long)
+            mNumeroSerie = numero_serie : mNom = "Cuisine" : mTZ = "UTC0" : mDernierAcces = New Date(2030, 1, 1)
         End Sub
     End Class
 
@@ -60,10 +60,18 @@ Public Class VuesTests
         Dim rep As String = Path.Combine(Path.GetTempPath(), "iminilog_vues_" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(rep)
         Stockage.Init(Path.Combine(rep, "iMinilog.db"))
+        Return AjouterAppareil(1080200115, voies, series)
+    End Function
+
+    ''' <summary>
+    ''' Adds to the database a device of that serial number, its channels and their measures, as
+    ''' NouvelleBase does. Returns the channels.
+    ''' </summary>
+    Private Shared Function AjouterAppareil(numero_serie As Long, voies As VoieLue(), ParamArray series As Double()()) As List(Of Base.Voie)
         Dim nouveau As New iMinilide() With {.Adresse = "127.0.0.1"}
-        nouveau.CopieDepuis(New AppareilLu())
+        nouveau.CopieDepuis(New AppareilLu(numero_serie))
         nouveau.Enregistrer()
-        Dim im = CType(iMinilide.LesiMinilides().Single(), iMinilide)
+        Dim im = CType(iMinilide.LesiMinilides().Single(Function(x) x.NumeroSerie = numero_serie), iMinilide)
         Dim lues As New List(Of Voie)
         For Each vl In voies
             Dim v As New Voie(im)
@@ -211,6 +219,33 @@ Public Class VuesTests
             f.Show()
             Dim ligne = Cellules(Controle(Of ListView)(f, "LVCycles")).Single()
             Assert.Equal({"Lot 1", DateHeure(Jour.AddHours(10).AddMinutes(12)), DateHeure(Jour.AddHours(10).AddMinutes(55)), "43 minutes"}, {ligne(2), ligne(7), ligne(8), ligne(9)})
+        End Using
+    End Sub
+
+    ' One graph per channel of two devices, each with its alarm 1 and cycle 1: every marker is on
+    ' the graph of its own device's channel.
+    <Fact>
+    Public Sub LesMarqueursDeDeuxAppareilsSontSurLeGraphiqueDeLeurVoie()
+        Dim voies = NouvelleBase({New VoieLue(1, Base.Voie.eType.Temperature, Base.iMinilide.eEtat.Normal)}, {0, 3, 60, 4})
+        voies.AddRange(AjouterAppareil(1080200116, {New VoieLue(1, Base.Voie.eType.Temperature, Base.iMinilide.eEtat.Normal)}, {0, 5, 60, 6}))
+        For Each v As Voie In voies
+            Dim a As New Alarme()
+            a.CopieDepuis(New AlarmeLue(1, Jour.AddHours(10.2), Jour.AddHours(10.5), Date.MinValue))
+            a.SetiMinilide(New iMinilide(v.IdiMinilide))
+            Alarme.EnregistrerLesAlarmes(New List(Of Alarme) From {a})
+            Dim c As New Cycle()
+            c.CopieDepuis(New CycleLu(Jour.AddHours(10), Jour.AddHours(11)))
+            c.SetiMinilide(New iMinilide(v.IdiMinilide))
+            Cycle.EnregistrerLesCycles(New List(Of Cycle) From {c})
+        Next
+        Using f = Vue("FRMGraph", voies, Jour, Jour, True, True, Programme.GetType("iMinilog.FrmChoixCapteur+e_Mode_Superposition_Courbes").GetField("Aucune").GetValue(Nothing), False, False, -1, True)
+            f.Show()
+            Attendre(Function() Not CType(Champ(f, "mThreadChargementDesCourbes"), Threading.Thread).IsAlive)
+            Dim graphes = CType(Champ(f, "mLesGraph"), List(Of Ralsaro.Controles.Graph.SelviLin))
+            For Each nom In {"mLesLGMarqueursAlarmes", "mLesLGMarqueursCycles"}
+                Dim marqueurs = CType(Champ(f, nom), Collections.IEnumerable).Cast(Of Object)()
+                Assert.Equal(graphes.Cast(Of Object)(), marqueurs.Select(Function(m) m.GetType().GetField("SelviLin").GetValue(m)))
+            Next
         End Using
     End Sub
 
