@@ -457,21 +457,21 @@ Public Class FRMCycles6310
     End Sub
 
     Private mLesCycles As List(Of Ralsaro.iMinilog.Cycle)
-    Private mLesMesures As List(Of KeyValuePair(Of Integer, List(Of Mesure)))
+    Private mLesMesures As List(Of KeyValuePair(Of Voie, List(Of Mesure)))
     ''' <summary>
     ''' Loads the cycles and measures of every channel for the date range, using the time zone of
     ''' each channel's iMinilide. It then fills the list with one group per day.
     ''' </summary>
     Private Sub ChargerEtRemplirLesCycles()
         mLesCycles = New List(Of Ralsaro.iMinilog.Cycle)
-        mLesMesures = New List(Of KeyValuePair(Of Integer, List(Of Mesure)))
+        mLesMesures = New List(Of KeyValuePair(Of Voie, List(Of Mesure)))
         For Each v As Voie In mLesVoies
             Dim iMini As New iMinilide(v.IdiMinilide)
             Dim les_cycles = Cycle.GetLesCycles(v, mDateDebut, mDateFin, iMini.TZ)
             mLesCycles.AddRange(les_cycles)
 
             Dim les_mesures = Mesure.GetLesMesuresParDateHeure(v, mDateDebut, mDateFin, iMini.TZ)
-            mLesMesures.Add(New KeyValuePair(Of Integer, List(Of Mesure))(v.Numero, les_mesures))
+            mLesMesures.Add(New KeyValuePair(Of Voie, List(Of Mesure))(v, les_mesures))
 
         Next
         ' Sorting by start date and then reversing puts the newest cycle first. Each day then
@@ -489,12 +489,11 @@ Public Class FRMCycles6310
                 LVCycles.Groups.Add(groupe)
                 dateGroupe = c.DateHeureDebut.Date
             End If
-            ' The lookup matches on channel number only. When several entries share a number, the
-            ' last one is used. When no entry matches, the list stays empty and no crossing is
-            ' shown.
+            ' The cycle takes the measures of its own device and channel. When no entry matches,
+            ' the list stays empty and no crossing is shown.
             mesures = New List(Of Mesure)
-            For Each kvp As KeyValuePair(Of Integer, List(Of Mesure)) In mLesMesures
-                If kvp.Key = c.NumeroVoie Then
+            For Each kvp As KeyValuePair(Of Voie, List(Of Mesure)) In mLesMesures
+                If kvp.Key.IdiMinilide = DirectCast(c, Cycle).IdiMinilide AndAlso kvp.Key.Numero = c.NumeroVoie Then
                     mesures = kvp.Value
                 End If
             Next

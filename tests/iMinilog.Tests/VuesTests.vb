@@ -222,6 +222,24 @@ Public Class VuesTests
         End Using
     End Sub
 
+    ' Cycles 63/10 with the channels of two devices: the cycle still running on the first takes
+    ' the measures of its own device's channel, up to now.
+    <Fact>
+    Public Sub UnCycle6310EnCoursPrendLesMesuresDeSonAppareil()
+        Dim voies = NouvelleBase({New VoieLue(1, Base.Voie.eType.Temperature, Base.iMinilide.eEtat.Normal)},
+                                 {0, 75, 10, 65, 20, 55, 30, 40, 40, 20, 50, 12, 60, 8, 70, 5})
+        Dim c As New Cycle()
+        c.CopieDepuis(New CycleLu(Jour.AddHours(10), Date.MinValue))
+        c.SetiMinilide(New iMinilide(CType(voies(0), Voie).IdiMinilide))
+        Cycle.EnregistrerLesCycles(New List(Of Cycle) From {c})
+        voies.AddRange(AjouterAppareil(1080200116, {New VoieLue(1, Base.Voie.eType.Temperature, Base.iMinilide.eEtat.Normal)}, {0, 3, 70, 3}))
+        Using f = Vue("FRMCycles6310", voies, Jour, Jour.AddHours(23))
+            f.Show()
+            Dim ligne = Cellules(Controle(Of ListView)(f, "LVCycles")).Single()
+            Assert.Equal({"EN COURS", DateHeure(Jour.AddHours(10).AddMinutes(12)), DateHeure(Jour.AddHours(10).AddMinutes(55))}, {ligne(6), ligne(7), ligne(8)})
+        End Using
+    End Sub
+
     ' One graph per channel of two devices, each with its alarm 1 and cycle 1: every marker is on
     ' the graph of its own device's channel.
     <Fact>
