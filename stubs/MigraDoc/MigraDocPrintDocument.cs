@@ -74,6 +74,10 @@ namespace MigraDoc.Rendering.Printing
             base.OnEndPrint(e);
             if (mPages != null) mPages.Dispose();
             mPages = null;
+            // Mono's CUPS job reads its options from DefaultPageSettings after this: its PostScript
+            // sheets are already landscape, and a "landscape" option would turn them once more (the
+            // first sheet's page size change undoes that turn, the next sheets' does not).
+            DefaultPageSettings.Landscape = false;
         }
     }
 }

@@ -184,6 +184,48 @@ Public Class ExportTests
         End Try
     End Sub
 
+    ''' <summary>Runs a program to its end and returns what it wrote.</summary>
+    Private Shared Function Executer(programme_ As String, arguments As String) As String
+        Dim debut As New ProcessStartInfo(programme_, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p As Process = Process.Start(debut)
+            Dim sortie As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return sortie
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub ListeDesAlarmes_ImpressionPaysageSurChaqueFeuille()
+        ' The default printer is stubs/env.sh's cups-pdf queue, which writes its PDF files in ~/PDF.
+        Dim sortie As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Directory.CreateDirectory(sortie)
+        Dim avant As String() = Directory.GetFiles(sortie)
+        Dim alarmes As Form = Vue("FRMAlarmes", New List(Of Base.Voie) From {NouvelleBase()}, Jour, Jour.AddDays(1))
+        Try
+            Appeler(alarmes, "IFenetreImprimable", "Imprimer", New Drawing.Printing.PrinterSettings())
+        Finally
+            alarmes.Close()
+        End Try
+        Dim imprime As String = Nothing
+        For i As Integer = 1 To 240
+            imprime = Directory.GetFiles(sortie).Except(avant).FirstOrDefault()
+            If imprime IsNot Nothing AndAlso Executer("lpstat", "-o").Trim() = "" Then Exit For
+            Threading.Thread.Sleep(250)
+        Next
+        Dim feuilles As String = Fichier("")
+        Directory.CreateDirectory(feuilles)
+        Executer("gs", "-q -dSAFER -dBATCH -dNOPAUSE -sDEVICE=png16m -r20 -sOutputFile=""" & Path.Combine(feuilles, "%d.png") & """ """ & imprime & """")
+        Assert.True(Directory.GetFiles(feuilles).Length > 1)
+        ' Every sheet holds its landscape page upright: ink in its right quarter (the last columns
+        ' and the footer), which a page turned a quarter and cut leaves blank.
+        For Each feuille As String In Directory.GetFiles(feuilles)
+            Using image As New Drawing.Bitmap(feuille)
+                Assert.True(image.Width > image.Height)
+                Assert.True(Enumerable.Range(image.Width * 3 \ 4, image.Width \ 4).Any(Function(x) Enumerable.Range(0, image.Height).Any(Function(y) image.GetPixel(x, y).R < 128)), feuille)
+            End Using
+        Next
+    End Sub
+
     <Fact>
     Public Sub Constat_PdfRtfEtApercu()
         Dim parametres As Object = Activator.CreateInstance(Programme.GetType("iMinilog.FrmChoixCapteurConstats+sParametresCalculConstats"))
