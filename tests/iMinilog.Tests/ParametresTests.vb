@@ -181,7 +181,7 @@ Public Class ParametresTests
     ' The program started on a temporary database: each view gets a tab, a tab click brings its
     ' view forward, "close all" leaves the home window; the status bar shows a message on one line
     ' and in full on a click; a language is saved (SetCultureInfo, read back by GetCultureInfo) and
-    ' the main window is rebuilt with its menu item hidden.
+    ' the main window is rebuilt with its menu item hidden, its texts and messages in that language.
     <Fact>
     Public Sub FenetrePrincipale_OngletsToutFermerEtLangue()
         Dim chemin As String = Path.Combine(Path.GetTempPath(), "iMinilog-" & Guid.NewGuid.ToString("N") & ".db")
@@ -225,8 +225,15 @@ Public Class ParametresTests
                                   resultats.Add(Membre(Of ToolStripMenuItem)(principale, "EnglishToolStripMenuItem").Available)
                                   resultats.Add(Membre(Of ToolStripMenuItem)(principale, "FrenchToolStripMenuItem").Available)
                                   resultats.Add(principale.MdiChildren.Single() Is Appeler(principale, "GetFRMAccueil"))
+                                  For Each langue In {"FrenchToolStripMenuItem", "EnglishToolStripMenuItem", "FrenchToolStripMenuItem"}
+                                      Membre(Of ToolStripMenuItem)(principale, langue).PerformClick()
+                                      resultats.Add(Membre(Of ToolStripMenuItem)(principale, "FichierToolStripMenuItem").Text)
+                                      resultats.Add(ParametresTests.Programme.GetType("iMinilog.My.Resources.Resources").GetProperty("VOUS_DEVEZ_CHOISIR_AU_MOINS_UN_CAPTEUR", MEMBRES).GetValue(Nothing))
+                                  Next
                               End Sub)
-            Assert.Equal(New Object() {3, True, True, 1, True, 1, "en", False, True, True}, resultats)
+            Assert.Equal(New Object() {3, True, True, 1, True, 1, "en", False, True, True,
+                                       "&Fichier", "Vous devez choisir au moins un capteur", "&File", "You must choose at least one sensor",
+                                       "&Fichier", "Vous devez choisir au moins un capteur"}, resultats)
         Finally
             Appeler("Fonctions", "SetCultureInfo", "fr")
             Globalization.CultureInfo.DefaultThreadCurrentUICulture = culture
