@@ -479,9 +479,14 @@ Public Class LidePlanControleSimple2
     Private Sub Btn_Documentation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Btn_Documentation.Click
         Try
             ' The manual is looked up in a doc folder under the startup directory.
-            Dim pathDoc = Application.StartupPath.ToString & "\doc\" & My.Resources.NOM_PDF_DOCUMENTATION.ToString()
+            Dim pathDoc = Path.Combine(Application.StartupPath.ToString, "doc", My.Resources.NOM_PDF_DOCUMENTATION.ToString())
             If System.IO.File.Exists(pathDoc) Then
-                System.Diagnostics.Process.Start(pathDoc)
+                Try
+                    System.Diagnostics.Process.Start(pathDoc)
+                Catch ex As System.ComponentModel.Win32Exception
+                    ' Mono's shell start does not open a document: it goes to the desktop's opener.
+                    System.Diagnostics.Process.Start("xdg-open", ControlChars.Quote & pathDoc & ControlChars.Quote)
+                End Try
             Else
                 MessageBox.Show(New Form() With {.TopMost = True}, String.Format(My.Resources.ERREUR_DOCUMENTATION_NON_TROUVEE, ControlChars.Quote & My.Resources.NOM_PDF_DOCUMENTATION.ToString() & ControlChars.Quote), My.Resources.ERREUR, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
