@@ -153,6 +153,35 @@ Public Class PlanDeMasseTests
         File.WriteAllText(chemin, pdf.ToString, Encoding.ASCII)
     End Sub
 
+    ' The plan panel starts as a plan that is not modifiable: its edit buttons are off until
+    ' "Plan modifiable" is ticked.
+    <Fact>
+    Public Sub PanneauDuPlan_BoutonsDeModificationInactifsAuDepart()
+        Using panneau As New LidePlanControleSimple2
+            For Each nom In {"Btn_Enregistrer_Plan", "Btn_AfficherConfig", "Btn_SelectionZone", "Btn_EffacerSelection", "TB_TailleGrid",
+                             "Btn_Descendre_Ordre_Ecran", "Btn_Monter_Ordre_Ecran", "Btn_Supprimer_Plan", "Btn_Ajouter_Plan"}
+                Assert.False(panneau.Controls.Find(nom, True)(0).Enabled, nom)
+            Next
+        End Using
+    End Sub
+
+    ' The panel's Documentation button opens doc/Documentation.pdf beside the program: the build
+    ' puts it there, a PDF whose text (read by ghostscript) names the panel's parts, accents kept.
+    <Fact>
+    Public Sub Documentation_LivreeAvecLeProgramme()
+        Dim pdf = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "003_iMinilog", "src", "bin", "Debug", "doc", "Documentation.pdf")
+        Dim gs As New ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=txtwrite -sOutputFile=- """ & pdf & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
+        Dim texte As String
+        Using p = Process.Start(gs)
+            texte = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+        End Using
+        For Each partie In {"Zoom", "Plan modifiable", "Enregistrer le plan", "Écrans", "Objets", "Alarmes en cours", "sélection"}
+            Assert.Contains(partie, texte)
+        Next
+    End Sub
+
     <Fact>
     Public Sub FenetreConfiguration_SOuvreSurLObjetChoisi()
         Using f As New Form
