@@ -94,8 +94,8 @@ Partial Public Class FRMAccueil
 
                 For Each voie As Ralsaro.SQLite.iMinilog.Voie In miniLide.GetLesVoies
 
-                    ' Only the first PlanVoie matching a voie is used (see Exit For), so a voie
-                    ' gets at most one sensor icon.
+                    ' Every PlanVoie matching a voie gets its sensor icon: a pasted sensor is a
+                    ' row of its own for the same voie.
                     For Each planVoie As Ralsaro.SQLite.iMinilog.PlanVoie In LesVoies
 
                         If planVoie.IdIminilide = voie.IdiMinilide AndAlso
@@ -172,7 +172,6 @@ Partial Public Class FRMAccueil
                             End With
 
                             LidePlan2.LesPMCapteurs.Add(pmCapteur)
-                            Exit For
 
                         End If
 

@@ -103,6 +103,34 @@ Public Class PlanTests
         End Try
     End Sub
 
+    ' A sensor copied (its right-click Copier) and pasted on another screen is a plan row of its
+    ' own for the same channel: saved, it comes back with the first at the next start.
+    <Fact>
+    Public Sub UnCapteurColleSurUnAutreEcranRevientAuDemarrage()
+        Dim accueil As Form = NouvelAccueil(Path.Combine(Path.GetTempPath(), "iminilog_plan_" & Guid.NewGuid.ToString("N"), "iMinilog.db"))
+        Dim plan = CType(Controle(accueil, "LidePlan2"), LidePlan2)
+        For n = 1 To 2
+            plan.AjouterEcran(New PMEcran2 With {.NumEcran = n, .Titre = "Salle " & n, .Tag = New PlanEcran With {.Numero = n, .Ordre = n, .Titre = "Salle " & n}})
+        Next
+        Dim capteur As New PMCapteur2 With {.NumEcran = 1, .Titre = "Frigo", .Taille = 80,
+                                            .Tag = New PlanVoie With {.Id = -1, .IdIminilide = CType(iMinilide.LesiMinilides().Single(), iMinilide).Id, .NumeroVoie = 2}}
+        plan.LesPMCapteurs.Add(capteur)
+        plan.PressePapier = New List(Of Object) From {capteur}
+        plan.ChangerEcranEnCours(2)
+        plan.Coller()
+        Appeler(accueil, "EnregistrerPlan", plan)
+        accueil.Dispose()
+
+        accueil = NouvelAccueil(Nothing)
+        plan = CType(Controle(accueil, "LidePlan2"), LidePlan2)
+        Appeler(accueil, "GenererPlan")
+        Try
+            Assert.Equal({"Frigo 1", "Frigo 2"}, plan.LesPMCapteurs.Select(Function(c) c.Titre & " " & c.NumEcran).OrderBy(Function(t) t))
+        Finally
+            accueil.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub LaLicencePlanResteRefuseeAvecOuSansCle()
         Dim accueil As Form = NouvelAccueil(Path.Combine(Path.GetTempPath(), "iminilog_plan_" & Guid.NewGuid.ToString("N"), "iMinilog.db"))
