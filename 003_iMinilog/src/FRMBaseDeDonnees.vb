@@ -172,7 +172,7 @@ Public Class FRMBaseDeDonnees
                 nomdossier = nomdossier.Substring(2)
             End If
 
-            Dim nomdossier_pm As String = nomdossier & "\PM\"
+            Dim nomdossier_pm As String = Path.Combine(nomdossier, "PM") & Path.DirectorySeparatorChar
 
             ' If the PM folder does not exist, its parent folder is opened instead.
             If Directory.Exists(nomdossier_pm) Then

@@ -40,7 +40,7 @@ Public Class FRMContact
 
     Private Sub LLPortail_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LLPortail.LinkClicked
         Try
-            Process.Start(ADRESSE_PORTAIL)
+            OuvrirAdresse(ADRESSE_PORTAIL)
         Catch ex As Exception
             AfficherMessageErreur(My.Resources.IMPOSIBLE_OUVRIR_LIEN & " " & ADRESSE_PORTAIL, ex, True)
         End Try

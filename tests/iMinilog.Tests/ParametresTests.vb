@@ -118,6 +118,58 @@ Public Class ParametresTests
         Assert.True(File.Exists(Path.Combine(rep, "1080200115_1", "2.db")))
     End Sub
 
+    ' "Plan de masse" Ouvrir of the database window gives Explorer (a script on PATH in its place)
+    ' the PM folder beside the database.
+    <Fact>
+    Public Sub BaseDeDonnees_OuvrirLeDossierDuPlan()
+        Dim rep As String = Path.Combine(Path.GetTempPath(), "iminilog_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Path.Combine(rep, "PM"))
+        Stockage.Init(Path.Combine(rep, "iMinilog.db"))
+        Using garde = Repondre(New List(Of Integer)), explorateur As New Ouvreur("explorer.exe"), f = Fenetre("FRMBaseDeDonnees")
+            f.Show()
+            Controle(Of Button)(f, "BtnOuvrirRepertoirePlan").PerformClick()
+            Assert.Equal(Path.Combine(rep, "PM") & Path.DirectorySeparatorChar, explorateur.Recu())
+        End Using
+    End Sub
+
+    ' The Contact window's portal link goes to the desktop's opener (a script on PATH).
+    <Fact>
+    Public Sub Contact_LeLienDuPortailVaALOuvreur()
+        Using garde = Repondre(New List(Of Integer)), ouvreur As New Ouvreur("xdg-open"), f = Fenetre("FRMContact")
+            f.Show()
+            Appeler(f, "LLPortail_LinkClicked", Nothing, New LinkLabelLinkClickedEventArgs(Nothing))
+            Assert.Equal("http://portail-capteurs.example/", ouvreur.Recu())
+        End Using
+    End Sub
+
+    ' A script named nom, first on PATH while it lives, in place of a program of the system: it
+    ' writes the arguments it is started with to a file, which Recu reads (waiting up to 10 s).
+    Private Class Ouvreur : Implements IDisposable
+        Private ReadOnly mRep As String = Path.Combine(Path.GetTempPath(), "iminilog_" & Guid.NewGuid.ToString("N"))
+        Private ReadOnly mPath As String = Environment.GetEnvironmentVariable("PATH")
+
+        Public Sub New(nom As String)
+            Directory.CreateDirectory(mRep)
+            File.WriteAllText(Path.Combine(mRep, nom), "#!/bin/sh" & vbLf & "echo ""$@"" > '" & mRep & "/recu.tmp' && mv '" & mRep & "/recu.tmp' '" & mRep & "/recu'" & vbLf)
+            Process.Start("chmod", "+x " & Path.Combine(mRep, nom)).WaitForExit()
+            Environment.SetEnvironmentVariable("PATH", mRep & ":" & mPath)
+        End Sub
+
+        Public Function Recu() As String
+            Dim fichier As String = Path.Combine(mRep, "recu")
+            Dim limite As DateTime = Now.AddSeconds(10)
+            While Not File.Exists(fichier) AndAlso Now < limite
+                Application.DoEvents()
+                Thread.Sleep(100)
+            End While
+            Return If(File.Exists(fichier), File.ReadAllText(fichier).Trim(), "")
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Environment.SetEnvironmentVariable("PATH", mPath)
+        End Sub
+    End Class
+
     ' The products window on the stand-in device: a product added with the automatic code, the list
     ' exported to CSV (";", UTF-8 with a BOM) and imported back in the program's own format, then
     ' only the rows left by the filter sent to the device; an unsent change asks before closing.
