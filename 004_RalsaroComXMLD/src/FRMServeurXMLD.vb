@@ -51,11 +51,13 @@ Public Class FRMServeurXMLD
 
 #Region "Méthodes privées"
     Private Sub DefinirMoins()
-        'Montrer ou cacher le GroupBox
-        GBSites.Hide()
-
+        ' The group shrinks with the form before it is hidden: Mono lays out no hidden control,
+        ' and would anchor the group from its full height when it is first shown.
         'Modifier la hauteur
         Me.Height = HAUTEUR_MOINS
+
+        'Montrer ou cacher le GroupBox
+        GBSites.Hide()
 
         'Changer le bouton en "Plus ..."
         BTNPlusMoins.Text = "Plus..."

@@ -66,6 +66,32 @@ Public Class ControlesXMLDTests
         End Using
     End Sub
 
+    ' FRMServeurXMLD opens collapsed with no saved server and expanded with one (its list, as the
+    ' constructor fills it): "Plus..." then shows the sites with Ajouter and Retirer in the group and
+    ' Valider and Fermer below it, as the window opened expanded does.
+    <Fact>
+    Public Sub FRMServeurXMLD_PlusLaisseLesBoutonsVisibles()
+        For Each enregistre In {False, True}
+            Using f As New FRMServeurXMLD
+                Dim sites = DirectCast(f.Controls.Find("LVSites", True)(0), ListView)
+                sites.Items.Clear()
+                If enregistre Then sites.Items.Add(New ListViewItem({"Site", "http://127.0.0.1/", "7"}))
+                f.Show()
+                If Not enregistre Then DirectCast(f.Controls.Find("BTNPlusMoins", True)(0), Button).PerformClick()
+                Dim groupe = f.Controls.Find("GBSites", True)(0)
+                Assert.True(groupe.Visible)
+                For Each nom In {"BTNAjouterSite", "BTNRetirerSite"}
+                    Assert.True(f.Controls.Find(nom, True)(0).Bottom <= groupe.ClientSize.Height, nom)
+                Next
+                For Each nom In {"BTNValider", "BTNFermer"}
+                    Dim b = f.Controls.Find(nom, True)(0)
+                    Assert.True(groupe.Bottom <= b.Top AndAlso b.Bottom <= f.ClientSize.Height, nom)
+                Next
+                f.Close()
+            End Using
+        Next
+    End Sub
+
     ''' <summary>
     ''' HTTP server on 127.0.0.1 (free port): answers each request with the next (Content-Type, body) pair.
     ''' </summary>
