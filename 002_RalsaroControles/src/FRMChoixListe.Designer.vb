@@ -80,7 +80,7 @@ Partial Class FRMChoixListe
         Me.BTNAnnuler.Name = "BTNAnnuler"
         Me.BTNAnnuler.Size = New System.Drawing.Size(100, 30)
         Me.BTNAnnuler.TabIndex = 1
-        Me.BTNAnnuler.Text = "Annuler"
+        Me.BTNAnnuler.Text = My.Resources.Resources.CANCEL
         Me.BTNAnnuler.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.BTNAnnuler.UseVisualStyleBackColor = True
         '
@@ -91,7 +91,7 @@ Partial Class FRMChoixListe
         Me.BTNValider.Name = "BTNValider"
         Me.BTNValider.Size = New System.Drawing.Size(100, 30)
         Me.BTNValider.TabIndex = 0
-        Me.BTNValider.Text = "Valider"
+        Me.BTNValider.Text = My.Resources.Resources.TEXTE_VALIDER
         Me.BTNValider.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.BTNValider.UseVisualStyleBackColor = True
         '

@@ -202,15 +202,15 @@ Partial Public Class FRMAccueil
             If cycle_splite.Length = 3 Then
                 str_libelle = cycle_splite(0)
                 If cycle_splite(1).Length > 0 Then
-                    str_demarrage_par = " " & My.Resources.DEMARRE_PAR & " " & cycle_splite(1)
+                    str_demarrage_par = " Démarré par " & cycle_splite(1)
                 End If
                 If cycle_splite(2).Length > 0 Then
-                    str_fin_par = " " & My.Resources.TERMINE_PAR & " " & cycle_splite(2)
+                    str_fin_par = " Terminé par " & cycle_splite(2)
                 End If
             ElseIf cycle_splite.Length = 2 Then
                 str_libelle = cycle_splite(0)
                 If cycle_splite(1).Length > 0 Then
-                    str_demarrage_par = " " & My.Resources.DEMARRE_PAR & " " & cycle_splite(1)
+                    str_demarrage_par = " Démarré par " & cycle_splite(1)
                 End If
             End If
 

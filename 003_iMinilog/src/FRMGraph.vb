@@ -1360,15 +1360,15 @@ Public Class FRMGraph
                 If tab_libelle.Length = 3 Then
                     libelle_cycle = tab_libelle(0)
                     If tab_libelle(1).Length > 0 Then
-                        libelle_start = System.Environment.NewLine & My.Resources.DEMARRE_PAR & " " & tab_libelle(1)
+                        libelle_start = System.Environment.NewLine & "Démarré par " & tab_libelle(1)
                     End If
                     If tab_libelle(2).Length > 0 Then
-                        libelle_end = System.Environment.NewLine & My.Resources.TERMINE_PAR & " " & tab_libelle(2)
+                        libelle_end = System.Environment.NewLine & "Terminé par " & tab_libelle(2)
                     End If
                 ElseIf tab_libelle.Length = 2 Then
                     libelle_cycle = tab_libelle(0)
                     If tab_libelle(1).Length > 0 Then
-                        libelle_start = System.Environment.NewLine & My.Resources.DEMARRE_PAR & " " & tab_libelle(1)
+                        libelle_start = System.Environment.NewLine & "Démarré par " & tab_libelle(1)
                     End If
                 End If
                 marqueur.Texte &= vbNewLine & libelle_cycle & libelle_start & libelle_end
@@ -1406,15 +1406,15 @@ Public Class FRMGraph
                     If tab_libelle.Length = 3 Then
                         libelle_cycle = tab_libelle(0)
                         If tab_libelle(1).Length > 0 Then
-                            libelle_start = System.Environment.NewLine & My.Resources.DEMARRE_PAR & " " & tab_libelle(1)
+                            libelle_start = System.Environment.NewLine & "Démarré par " & tab_libelle(1)
                         End If
                         If tab_libelle(2).Length > 0 Then
-                            libelle_end = System.Environment.NewLine & My.Resources.TERMINE_PAR & " " & tab_libelle(2)
+                            libelle_end = System.Environment.NewLine & "Terminé par " & tab_libelle(2)
                         End If
                     ElseIf tab_libelle.Length = 2 Then
                         libelle_cycle = tab_libelle(0)
                         If tab_libelle(1).Length > 0 Then
-                            libelle_start = System.Environment.NewLine & My.Resources.DEMARRE_PAR & " " & tab_libelle(1)
+                            libelle_start = System.Environment.NewLine & "Démarré par " & tab_libelle(1)
                         End If
                     End If
                     ' Same ";" split as on creation. Here the parts are joined with " : " instead

@@ -75,6 +75,15 @@ Namespace My.Resources
         End Property
         
         '''<summary>
+        '''  Recherche une chaîne localisée semblable à Valider
+        '''</summary>
+        Friend ReadOnly Property TEXTE_VALIDER() As String
+            Get
+                Return ResourceManager.GetString("TEXTE_VALIDER", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
         '''  Recherche une ressource localisée de type System.Drawing.Bitmap.
         '''</summary>
         Friend ReadOnly Property cross() As System.Drawing.Bitmap
