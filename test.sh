@@ -1,7 +1,9 @@
 #!/usr/bin/env bash
 # Builds the whole solution and runs the xunit tests under Mono (Xvfb for the Forms). Each test class
 # runs in a Mono process of its own, since Mono's X11 driver is shared by every window thread of a
-# process; a class that runs longer than 10 minutes counts as failed. Arguments go to the xunit runner.
+# process; a class that runs longer than 5 minutes counts as failed. A class whose process gives no
+# result (Mono now and then hangs unloading the test domain after the last test) runs once more.
+# Arguments go to the xunit runner.
 set -o pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
@@ -12,10 +14,13 @@ classes=$(grep -ho '^Public Class [A-Za-z]*Tests' tests/iMinilog.Tests/*.vb | se
 passed=0; failed=0
 for c in $classes; do
   log=$(mktemp)
-  timeout 600 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" tests/iMinilog.Tests/bin/Debug/iMinilog.Tests.dll \
-    -noshadow -parallel none -class "$c" "$@" 2>&1 | tee "$log"
-  rc=$?
-  total=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' "$log" | tail -1)
+  for try in 1 2; do
+    timeout 300 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" tests/iMinilog.Tests/bin/Debug/iMinilog.Tests.dll \
+      -noshadow -parallel none -class "$c" "$@" 2>&1 | tee "$log"
+    rc=$?
+    total=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' "$log" | tail -1)
+    [ -n "$total" ] && break
+  done
   rm -f "$log"
   if [ -z "$total" ]; then echo "$c: no result (exit $rc)"; failed=$((failed + 1)); continue; fi
   t=$(echo "$total" | sed -E 's/Total: ([0-9]+).*/\1/'); e=$(echo "$total" | sed -E 's/.*Errors: ([0-9]+).*/\1/')
