@@ -26,7 +26,7 @@ Public Class FRMBaseDeDonnees
         TXTCheminFichierBD.Text = Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, False)
         ' Plan images are expected in a PM subfolder next to the file given by
         ' CheminFichierDB(Nothing, True).
-        TXTCheminFicherImagePlan.Text = Path.GetDirectoryName(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, True)) & "\PM\"
+        TXTCheminFicherImagePlan.Text = Path.Combine(Path.GetDirectoryName(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, True)), "PM") & Path.DirectorySeparatorChar
 
         Dim inf As New FileInfo(Ralsaro.SQLite.iMinilog.iMinilog.CheminFichierDB(Nothing, False))
         ' The overall total also includes the main database file.

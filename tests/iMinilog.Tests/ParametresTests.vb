@@ -118,8 +118,8 @@ Public Class ParametresTests
         Assert.True(File.Exists(Path.Combine(rep, "1080200115_1", "2.db")))
     End Sub
 
-    ' "Plan de masse" Ouvrir of the database window gives Explorer (a script on PATH in its place)
-    ' the PM folder beside the database.
+    ' The database window shows the PM folder beside the database, and its "Plan de masse" Ouvrir
+    ' gives it to Explorer (a script on PATH in its place).
     <Fact>
     Public Sub BaseDeDonnees_OuvrirLeDossierDuPlan()
         Dim rep As String = Path.Combine(Path.GetTempPath(), "iminilog_" & Guid.NewGuid.ToString("N"))
@@ -127,6 +127,7 @@ Public Class ParametresTests
         Stockage.Init(Path.Combine(rep, "iMinilog.db"))
         Using garde = Repondre(New List(Of Integer)), explorateur As New Ouvreur("explorer.exe"), f = Fenetre("FRMBaseDeDonnees")
             f.Show()
+            Assert.Equal(Path.Combine(rep, "PM") & Path.DirectorySeparatorChar, Controle(Of TextBox)(f, "TXTCheminFicherImagePlan").Text)
             Controle(Of Button)(f, "BtnOuvrirRepertoirePlan").PerformClick()
             Assert.Equal(Path.Combine(rep, "PM") & Path.DirectorySeparatorChar, explorateur.Recu())
         End Using
