@@ -396,14 +396,7 @@ Public Class AccueilAppareilsTests
     ' browser" button hands the page's address to the system's opener (here a script on PATH).
     <Fact>
     Public Sub PageWeb_NavigateurExterneRecoitLAdresse()
-        Dim rep As String = Path.Combine(Path.GetTempPath(), "iminilog_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(rep)
-        Dim recu As String = Path.Combine(rep, "url")
-        File.WriteAllText(Path.Combine(rep, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > '" & recu & "'" & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(rep, "xdg-open")).WaitForExit()
-        Dim chemin As String = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", rep & ":" & chemin)
-        Try
+        Using ouvreur As New Ouvreur("xdg-open")
             Dim im As New Stockage.iMinilide()
             im.Adresse = mAppareils.Adresse
             Dim type As Type = Programme.GetType("iMinilog.FRMPageWeb")
@@ -413,10 +406,8 @@ Public Class AccueilAppareilsTests
                                         Controle(Of Button)(f, "BTNOuvrirNavigateurExterne").PerformClick()
                                         f.Close()
                                     End Sub)
-            Assert.True(Attendre(Function() File.ReadAllText(recu).Trim() = "http://" & mAppareils.Adresse & "/?configuration_iminilide", 10))
-        Finally
-            Environment.SetEnvironmentVariable("PATH", chemin)
-        End Try
+            Assert.Equal("http://" & mAppareils.Adresse & "/?configuration_iminilide", ouvreur.Recu())
+        End Using
     End Sub
 
 End Class

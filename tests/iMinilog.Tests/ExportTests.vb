@@ -184,16 +184,6 @@ Public Class ExportTests
         End Try
     End Sub
 
-    ''' <summary>Runs a program to its end and returns what it wrote.</summary>
-    Private Shared Function Executer(programme_ As String, arguments As String) As String
-        Dim debut As New ProcessStartInfo(programme_, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p As Process = Process.Start(debut)
-            Dim sortie As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return sortie
-        End Using
-    End Function
-
     <Fact>
     Public Sub ListeDesAlarmes_ImpressionPaysageSurChaqueFeuille()
         ' The default printer is stubs/env.sh's cups-pdf queue, which writes its PDF files in ~/PDF.

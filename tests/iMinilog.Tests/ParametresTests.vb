@@ -143,34 +143,6 @@ Public Class ParametresTests
         End Using
     End Sub
 
-    ' A script named nom, first on PATH while it lives, in place of a program of the system: it
-    ' writes the arguments it is started with to a file, which Recu reads (waiting up to 10 s).
-    Private Class Ouvreur : Implements IDisposable
-        Private ReadOnly mRep As String = Path.Combine(Path.GetTempPath(), "iminilog_" & Guid.NewGuid.ToString("N"))
-        Private ReadOnly mPath As String = Environment.GetEnvironmentVariable("PATH")
-
-        Public Sub New(nom As String)
-            Directory.CreateDirectory(mRep)
-            File.WriteAllText(Path.Combine(mRep, nom), "#!/bin/sh" & vbLf & "echo ""$@"" > '" & mRep & "/recu.tmp' && mv '" & mRep & "/recu.tmp' '" & mRep & "/recu'" & vbLf)
-            Process.Start("chmod", "+x " & Path.Combine(mRep, nom)).WaitForExit()
-            Environment.SetEnvironmentVariable("PATH", mRep & ":" & mPath)
-        End Sub
-
-        Public Function Recu() As String
-            Dim fichier As String = Path.Combine(mRep, "recu")
-            Dim limite As DateTime = Now.AddSeconds(10)
-            While Not File.Exists(fichier) AndAlso Now < limite
-                Application.DoEvents()
-                Thread.Sleep(100)
-            End While
-            Return If(File.Exists(fichier), File.ReadAllText(fichier).Trim(), "")
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Environment.SetEnvironmentVariable("PATH", mPath)
-        End Sub
-    End Class
-
     ' The products window on the stand-in device: a product added with the automatic code, the list
     ' exported to CSV (";", UTF-8 with a BOM) and imported back in the program's own format, then
     ' only the rows left by the filter sent to the device; an unsent change asks before closing.

@@ -170,13 +170,7 @@ Public Class PlanDeMasseTests
     <Fact>
     Public Sub Documentation_LivreeAvecLeProgramme()
         Dim pdf = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "003_iMinilog", "src", "bin", "Debug", "doc", "Documentation.pdf")
-        Dim gs As New ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=txtwrite -sOutputFile=- """ & pdf & """") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
-        Dim texte As String
-        Using p = Process.Start(gs)
-            texte = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-        End Using
+        Dim texte As String = Executer("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=txtwrite -sOutputFile=- """ & pdf & """")
         For Each partie In {"Zoom", "Plan modifiable", "Enregistrer le plan", "Écrans", "Objets", "Alarmes en cours", "sélection"}
             Assert.Contains(partie, texte)
         Next
