@@ -599,13 +599,12 @@ Public Class PMCapteur2
             End If
             ' The title font scales with the rounded width of pm.ZoneADessiner. A width of 100
             ' gives a factor of 1, 50 gives 1.5 and 150 gives 0.5. A width of 200 gives a
-            ' factor of 0, and anything above 200 gives a negative size. Without a drawing
-            ' zone the width counts as 100.
+            ' factor of 0, and anything above 200 gives a negative size: the title is then left
+            ' out. Without a drawing zone the width counts as 100.
             Dim fontSizeInPoints As Single = mPoliceTitre.SizeInPoints * ((100 - ratioZoom) / 100D + 1)
-            Dim fontTexte As New Drawing.Font(mPoliceTitre.FontFamily, fontSizeInPoints, mPoliceTitre.Style, GraphicsUnit.Pixel)
-
-            Dim tailleTexte As SizeF = pm.Graphics.MeasureString(texte, fontTexte)
-            If fontTexte.SizeInPoints > 0 Then
+            If fontSizeInPoints > 0 Then
+                Dim fontTexte As New Drawing.Font(mPoliceTitre.FontFamily, fontSizeInPoints, mPoliceTitre.Style, GraphicsUnit.Pixel)
+                Dim tailleTexte As SizeF = pm.Graphics.MeasureString(texte, fontTexte)
                 ' The title is centred on the box along the side it touches, then pushed out
                 ' past the contour and the border. Take a 40x40 box at (100, 100), 60x30 text,
                 ' a contour of 5 and a border of 1. In Bas position, X = 100 + (40 - 60) / 2 =
@@ -879,12 +878,11 @@ Public Class PMCapteur2
             ratioZoom = DoubleToIntegerProche(pm.ZoneADessiner.Width)
         End If
         Dim fontSizeInPoints As Single = mPoliceTitre.SizeInPoints * ((100 - ratioZoom) / 100 + 1)
-        Dim fontTexte As New Drawing.Font(mPoliceTitre.FontFamily, fontSizeInPoints, mPoliceTitre.Style, GraphicsUnit.Pixel)
-
-        ' TextRenderer returns an integer Size, so width and height go into the rectangle
-        ' without rounding.
-        Dim tailleTexte As Size = System.Windows.Forms.TextRenderer.MeasureText(texte, fontTexte)
-        If fontTexte.SizeInPoints > 0 Then
+        If fontSizeInPoints > 0 Then
+            Dim fontTexte As New Drawing.Font(mPoliceTitre.FontFamily, fontSizeInPoints, mPoliceTitre.Style, GraphicsUnit.Pixel)
+            ' TextRenderer returns an integer Size, so width and height go into the rectangle
+            ' without rounding.
+            Dim tailleTexte As Size = System.Windows.Forms.TextRenderer.MeasureText(texte, fontTexte)
             Dim decalageX As Single = (rect.Width - tailleTexte.Width) / 2
             Dim decalageY As Single = (rect.Height - tailleTexte.Height) / 2
             Select Case mPositionTitre

@@ -26,7 +26,7 @@ Partial Public Class FRMAccueil
 
     ''' <summary>
     ''' The save button is disabled first, so it stays off even if a later step throws, because
-    ''' exceptions are swallowed. Every object is written before the queued deletions run.
+    ''' exceptions are swallowed. The queued deletions run before every object is written.
     ''' </summary>
     Private Sub EnregistrerPlan(sender As Object) Handles LidePlan2.EnregistrerPlan
         Try
@@ -42,23 +42,9 @@ Partial Public Class FRMAccueil
             End If
 
 
-            ' Each PMEcran2.Tag must hold its PlanEcran, and each PMCapteur2.Tag its PlanVoie. A
-            ' wrong Tag makes DirectCast throw and silently ends the whole save.
-            For Each pm_e As PMEcran2 In lp.LesPMEcrans
-                Dim p_ecran As PlanEcran = DirectCast(pm_e.Tag, PlanEcran)
-                ' ajout de l'écran à jour dans la base
-                MettreAJourPlanEcranDepuisPMEcran(p_ecran, pm_e)
-            Next
-
-            For Each pm_c As PMCapteur2 In lp.LesPMCapteurs
-                Dim p_voie As PlanVoie = DirectCast(pm_c.Tag, PlanVoie)
-                MettreAJourPlanVoieDepuisPMCapteur(p_voie, pm_c)
-
-            Next
-
-
-            ' Deletions run after the updates above and are taken from the queue filled by the
-            ' delete handlers. Objects that are neither PMEcran2 nor PMCapteur2 are ignored.
+            ' Deletions run before the updates below, since a screen is deleted by its number and
+            ' a new screen may have taken it. They are taken from the queue filled by the delete
+            ' handlers. Objects that are neither PMEcran2 nor PMCapteur2 are ignored.
             For Each _objet As Object In mListeDesSuppressionDuPlan
                 Select Case _objet.GetType()
                     Case GetType(PMEcran2)
@@ -80,6 +66,21 @@ Partial Public Class FRMAccueil
             ' The queue is emptied once it has been applied, so a later save does not delete the
             ' same records again.
             mListeDesSuppressionDuPlan.Clear()
+
+            ' Each PMEcran2.Tag must hold its PlanEcran, and each PMCapteur2.Tag its PlanVoie. A
+            ' wrong Tag makes DirectCast throw and silently ends the whole save.
+            For Each pm_e As PMEcran2 In lp.LesPMEcrans
+                Dim p_ecran As PlanEcran = DirectCast(pm_e.Tag, PlanEcran)
+                ' ajout de l'écran à jour dans la base
+                MettreAJourPlanEcranDepuisPMEcran(p_ecran, pm_e)
+            Next
+
+            For Each pm_c As PMCapteur2 In lp.LesPMCapteurs
+                Dim p_voie As PlanVoie = DirectCast(pm_c.Tag, PlanVoie)
+                MettreAJourPlanVoieDepuisPMCapteur(p_voie, pm_c)
+
+            Next
+
 
             SupprimerImageNonUtiliseeSurLePlan()
 

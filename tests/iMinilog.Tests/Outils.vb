@@ -3,8 +3,8 @@ Imports System.Text
 Imports System.Threading
 Imports System.Windows.Forms
 
-' What several test classes need of the system: a program run to its end, and a program of the
-' system replaced by a script that records how it is started.
+' What several test classes need of the system: a program run to its end, the program's dialogs
+' answered, and a program of the system replaced by a script that records how it is started.
 Friend Module Outils
 
     ''' <summary>Runs a program to its end and returns what it wrote (UTF-8).</summary>
@@ -15,6 +15,27 @@ Friend Module Outils
             p.WaitForExit()
             Return sortie
         End Using
+    End Function
+
+    ' Answers each message box with its first button (OK, Yes) and counts them; hands a dialog of
+    ' the type named to remplir. After 20 s every dialog is closed, so a failure never blocks.
+    Friend Function Repondre(messages As List(Of Integer), Optional dialogue As String = "", Optional remplir As Action(Of Form) = Nothing) As IDisposable
+        Dim t As New Windows.Forms.Timer() With {.Interval = 200}
+        Dim limite As DateTime = Now.AddSeconds(20)
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If Now > limite AndAlso f.Modal Then
+                                       f.BeginInvoke(New Action(AddressOf f.Close))
+                                   ElseIf f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                                       messages.Add(1)
+                                       f.Controls.OfType(Of Button)().First().PerformClick()
+                                   ElseIf f.GetType().Name = dialogue AndAlso f.Visible Then
+                                       remplir(f)
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return t
     End Function
 
 End Module

@@ -42,27 +42,6 @@ Public Class ParametresTests
         Return Controle(Of ListView)(f, "LVProduits").Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.SubItems(1).Text).ToArray()
     End Function
 
-    ' Answers each message box with its first button (OK, Yes) and counts them; hands a dialog of
-    ' the type named to remplir. After 20 s every dialog is closed, so a failure never blocks.
-    Private Shared Function Repondre(messages As List(Of Integer), Optional dialogue As String = "", Optional remplir As Action(Of Form) = Nothing) As IDisposable
-        Dim t As New Windows.Forms.Timer() With {.Interval = 200}
-        Dim limite As DateTime = Now.AddSeconds(20)
-        AddHandler t.Tick, Sub()
-                               For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If Now > limite AndAlso f.Modal Then
-                                       f.BeginInvoke(New Action(AddressOf f.Close))
-                                   ElseIf f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                                       messages.Add(1)
-                                       f.Controls.OfType(Of Button)().First().PerformClick()
-                                   ElseIf f.GetType().Name = dialogue AndAlso f.Visible Then
-                                       remplir(f)
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
     Private Shared Sub ExecuterSQL(chemin As String, sql As String)
         Using c As New SQLiteConnection("Data Source=" & chemin)
             c.Open()

@@ -76,6 +76,23 @@ Public Class PlanDeMasseTests
         End Using
     End Sub
 
+    ' A screen whose background is much taller than the control first shows zoomed out (its view
+    ' over 200 wide): every sensor is drawn there, and a title too small to draw is left out.
+    <Fact>
+    Public Sub Plan_ZoomArriereDessineTousLesCapteursSansTitre()
+        Using f As New Form
+            Dim lp = NouveauPlan(f)
+            lp.AjouterEcran(New PMEcran2 With {.NumEcran = 3, .Titre = "Serre", .ImageFond = New Bitmap(2000, 1412)})
+            lp.LesPMCapteurs.Add(New PMCapteur2 With {.NumEcran = 3, .Titre = "Frigo", .Position = New PointF(30, 30), .Taille = 100, .CouleurFond = Color.Red})
+            lp.LesPMCapteurs.Add(New PMCapteur2 With {.NumEcran = 3, .Titre = "Four", .Position = New PointF(70, 70), .Taille = 100, .CouleurFond = Color.Blue})
+            lp.ChangerEcranEnCours(3)
+            Assert.InRange(lp.ZoneADessiner.Width, 200, 1000)
+            Assert.True(Compter(lp, Color.Red) > 0)
+            Assert.True(Compter(lp, Color.Blue) > 0)
+            Assert.Equal(RectangleF.Empty, lp.LesPMCapteurs(3).GetRectangleTexte(lp))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Plan_CopierCollerUnCapteurSurUnAutreEcran()
         Using f As New Form

@@ -131,6 +131,38 @@ Public Class PlanTests
         End Try
     End Sub
 
+    ' Écrans: a screen added and deleted, then "Serre RDC" added with a sensor (it takes the
+    ' deleted screen's number) and the plan saved: the new screen and its sensor come back at the
+    ' next start.
+    <Fact>
+    Public Sub UnEcranAjouteApresUneSuppressionRevientAuDemarrage()
+        Dim accueil As Form = NouvelAccueil(Path.Combine(Path.GetTempPath(), "iminilog_plan_" & Guid.NewGuid.ToString("N"), "iMinilog.db"))
+        Dim plan = CType(Controle(accueil, "LidePlan2"), LidePlan2)
+        Dim noms As New Queue(Of String)({"Provisoire", "Serre RDC"})
+        Using garde = Repondre(New List(Of Integer), "FRMAjouterEcran", Sub(d)
+                                                                           d.GetType().GetProperty("Nom").SetValue(d, noms.Dequeue())
+                                                                           CType(Controle(d, "BTNValider"), Button).PerformClick()
+                                                                       End Sub)
+            Appeler(accueil, "AjouterEcran", plan)
+            Appeler(accueil, "SupprimerEcran", plan, plan.GetEcranEnCours)
+            Appeler(accueil, "AjouterEcran", plan)
+        End Using
+        plan.LesPMCapteurs.Add(New PMCapteur2 With {.NumEcran = plan.GetEcranEnCours.NumEcran, .Titre = "Frigo", .Taille = 80,
+                               .Tag = New PlanVoie With {.Id = -1, .IdIminilide = CType(iMinilide.LesiMinilides().Single(), iMinilide).Id, .NumeroVoie = 1}})
+        Appeler(accueil, "EnregistrerPlan", plan)
+        accueil.Dispose()
+
+        accueil = NouvelAccueil(Nothing)
+        plan = CType(Controle(accueil, "LidePlan2"), LidePlan2)
+        Appeler(accueil, "GenererPlan")
+        Try
+            Assert.Equal({"Serre RDC"}, plan.LesPMEcrans.Where(Function(e) e.NumEcran <> -2).Select(Function(e) e.Titre))
+            Assert.Equal(plan.LesPMEcrans.Last().NumEcran, plan.LesPMCapteurs.Single().NumEcran)
+        Finally
+            accueil.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub LaLicencePlanResteRefuseeAvecOuSansCle()
         Dim accueil As Form = NouvelAccueil(Path.Combine(Path.GetTempPath(), "iminilog_plan_" & Guid.NewGuid.ToString("N"), "iMinilog.db"))
