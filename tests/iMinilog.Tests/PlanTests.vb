@@ -56,6 +56,18 @@ Public Class PlanTests
         Return accueil
     End Function
 
+    ''' <summary>
+    ''' Saves the plan through the home window and closes it, then opens the home window again on
+    ''' the same database with its plan generated, as at the next start.
+    ''' </summary>
+    Private Shared Function EnregistrerEtRedemarrer(accueil As Form, plan As LidePlan2) As Form
+        Appeler(accueil, "EnregistrerPlan", plan)
+        accueil.Dispose()
+        accueil = NouvelAccueil(Nothing)
+        Appeler(accueil, "GenererPlan")
+        Return accueil
+    End Function
+
     Private Shared Function Champ(o As Object, nom As String) As Object
         Return o.GetType().GetField(nom, Prive).GetValue(o)
     End Function
@@ -118,12 +130,8 @@ Public Class PlanTests
         plan.PressePapier = New List(Of Object) From {capteur}
         plan.ChangerEcranEnCours(2)
         plan.Coller()
-        Appeler(accueil, "EnregistrerPlan", plan)
-        accueil.Dispose()
-
-        accueil = NouvelAccueil(Nothing)
+        accueil = EnregistrerEtRedemarrer(accueil, plan)
         plan = CType(Controle(accueil, "LidePlan2"), LidePlan2)
-        Appeler(accueil, "GenererPlan")
         Try
             Assert.Equal({"Frigo 1", "Frigo 2"}, plan.LesPMCapteurs.Select(Function(c) c.Titre & " " & c.NumEcran).OrderBy(Function(t) t))
         Finally
@@ -149,12 +157,8 @@ Public Class PlanTests
         End Using
         plan.LesPMCapteurs.Add(New PMCapteur2 With {.NumEcran = plan.GetEcranEnCours.NumEcran, .Titre = "Frigo", .Taille = 80,
                                .Tag = New PlanVoie With {.Id = -1, .IdIminilide = CType(iMinilide.LesiMinilides().Single(), iMinilide).Id, .NumeroVoie = 1}})
-        Appeler(accueil, "EnregistrerPlan", plan)
-        accueil.Dispose()
-
-        accueil = NouvelAccueil(Nothing)
+        accueil = EnregistrerEtRedemarrer(accueil, plan)
         plan = CType(Controle(accueil, "LidePlan2"), LidePlan2)
-        Appeler(accueil, "GenererPlan")
         Try
             Assert.Equal({"Serre RDC"}, plan.LesPMEcrans.Where(Function(e) e.NumEcran <> -2).Select(Function(e) e.Titre))
             Assert.Equal(plan.LesPMEcrans.Last().NumEcran, plan.LesPMCapteurs.Single().NumEcran)
