@@ -211,8 +211,10 @@ Public Class FRMMainMDI
         Me.IsMdiContainer = False
         Me.Controls.Clear()
         ' The UI culture must be set before InitializeComponent, whose ApplyResources calls read
-        ' the localized texts.
+        ' the localized texts. This thread's own culture is set too: a click handled while a device
+        ' thread's update runs here (Invoke, then DoEvents) carries that thread's older culture.
         System.Globalization.CultureInfo.DefaultThreadCurrentUICulture = ci
+        System.Threading.Thread.CurrentThread.CurrentUICulture = ci
         ' InitializeComponent assigns new objects to the WithEvents fields, so the Handles clauses
         ' of this class are hooked to the new menus and buttons again.
         Me.InitializeComponent()

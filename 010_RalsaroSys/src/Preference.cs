@@ -2,6 +2,7 @@ using System;
 using System.IO;
 using System.Globalization;
 using System.Xml.Serialization;
+using System.Runtime.CompilerServices;
 using Ralsaro.Conversion;
 using Microsoft.Win32;
 
@@ -43,6 +44,9 @@ namespace Ralsaro.Sys {
 		/// </summary>
 		/// <param name="nom_preference">Le nom de la clef sous laquelle est stockée la préférence</param>
 		/// <returns>La valeur de la préférence, chaîne vide si elle n'existe pas</returns>
+		// Mono's registry does not stand two threads opening the same key at once (a read may come
+		// back empty), so every read and write here runs one at a time.
+		[MethodImpl(MethodImplOptions.Synchronized)]
 		public static string GetPreference(string nom_preference) {
 			if (mCodeLogiciel.Length <= 0)
 				throw new Exception("Aucun code logiciel défini pour récupérer une préférence.");
@@ -60,6 +64,7 @@ namespace Ralsaro.Sys {
 		/// </summary>
 		/// <param name="nom_preference">Le nom de la clef sous laquelle est stockée la préférence</param>
 		/// <returns>La valeur de la préférence, chaîne vide si elle n'existe pas</returns>
+		[MethodImpl(MethodImplOptions.Synchronized)]
 		public static string GetPreferenceGenerale(string nom_preference) {
 			// Plus besoin de connaitre la méthode utilisée pour créer la valeur : on a imposé un format en string
 			RegistryKey key = Registry.CurrentUser.OpenSubKey(SUBKEY);
@@ -75,6 +80,7 @@ namespace Ralsaro.Sys {
 		/// </summary>
 		/// <param name="nom_preference">Le nom de la clef sous laquelle est stockée la préférence</param>
 		/// <param name="valeur">valeur de la préférence</param>
+		[MethodImpl(MethodImplOptions.Synchronized)]
 		public static void SetPreference(string nom_preference, string valeur) {
 			// Clef de base de l'application (c:\cu\Software\Sn Ralsaro)
 			RegistryKey key = Registry.CurrentUser.OpenSubKey(SUBKEY + @"\" + mCodeLogiciel, true);
@@ -89,6 +95,7 @@ namespace Ralsaro.Sys {
 		/// </summary>
 		/// <param name="nom_preference">Le nom de la clef sous laquelle est stockée la préférence</param>
 		/// <param name="valeur">valeur de la préférence</param>
+		[MethodImpl(MethodImplOptions.Synchronized)]
 		public static void SetPreference(string nom_preference, double valeur) {
 			// On va la stocker en string afin d'être insensible aux séparateurs de décimaux
 			RegistryKey key = Registry.CurrentUser.OpenSubKey(SUBKEY + @"\" + mCodeLogiciel, true);
@@ -103,6 +110,7 @@ namespace Ralsaro.Sys {
 		/// </summary>
 		/// <param name="nom_preference">Le nom de la clef sous laquelle est stockée la préférence</param>
 		/// <param name="valeur">valeur de la préférence</param>
+		[MethodImpl(MethodImplOptions.Synchronized)]
 		public static void SetPreference(string nom_preference, bool valeur) {
 			// Clef de base de l'application (c:\cu\Software\Sn Ralsaro)
 			RegistryKey key = Registry.CurrentUser.OpenSubKey(SUBKEY + @"\" + mCodeLogiciel, true);
@@ -117,6 +125,7 @@ namespace Ralsaro.Sys {
 		/// </summary>
 		/// <param name="nom_preference">Le nom de la clef sous laquelle est stockée la préférence</param>
 		/// <param name="valeur">valeur de la préférence</param>
+		[MethodImpl(MethodImplOptions.Synchronized)]
 		public static void SetPreferenceGenerale(string nom_preference, string valeur) {
 			// Clef de base de l'application (c:\cu\Software\Sn Ralsaro)
 			RegistryKey key = Registry.CurrentUser.OpenSubKey(SUBKEY, true);

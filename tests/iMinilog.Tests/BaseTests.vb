@@ -55,6 +55,8 @@ Public Class BaseTests
         Assert.Equal(TimeSpan.FromHours(5), p.TimeSpam)
     End Sub
 
+    ' A preference reads back what was written, and still does when two threads read it at once,
+    ' as the program's device threads read the language while the window reads its settings.
     <Fact>
     Public Sub Preference_LueApresEcritureEtDefaut()
         Ralsaro.Sys.Preference.Init("iMinilogTests")
@@ -65,6 +67,21 @@ Public Class BaseTests
         Assert.Equal(2.5, Ralsaro.Sys.Preference.GetPreferenceDouble(nom))
         Ralsaro.Sys.Preference.SetPreference(nom, "42")
         Assert.Equal(42, Ralsaro.Sys.Preference.GetPreferenceInteger(nom))
+        Dim fausses As Integer = 0
+        Dim lire = Sub()
+                       For i = 1 To 5000
+                           Try
+                               If Ralsaro.Sys.Preference.GetPreferenceInteger(nom) <> 42 Then Interlocked.Increment(fausses)
+                           Catch ex As Exception
+                               Interlocked.Increment(fausses)
+                           End Try
+                       Next
+                   End Sub
+        Dim autre As New Thread(lire)
+        autre.Start()
+        lire()
+        autre.Join()
+        Assert.Equal(0, fausses)
     End Sub
 
     <Fact>

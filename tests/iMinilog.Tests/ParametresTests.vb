@@ -185,7 +185,8 @@ Public Class ParametresTests
     ' The program started on a temporary database: each view gets a tab, a tab click brings its
     ' view forward, "close all" leaves the home window; the status bar shows a message on one line
     ' and in full on a click; a language is saved (SetCultureInfo, read back by GetCultureInfo) and
-    ' the main window is rebuilt with its menu item hidden, its texts and messages in that language.
+    ' the main window is rebuilt with its menu item hidden, its texts and messages in that language,
+    ' also when the click comes in a call from a thread of another language (a device update).
     <Fact>
     Public Sub FenetrePrincipale_OngletsToutFermerEtLangue()
         Dim chemin As String = Path.Combine(Path.GetTempPath(), "iMinilog-" & Guid.NewGuid.ToString("N") & ".db")
@@ -194,6 +195,7 @@ Public Class ParametresTests
         programme.SetApartmentState(ApartmentState.STA)
         programme.Start()
         Dim culture = Globalization.CultureInfo.DefaultThreadCurrentUICulture
+        Dim culture_du_fil = Thread.CurrentThread.CurrentUICulture
         Dim principale As Form = Nothing
         Dim limite As DateTime = Now.AddSeconds(60)
         While principale Is Nothing AndAlso Now < limite
@@ -205,6 +207,7 @@ Public Class ParametresTests
         Assert.NotNull(principale)
         Try
             Dim resultats As New List(Of Object)
+            Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo("nl")
             principale.Invoke(Sub()
                                   Dim accueil As Form = Appeler(principale, "GetFRMAccueil")
                                   Dim onglets = Controle(Of ToolStrip)(principale, "TSOnglets").Items
@@ -241,6 +244,7 @@ Public Class ParametresTests
         Finally
             Appeler("Fonctions", "SetCultureInfo", "fr")
             Globalization.CultureInfo.DefaultThreadCurrentUICulture = culture
+            Thread.CurrentThread.CurrentUICulture = culture_du_fil
             ' The main window's FormClosed ends the process: it is unhooked, then closing the window
             ' closes the home window (its device threads stop) and ends the program's thread, which
             ' would otherwise take the X events of the other tests' windows.
