@@ -165,6 +165,8 @@ namespace Ralsaro.Sys {
 		/// <returns></returns>
 		public static object GetPreferenceXmlType(string nom_preference, Type t) {
 			string s = GetPreference(nom_preference);
+			if (String.IsNullOrEmpty(s))
+				return null;
 			XmlSerializer xmlser = new XmlSerializer(t);
 			return xmlser.Deserialize(new StringReader(s));
 		}
