@@ -106,6 +106,7 @@ namespace Ralsaro.Log
                     string sNomFichierLog = Log.My.MySettings.Default.NomFichierLog;
                     bool bTailleLimite = Log.My.MySettings.Default.TailleLimite;
                     int lngFileSize = 0;
+                    string sCheminLog = ifichierdelog.ParametresFichierLog.CheminFichierLog + (!ifichierdelog.ParametresFichierLog.CheminFichierLog.EndsWith("\\") ? "\\" : "");
 
                     if (ifichierdelog.ParametresFichierLog.SeparerParJour && ifichierdelog.ParametresFichierLog.TailleLimiteKo == 0)
                     {
@@ -115,9 +116,9 @@ namespace Ralsaro.Log
                     else if (!ifichierdelog.ParametresFichierLog.SeparerParJour && ifichierdelog.ParametresFichierLog.TailleLimiteKo != 0)
                     {
                         //ATTENTION : la méthode Math.Ceiling ne fonctionne pas comme on l'attend (-> arrondi au supérieur en toutes circonstances ...).
-                        lngFileSize = checked((int)Math.Round(Math.Floor(GetFileLength(ifichierdelog.ParametresFichierLog.CheminFichierLog + sNomFichierLog) / 1024d + 0.5)));
+                        lngFileSize = checked((int)Math.Round(Math.Floor(GetFileLength(sCheminLog + sNomFichierLog) / 1024d + 0.5)));
                         if (sNomFichierLog != null
-                            && File.Exists(ifichierdelog.ParametresFichierLog.CheminFichierLog + sNomFichierLog)
+                            && File.Exists(sCheminLog + sNomFichierLog)
                             && lngFileSize < ifichierdelog.ParametresFichierLog.TailleLimiteKo
                             && bTailleLimite
                             && string.CompareOrdinal(Path.GetExtension(sNomFichierLog), ifichierdelog.ParametresFichierLog.Extension) == 0)
@@ -133,11 +134,11 @@ namespace Ralsaro.Log
                     else if (ifichierdelog.ParametresFichierLog.SeparerParJour && ifichierdelog.ParametresFichierLog.TailleLimiteKo != 0)
                     {
                         //ATTENTION : la méthode Math.Ceiling ne fonctionne pas comme on l'attend (-> arrondi au supérieur en toutes circonstances ...).
-                        lngFileSize = checked((int)Math.Round(Math.Floor(GetFileLength(ifichierdelog.ParametresFichierLog.CheminFichierLog + sNomFichierLog) / 1024d + 0.5)));
+                        lngFileSize = checked((int)Math.Round(Math.Floor(GetFileLength(sCheminLog + sNomFichierLog) / 1024d + 0.5)));
                         if (sNomFichierLog != null)
                         {
-                            if (File.Exists(ifichierdelog.ParametresFichierLog.CheminFichierLog + sNomFichierLog)
-                                && DateTime.Compare(File.GetLastWriteTime(ifichierdelog.ParametresFichierLog.CheminFichierLog + sNomFichierLog).Date, DateAndTime.Now.Date) == 0
+                            if (File.Exists(sCheminLog + sNomFichierLog)
+                                && DateTime.Compare(File.GetLastWriteTime(sCheminLog + sNomFichierLog).Date, DateAndTime.Now.Date) == 0
                                 && lngFileSize < ifichierdelog.ParametresFichierLog.TailleLimiteKo
                                 && bTailleLimite
                                 && string.CompareOrdinal(Path.GetExtension(sNomFichierLog), ifichierdelog.ParametresFichierLog.Extension) == 0)
@@ -161,7 +162,7 @@ namespace Ralsaro.Log
                         sNomFichier = ifichierdelog.ParametresFichierLog.BaseNomFichierLog + (ifichierdelog.ParametresFichierLog.Extension.StartsWith(".") ? "" : ".") + ifichierdelog.ParametresFichierLog.Extension;
                     }
 
-                    sFichier = ifichierdelog.ParametresFichierLog.CheminFichierLog + (!ifichierdelog.ParametresFichierLog.CheminFichierLog.EndsWith("\\") ? "\\" : "");
+                    sFichier = sCheminLog;
 
                     if (!File.Exists(sFichier))
                     {
