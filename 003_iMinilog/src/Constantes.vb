@@ -250,7 +250,10 @@ Public Module Constantes
         ''' </summary>
         Public Shared Property LesConfigurationCapteurs() As List(Of ConfigurationCapteur)
             Get
-                Dim reader As New StringReader(GetPreference(NOM_PARAM_CONFIGURATION_CAPTEUR))
+                Dim texte As String = GetPreference(NOM_PARAM_CONFIGURATION_CAPTEUR)
+                ' Nothing stored yet: no preset, rather than deserializing empty text, which throws.
+                If String.IsNullOrEmpty(texte) Then Return New List(Of ConfigurationCapteur)
+                Dim reader As New StringReader(texte)
                 Dim serializer As XmlSerializer = New XmlSerializer(GetType(List(Of String)))
                 Dim les_cc_string As List(Of String) = CType(serializer.Deserialize(reader), List(Of String))
                 Dim ret As New List(Of ConfigurationCapteur)

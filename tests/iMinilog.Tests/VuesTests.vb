@@ -319,14 +319,18 @@ Public Class VuesTests
         End Using
     End Sub
 
-    ' OK refuses an empty selection, then an end before the start, each with its message, and
-    ' hands on the chosen channel and the whole days once both are right.
+    ' With no preset stored, the presets box opens on its "new" entry. OK refuses an empty
+    ' selection, then an end before the start, each with its message, and hands on the chosen
+    ' channel and the whole days once both are right.
     <Fact>
     Public Sub LeChoixDesVoiesRefuseUneSelectionVideEtUneFinAvantLeDebut()
         NouvelleBase({New VoieLue(1, Base.Voie.eType.Temperature, Base.iMinilide.eEtat.Normal)}, {0, 3})
+        Ralsaro.Sys.Preference.Init("iMinilogTests")
+        Ralsaro.Sys.Preference.SetPreference("ConfigurationCapteur", "")
         Dim messages As New List(Of String)
         Using minuteur = FermerLesMessages(messages), f = Vue("FrmChoixCapteur", True, True, True, False, Nothing)
             f.Show()
+            Assert.Equal(0, Controle(Of ComboBox)(f, "CBConfigurationsPreChargees").SelectedIndex)
             Dim ok = Controle(Of Button)(f, "BTNOk")
             ok.PerformClick()
             Cocher(f, Controle(Of TreeView)(f, "TVPostesCapteurs").Nodes(0).Nodes(0), True)
