@@ -4,8 +4,8 @@
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 . ./stubs/env.sh 2>/dev/null
-dotnet build 003_iMinilog/src/iMinilog.vbproj -nologo -v q || exit 1
-exe=003_iMinilog/src/bin/Debug/iMinilog.exe
+dotnet build iMinilog/src/iMinilog.vbproj -nologo -v q || exit 1
+exe=iMinilog/src/bin/Debug/iMinilog.exe
 if [ -z "${DISPLAY:-}" ]; then
   exec xvfb-run -a -s "-screen 0 1280x1024x24" mono "$exe" "$@"
 fi

@@ -1,5 +1,5 @@
 ' Stand-in for iMinilide data loggers (not the real device, which cannot be had here). It plays the
-' devices of an XML data file (see exemple.xml) for iMinilog's device layer (014):
+' devices of an XML data file (see exemple.xml) for iMinilog's device layer (RalsaroXMLDiMinilog):
 ' - XMLD over HTTP: device i of the file (from 0) answers on http://127.0.0.1:<port + i>/serveurxmld,
 '   and serves plain HTML pages for /, ?configuration_iminilide and ?configuration_voieN;
 ' - the UDP search (byte 1, answered with byte 2) and configure (byte 3) on 127.0.0.1:16055;

@@ -7,7 +7,7 @@ Imports System.Windows.Forms
 Imports Stockage = Ralsaro.SQLite.iMinilog
 Imports Appareil = Ralsaro.XMLD.iMinilog.iMinilide
 
-' The home window's device jobs (003 FRMAccueil) against the stand-in devices (stubs/iMinilideStandIn)
+' The home window's device jobs (iMinilog FRMAccueil) against the stand-in devices (stubs/iMinilideStandIn)
 ' started here on free ports of 127.0.0.1. The window runs on its own thread on a temporary database,
 ' as the program opens it, and each job starts through the handler that its button or menu item
 ' calls; the dialogs it opens are filled and validated as a user would.
@@ -76,7 +76,7 @@ Public Class AccueilAppareilsTests
         End Sub
     End Class
 
-    Private Shared ReadOnly Programme As Assembly = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "003_iMinilog", "src", "bin", "Debug", "iMinilog.exe"))
+    Private Shared ReadOnly Programme As Assembly = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "iMinilog", "src", "bin", "Debug", "iMinilog.exe"))
     Private Const TOUS As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
     Private ReadOnly mAppareils As Appareils

@@ -12,7 +12,7 @@ Imports MigraDoc.RtfRendering
 Imports Ralsaro.Controles.Apercu
 
 ' Reports (step 5): a document built as FRMAlarmes.GenererDocumentExport builds one, saved as PDF
-' and RTF, shown in 013's FrmApercu and printed.
+' and RTF, shown in RalsaroControlesApercu's FrmApercu and printed.
 Public Class ApercuTests
 
     Private Const LIGNES As Integer = 60

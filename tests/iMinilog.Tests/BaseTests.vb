@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Text
 Imports System.Threading
 
-' Rules of the base libraries (005, 007, 010, 011, 012) that the later jobs rest on.
+' Rules of the base libraries (RalsaroConversion, Ralsaro, RalsaroSys, RalsaroLog, RalsaroIO) that the later jobs rest on.
 Public Class BaseTests
 
     <Fact>

@@ -6,7 +6,7 @@ Imports System.Threading
 Imports System.Windows.Forms
 Imports Ralsaro.Com.XMLD
 
-' Jobs of 002 (list choice dialog) and 004 (XMLD requests over HTTP, against a server on 127.0.0.1).
+' Jobs of RalsaroControles (list choice dialog) and RalsaroComXMLD (XMLD requests over HTTP, against a server on 127.0.0.1).
 Public Class ControlesXMLDTests
 
     <Fact>

@@ -15,7 +15,7 @@ Imports Stockage = Ralsaro.SQLite.iMinilog.iMinilog
 ' main window's File menu uses (FRMMainMDI.vb, PDFToolStripMenuItem_Click and the next handlers).
 Public Class ExportTests
 
-    Private Shared ReadOnly Programme As Assembly = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "003_iMinilog", "src", "bin", "Debug", "iMinilog.exe"))
+    Private Shared ReadOnly Programme As Assembly = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "iMinilog", "src", "bin", "Debug", "iMinilog.exe"))
     Private Shared ReadOnly Jour As New Date(2024, 1, 10)
     Private Const NB_ALARMES As Integer = 60
 

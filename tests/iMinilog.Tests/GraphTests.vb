@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.Windows.Forms
 Imports Ralsaro.Controles.Graph
 
-' The chart control (015) as the program's measure views (FRMGraph) use it.
+' The chart control (RalsaroControlesGraph) as the program's measure views (FRMGraph) use it.
 Public Class GraphTests
 
     Private Shared ReadOnly Debut As New Date(2024, 3, 5, 8, 0, 0)

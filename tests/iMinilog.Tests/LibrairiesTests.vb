@@ -15,7 +15,7 @@ Public Class LibrairiesTests
         End Using
     End Function
 
-    ' 006: the server hands each client to its callback, which echoes up to the end byte 0.
+    ' RalsaroComNet: the server hands each client to its callback, which echoes up to the end byte 0.
     <Fact>
     Public Sub ServeurTCP_EchangeAvecConnexionTCP()
         Dim port = PortLibre(SocketType.Stream, ProtocolType.Tcp)
@@ -82,7 +82,7 @@ Public Class LibrairiesTests
         Return url
     End Function
 
-    ' 004: the server list kept in the general preferences, and the version test of a server.
+    ' RalsaroComXMLD: the server list kept in the general preferences, and the version test of a server.
     <Fact>
     Public Sub ServeursXMLD_SauvesEtRelusEtTesterConnexion()
         Dim avant = Ralsaro.Sys.Preference.GetPreferenceGenerale("Les Serveurs XMLD")
@@ -145,7 +145,7 @@ Public Class LibrairiesTests
         End Try
     End Sub
 
-    ' 002: the message box answers with the button clicked; its details repeat the message.
+    ' RalsaroControles: the message box answers with the button clicked; its details repeat the message.
     <Fact>
     Public Sub FRMMessageBox_RendLeBoutonClique()
         Using garde = Gardien(), f As New Ralsaro.Controles.FRMMessageBox("Titre", "Supprimer ?", Ralsaro.Controles.FRMMessageBox.eIcone.Question, MessageBoxButtons.YesNoCancel, "3 appareils")
@@ -200,7 +200,7 @@ Public Class LibrairiesTests
         End Using
     End Sub
 
-    ' 015: a chart with one curve over a day, shown in the given form.
+    ' RalsaroControlesGraph: a chart with one curve over a day, shown in the given form.
     Private Shared ReadOnly JOUR As New Date(2024, 3, 12)
 
     Private Shared Function Graphique(f As Form) As Ralsaro.Controles.Graph.SelviLin
@@ -290,7 +290,7 @@ Public Class LibrairiesTests
         End Using
     End Sub
 
-    ' 001: the first site plan, with one station and one sensor on it, as the program's older plan
+    ' RalsaroControlesPlanDeMasse: the first site plan, with one station and one sensor on it, as the program's older plan
     ' windows fill it. A click on a station zooms on it.
     Private Class PlanCliquable
         Inherits Ralsaro.Controles.PlanDeMasse.LidePlan

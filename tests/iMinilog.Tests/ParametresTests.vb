@@ -6,13 +6,13 @@ Imports System.Windows.Forms
 Imports Ralsaro.SQLite.iMinilog
 Imports Stockage = Ralsaro.SQLite.iMinilog.iMinilog
 
-' The settings, products, language and views of the program (003), driven through its own windows.
+' The settings, products, language and views of the program (iMinilog), driven through its own windows.
 ' The program is loaded from its output folder, as in ProgrammeTests; the products come from the
 ' stand-in device of XMLDiMinilogTests.
 Public Class ParametresTests
     Implements IClassFixture(Of XMLDiMinilogTests.Appareils)
 
-    Private Shared ReadOnly Programme As Assembly = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "003_iMinilog", "src", "bin", "Debug", "iMinilog.exe"))
+    Private Shared ReadOnly Programme As Assembly = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "iMinilog", "src", "bin", "Debug", "iMinilog.exe"))
     Private Const MEMBRES As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
 
     Private ReadOnly mAdresse As String

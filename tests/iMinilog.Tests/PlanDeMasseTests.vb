@@ -4,7 +4,7 @@ Imports System.Text
 Imports System.Windows.Forms
 Imports Ralsaro.Controles.PlanDeMasse
 
-' The site plan (001): LidePlan2 with its screens and sensors, zoom, copy and paste, background
+' The site plan (RalsaroControlesPlanDeMasse): LidePlan2 with its screens and sensors, zoom, copy and paste, background
 ' images read from files, and the configuration window.
 Public Class PlanDeMasseTests
 
@@ -186,7 +186,7 @@ Public Class PlanDeMasseTests
     ' puts it there, a PDF whose text (read by ghostscript) names the panel's parts, accents kept.
     <Fact>
     Public Sub Documentation_LivreeAvecLeProgramme()
-        Dim pdf = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "003_iMinilog", "src", "bin", "Debug", "doc", "Documentation.pdf")
+        Dim pdf = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "iMinilog", "src", "bin", "Debug", "doc", "Documentation.pdf")
         Dim texte As String = Executer("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=txtwrite -sOutputFile=- """ & pdf & """")
         For Each partie In {"Zoom", "Plan modifiable", "Enregistrer le plan", "Écrans", "Objets", "Alarmes en cours", "sélection"}
             Assert.Contains(partie, texte)

@@ -7,13 +7,13 @@ Imports Ralsaro.SQLite.iMinilog
 Imports Base = Ralsaro.iMinilog
 Imports Stockage = Ralsaro.SQLite.iMinilog.iMinilog
 
-' The home window's site plan (003 FRMAccueil.4/.5, 001, 009) on a temporary database: a plan saved
+' The home window's site plan (iMinilog FRMAccueil.4/.5, RalsaroControlesPlanDeMasse, RalsaroSQLiteiMinilog) on a temporary database: a plan saved
 ' and loaded back through the window's own methods, the plan licence that no key opens, and the
 ' background image that the new-screen window loads. The program is loaded from its output folder,
 ' as in ProgrammeTests.
 Public Class PlanTests
 
-    Private Shared ReadOnly Programme As Assembly = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "003_iMinilog", "src", "bin", "Debug", "iMinilog.exe"))
+    Private Shared ReadOnly Programme As Assembly = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "iMinilog", "src", "bin", "Debug", "iMinilog.exe"))
     Private Const Prive As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
     Private Class AppareilLu

@@ -3,13 +3,13 @@ Imports System.Reflection
 Imports System.Threading
 Imports System.Windows.Forms
 
-' The program (003) as its start command runs it: its entry point on a temporary database, under
+' The program (iMinilog) as its start command runs it: its entry point on a temporary database, under
 ' Xvfb; then the delay texts of the home window's device list. The program is loaded from its own
 ' output folder: a compile-time reference would put its root-namespace module Constantes in the way
 ' of the libraries' Constantes that the other tests name.
 Public Class ProgrammeTests
 
-    Private Shared ReadOnly Programme As Assembly = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "003_iMinilog", "src", "bin", "Debug", "iMinilog.exe"))
+    Private Shared ReadOnly Programme As Assembly = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "iMinilog", "src", "bin", "Debug", "iMinilog.exe"))
 
     Private Shared Function Appeler(nom_module As String, methode As String, ParamArray args As Object()) As Object
         Return Programme.GetType("iMinilog." & nom_module).GetMethod(methode).Invoke(Nothing, args)

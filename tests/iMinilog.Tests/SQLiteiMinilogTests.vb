@@ -4,8 +4,8 @@ Imports Ralsaro.SQLite.iMinilog
 Imports Base = Ralsaro.iMinilog
 Imports Stockage = Ralsaro.SQLite.iMinilog.iMinilog
 
-' The data layer (008 and 009) on a temporary database, joined as the program joins it: what a
-' device gives (here small subclasses of the 008 classes, as 014 fills them) is copied into the
+' The data layer (RalsaroiMinilog and RalsaroSQLiteiMinilog) on a temporary database, joined as the program joins it: what a
+' device gives (here small subclasses of the RalsaroiMinilog classes, as RalsaroXMLDiMinilog fills them) is copied into the
 ' SQLite objects, saved, then read back.
 Public Class SQLiteiMinilogTests
 

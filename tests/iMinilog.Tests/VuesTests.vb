@@ -5,13 +5,13 @@ Imports Ralsaro.SQLite.iMinilog
 Imports Base = Ralsaro.iMinilog
 Imports Stockage = Ralsaro.SQLite.iMinilog.iMinilog
 
-' The views of the program (003) as the main window opens them: the measures graph, the alarms,
+' The views of the program (iMinilog) as the main window opens them: the measures graph, the alarms,
 ' the cycles 63/10, the constat and the channel choice, on a temporary database that the test
 ' fills through the data layer as the polling loop does (device times in UTC, zone "UTC0"). The
 ' program is loaded from its own output folder, as in ProgrammeTests.
 Public Class VuesTests
 
-    Private Shared ReadOnly Programme As Assembly = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "003_iMinilog", "src", "bin", "Debug", "iMinilog.exe"))
+    Private Shared ReadOnly Programme As Assembly = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "iMinilog", "src", "bin", "Debug", "iMinilog.exe"))
 
     Private Class AppareilLu
         Inherits Base.iMinilide

@@ -3,7 +3,7 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports Ralsaro.XMLD.iMinilog
 
-' The device layer (014) against the stand-in devices (stubs/iMinilideStandIn), started here on free
+' The device layer (RalsaroXMLDiMinilog) against the stand-in devices (stubs/iMinilideStandIn), started here on free
 ' ports of 127.0.0.1, with the UDP search address set to 127.0.0.1.
 Public Class XMLDiMinilogTests
     Implements IClassFixture(Of XMLDiMinilogTests.Appareils)
