@@ -11,7 +11,7 @@ Imports MigraDoc.Rendering.Printing
 Imports MigraDoc.RtfRendering
 Imports Ralsaro.Controles.Apercu
 
-' Reports (step 5): a document built as FRMAlarmes.GenererDocumentExport builds one, saved as PDF
+' Reports: a document built as FRMAlarmes.GenererDocumentExport builds one, saved as PDF
 ' and RTF, shown in RalsaroControlesApercu's FrmApercu and printed.
 Public Class ApercuTests
 

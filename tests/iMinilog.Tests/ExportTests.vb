@@ -10,7 +10,7 @@ Imports Ralsaro.SQLite.iMinilog
 Imports Base = Ralsaro.iMinilog
 Imports Stockage = Ralsaro.SQLite.iMinilog.iMinilog
 
-' Step 11: the exports, the preview and the print document of one view of each kind (graph, list,
+' The exports, the preview and the print document of one view of each kind (graph, list,
 ' constat, home), on a temporary database, through the views' interfaces and the renderers that the
 ' main window's File menu uses (FRMMainMDI.vb, PDFToolStripMenuItem_Click and the next handlers).
 Public Class ExportTests
