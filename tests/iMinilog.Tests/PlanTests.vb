@@ -7,7 +7,7 @@ Imports Ralsaro.SQLite.iMinilog
 Imports Base = Ralsaro.iMinilog
 Imports Stockage = Ralsaro.SQLite.iMinilog.iMinilog
 
-' The home window's site plan (iMinilog FRMAccueil.4/.5, RalsaroControlesPlanDeMasse, RalsaroSQLiteiMinilog) on a temporary database: a plan saved
+' The home window's site plan (iMinilog FRMAccueil.Plan/.EvenementsPlan, RalsaroControlesPlanDeMasse, RalsaroSQLiteiMinilog) on a temporary database: a plan saved
 ' and loaded back through the window's own methods, the plan licence that no key opens, and the
 ' background image that the new-screen window loads. The program is loaded from its output folder,
 ' as in ProgrammeTests.
