@@ -654,14 +654,12 @@ pointSuivant:
     Private Sub Dessiner_Point(ByVal p As LGPoint, ByVal couleur_point As Color, Optional ByVal e As EchelleY = Nothing)
         ' The circle is 4 px across, and the offset of 2 centres it on the point.
         Dim crayon As New Pen(couleur_point, 1.5)
-        Dim roi_des_cons As TimeSpan = p.DateHeure.Subtract(m_X_Min)
         Dim p_to_draw As Point = Me.LGPoint_En_Point(p, e)
         m_Graphics.DrawEllipse(crayon, p_to_draw.X - 2, p_to_draw.Y - 2, 4, 4)
     End Sub
 
     Private Sub Dessiner_Point_Contact_Sec(ByVal p As LGPoint, ByVal couleur_point As Color, ByVal pourcentage_point As Int32)
         Dim crayon As New Pen(couleur_point, 1.5)
-        Dim roi_des_cons As TimeSpan = p.DateHeure.Subtract(m_X_Min)
         Dim p_to_draw As New PointF
 
         Try

@@ -110,7 +110,6 @@ Partial Public Class FRMCycles
         Dim ligne_bibliotheque As Integer = 0
         Dim nombre_colonnes As Integer
         Dim groupe_precedent As New ListViewGroup
-        Dim counter, counter3 As UShort
         Dim chemin_sans_ack, chemin_ack As String
 
         ' GUID file names keep two exports from overwriting each other's icons. The document only
