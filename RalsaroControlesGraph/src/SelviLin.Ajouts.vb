@@ -324,11 +324,11 @@ Partial Public Class SelviLin
         Dim precedentValeur As Double = Double.NaN
         Dim precedentDateHeure As Date = Date.MinValue
         Dim idLigneOrigineMarqueur As Integer = -1
-        Dim idLigne As Integer = -1
-        Dim idCourbeDernierFranchissement As Integer = -1
+        Dim seuilFranchi As Integer = -1
+        Dim dernierSeuilFranchi As Integer = -1
 
         For Each p As LGPoint In c.Courbe.Les_Points
-            idLigne = -1
+            seuilFranchi = -1
             ' The first point only seeds the previous value. A curve without points gets just the
             ' two fixed lines.
             If Double.IsNaN(precedentValeur) Then
@@ -352,13 +352,13 @@ Partial Public Class SelviLin
                     l.EchelleY = c.EchelleY
                     l.Orientation = LGLigne.e_Orientation.Verticale
                     l.DateHeure = t
-                    idLigne = 1
+                    seuilFranchi = 1
                 End If
                 If p.Valeur > 63 Then
 
                 End If
 
-                ' When one step crosses both thresholds, l and idLigne are overwritten here, so
+                ' When one step crosses both thresholds, l and seuilFranchi are overwritten here, so
                 ' only the crossing of 10 is added for that step.
                 If precedentValeur > 10 AndAlso p.Valeur <= 10 Then
                     pente = (precedentValeur - CDbl(p.Valeur)) / CDbl((p.DateHeure - precedentDateHeure).TotalSeconds)
@@ -367,35 +367,35 @@ Partial Public Class SelviLin
                     l.EchelleY = c.EchelleY
                     l.Orientation = LGLigne.e_Orientation.Verticale
                     l.DateHeure = t
-                    idLigne = 2
+                    seuilFranchi = 2
                 End If
                 If p.Valeur > 10 Then
 
                 End If
 
-                Dim idligctreto As Integer = -1
+                Dim idLigneAjoutee As Integer = -1
                 If l IsNot Nothing Then
-                    idligctreto = Ajouter_Ligne(l)
+                    idLigneAjoutee = Ajouter_Ligne(l)
                     result.Add(l)
                 End If
 
                 ' A marker is drawn only from the last crossing of 63 to the crossing of 10 that
                 ' follows it.
-                If idCourbeDernierFranchissement = 1 AndAlso idLigne = 2 _
-                    AndAlso idLigneOrigineMarqueur > -1 AndAlso idligctreto > -1 Then
+                If dernierSeuilFranchi = 1 AndAlso seuilFranchi = 2 _
+                    AndAlso idLigneOrigineMarqueur > -1 AndAlso idLigneAjoutee > -1 Then
                     Dim m As New LGMarqueur
-                    Ajouter_Marqueur(m, idLigneOrigineMarqueur, idligctreto)
+                    Ajouter_Marqueur(m, idLigneOrigineMarqueur, idLigneAjoutee)
                 End If
 
-                If idligctreto > -1 Then
-                    idLigneOrigineMarqueur = idligctreto
+                If idLigneAjoutee > -1 Then
+                    idLigneOrigineMarqueur = idLigneAjoutee
                 End If
 
                 precedentValeur = CDbl(p.Valeur)
                 precedentDateHeure = p.DateHeure
 
-                If idLigne <> -1 Then
-                    idCourbeDernierFranchissement = idLigne
+                If seuilFranchi <> -1 Then
+                    dernierSeuilFranchi = seuilFranchi
                 End If
 
             End If

@@ -399,11 +399,11 @@ Public Module Conversion
     Public Function DateEstFeriee(ByVal d As DateTime, _
                                   Optional ByRef nom_jour_ferie As String = "" _
                                   ) As Boolean
-        Dim Dim1 As Integer
-        Dim DimD As Integer
-        Dim DimA As Integer
-        Dim DimB As Integer
-        Dim DimC As Integer
+        Dim nombre_or As Integer
+        Dim jours_pleine_lune As Integer
+        Dim annee As Integer
+        Dim siecle As Integer
+        Dim epacte As Integer
         'test des fêtes nationales
         If d.Day = 1 AndAlso d.Month = 1 Then
             nom_jour_ferie = "Jour de l'an"
@@ -452,42 +452,42 @@ Public Module Conversion
             Return True
         End If
 
-        Dim DimJour As Integer = 0
-        Dim DimermonthtBase As Integer = 0
+        Dim jour_paques As Integer = 0
+        Dim mois_paques As Integer = 0
 
         ' Reached only when no fixed holiday matched. nom_jour_ferie is left unchanged whenever
         ' the result is False.
-        DimA = d.Year
+        annee = d.Year
 
-        Dim1 = DimA Mod 19
-        DimB = DimA \ 100
-        DimC = (DimB - DimB \ 4 - (8 * DimB + 13) \ 25 + 19 * Dim1 + 15) Mod 30
-        DimD = DimC - (DimC \ 28) * (1 - (DimC \ 28) * (29 \ (DimC + 1)) * ((21 - Dim1) \ 11))
-        DimJour = DimD - ((DimA + DimA \ 4 + DimD + 2 - DimB + DimB \ 4) Mod 7) + 28
-        DimermonthtBase = 3
-        ' DimJour is a day of March. Past 31 it rolls into April, for example 35 becomes day 4 of
+        nombre_or = annee Mod 19
+        siecle = annee \ 100
+        epacte = (siecle - siecle \ 4 - (8 * siecle + 13) \ 25 + 19 * nombre_or + 15) Mod 30
+        jours_pleine_lune = epacte - (epacte \ 28) * (1 - (epacte \ 28) * (29 \ (epacte + 1)) * ((21 - nombre_or) \ 11))
+        jour_paques = jours_pleine_lune - ((annee + annee \ 4 + jours_pleine_lune + 2 - siecle + siecle \ 4) Mod 7) + 28
+        mois_paques = 3
+        ' jour_paques is a day of March. Past 31 it rolls into April, for example 35 becomes day 4 of
         ' month 4.
-        If DimJour > 31 Then
-            DimermonthtBase += 1
-            DimJour -= 31
+        If jour_paques > 31 Then
+            mois_paques += 1
+            jour_paques -= 31
         End If
 
         'Valeur de la fin moi jour de la semaine on compte précedemment le 1er jour de la semaine est dimanche 
         'et ici le 1er jour de la semaine est lundi, donc on incrémente de 1 la date de retour
-        Dim dim_base As New DateTime(DimA, DimermonthtBase, DimJour)
+        Dim dimanche_paques As New DateTime(annee, mois_paques, jour_paques)
 
         'LUNDI DE PAQUE
-        If d = dim_base.AddDays(1) Then
+        If d = dimanche_paques.AddDays(1) Then
             nom_jour_ferie = "Lundi de Pâques"
             Return True
         End If
         'Ascension
-        If d = dim_base.AddDays(39) Then
+        If d = dimanche_paques.AddDays(39) Then
             nom_jour_ferie = "Ascension"
             Return True
         End If
         'Pentecôte
-        If d = dim_base.AddDays(50) Then
+        If d = dimanche_paques.AddDays(50) Then
             nom_jour_ferie = "Lundi de Pentecôte"
             Return True
         End If
@@ -640,33 +640,33 @@ Public Module Conversion
         '1     majuscule
         '2     minuscule
         '3     chiffre
-        Dim oposible = 2
-        Dim opochiffre = 3
-        Dim oposmax = 3
+        Dim option_minuscule = 2
+        Dim option_chiffre = 3
+        Dim nb_options = 3
 
         ' With digits but no lowercase, branch 2 becomes the digit branch and the lowercase branch
         ' is never drawn. Without either, only branch 1 (uppercase) remains. nb_caractere of 0 or
         ' less gives an empty string.
         If avec_chiffre = False OrElse avec_minuscule = False Then
             If avec_chiffre = False And avec_minuscule = True Then
-                oposmax = 2
+                nb_options = 2
             End If
             If avec_chiffre = False AndAlso avec_minuscule = False Then
-                oposmax = 1
+                nb_options = 1
             End If
             If avec_chiffre = True AndAlso avec_minuscule = False Then
-                oposmax = 2
-                opochiffre = 2
-                oposible = 3
+                nb_options = 2
+                option_chiffre = 2
+                option_minuscule = 3
             End If
         End If
         For i As Integer = 1 To nb_caractere
-            Dim rand = rnd.Next(1, oposmax + 1)
+            Dim rand = rnd.Next(1, nb_options + 1)
             If rand = 1 Then
                 o &= ChrW(rnd.Next(65, 90))
-            ElseIf rand = oposible Then
+            ElseIf rand = option_minuscule Then
                 o &= ChrW(rnd.Next(97, 122))
-            ElseIf rand = opochiffre Then
+            ElseIf rand = option_chiffre Then
                 o &= rnd.Next(0, 9).ToString
             End If
         Next

@@ -383,26 +383,26 @@ Public Class Mesure
                 v = Nothing
 
                 Dim les_mesures_par_voie As List(Of Mesure) = New List(Of Mesure)
-                For Each miludith As Mesure In lm_bis
+                For Each la_mesure As Mesure In lm_bis
                     If v Is Nothing Then
                         ' On prend la voie pour travailler
-                        v = New Voie(miludith.mIdiMinilide, miludith.NumeroVoie)
+                        v = New Voie(la_mesure.mIdiMinilide, la_mesure.NumeroVoie)
                         ' The Voie found for this reading has a different channel number. Such
                         ' readings are set aside and never saved.
-                        If v.Numero <> miludith.NumeroVoie Then
+                        If v.Numero <> la_mesure.NumeroVoie Then
                             ' On a probablement loupé la détection du canal
                             ' On met donc dans la bac des trucs à pas traiter
-                            le_reste_mesures.Add(miludith)
+                            le_reste_mesures.Add(la_mesure)
                             v = Nothing
                         Else
                             ' On la met donc dans la bac pour la session en cours
-                            les_mesures_par_voie.Add(miludith)
+                            les_mesures_par_voie.Add(la_mesure)
                         End If
                     Else
                         ' On est sur une autre voie: on ne la met donc pas dans la liste par voie
-                        If miludith.NumeroVoie = v.Numero Then
+                        If la_mesure.NumeroVoie = v.Numero Then
                             ' ... sauf si elle appartient à la même que l'actuelle
-                            les_mesures_par_voie.Add(miludith)
+                            les_mesures_par_voie.Add(la_mesure)
                         End If
                     End If
                 Next

@@ -70,46 +70,46 @@ Partial Public Class FRMAccueil
 
 			' The range runs from the start up to midnight after the end day. For example, a start
 			' of 1 Jan 00:00 and an end of 2 Jan give 3 Jan 00:00, which is 48 slices of one hour.
-			Dim ndp = df.Date.AddDays(1).Date
-			Dim leng = CInt(Math.Round(ndp.Subtract(dr.Date).TotalHours / DureeChargementParHeures))
-			For i As Integer = 0 To leng - 1
+			Dim finPeriode = df.Date.AddDays(1).Date
+			Dim nbTranches = CInt(Math.Round(finPeriode.Subtract(dr.Date).TotalHours / DureeChargementParHeures))
+			For i As Integer = 0 To nbTranches - 1
 				Dim d As DateTime = dr.AddHours(i * DureeChargementParHeures)
 				Dim f As DateTime = dr.AddHours((i + 1) * DureeChargementParHeures)
 				If Not FRMAD Is Nothing Then DC.Description = String.Format(My.Resources.Resources.RECUPERATION_MESURES_DU_AU, DateTimeToString(d), DateTimeToString(f))
 				' Measures read from the logger are copied into database objects and tied to this
 				' logger before being saved. An empty slice saves nothing.
-				Dim Items As List(Of Ralsaro.iMinilog.Mesure) = Ralsaro.XMLD.iMinilog.Mesure.GetLesMesuresSurPeriode(im, d, f)
-				If (Items.Count > 0) Then
+				Dim mesuresLues As List(Of Ralsaro.iMinilog.Mesure) = Ralsaro.XMLD.iMinilog.Mesure.GetLesMesuresSurPeriode(im, d, f)
+				If (mesuresLues.Count > 0) Then
 					If Not FRMAD Is Nothing Then DC.Description = String.Format(My.Resources.Resources.PREPARATION_ENREGISTREMENT_MESURES_DU_AU, DateTimeToString(d), DateTimeToString(f))
 					Dim l As List(Of Ralsaro.SQLite.iMinilog.Mesure) = New List(Of Ralsaro.SQLite.iMinilog.Mesure)
-					For Each _im As Ralsaro.XMLD.iMinilog.Mesure In Items
-						Dim __im As Ralsaro.SQLite.iMinilog.Mesure = New Ralsaro.SQLite.iMinilog.Mesure
-						__im.CopieDepuis(_im)
-						__im.SetiMinilide(im)
-						l.Add(__im)
+					For Each mesureLue As Ralsaro.XMLD.iMinilog.Mesure In mesuresLues
+						Dim mesureStockee As Ralsaro.SQLite.iMinilog.Mesure = New Ralsaro.SQLite.iMinilog.Mesure
+						mesureStockee.CopieDepuis(mesureLue)
+						mesureStockee.SetiMinilide(im)
+						l.Add(mesureStockee)
 					Next
 					If Not FRMAD Is Nothing Then DC.Description = String.Format(My.Resources.Resources.ENREGISTREMENT_MESURES_DU_AU, DateTimeToString(d), DateTimeToString(f))
 					Ralsaro.SQLite.iMinilog.Mesure.EnregistrerLesMesures(l, Nothing)
-					Items.Clear()
+					mesuresLues.Clear()
 				End If
 				If Not FRMAD Is Nothing Then DC.Description = String.Format(My.Resources.Resources.RECUPERATION_ALARMES_DU_AU, DateTimeToString(d), DateTimeToString(f))
-				Dim _Items As List(Of Ralsaro.iMinilog.Alarme) = Ralsaro.XMLD.iMinilog.Alarme.GetLesAlarmesSurPeriode(im, d, f)
-				If (_Items.Count > 0) Then
+				Dim alarmesLues As List(Of Ralsaro.iMinilog.Alarme) = Ralsaro.XMLD.iMinilog.Alarme.GetLesAlarmesSurPeriode(im, d, f)
+				If (alarmesLues.Count > 0) Then
 					If Not FRMAD Is Nothing Then DC.Description = String.Format(My.Resources.Resources.PREPARATION_ENREGISTEMENT_ALARMES_DU_AU, DateTimeToString(d), DateTimeToString(f))
 					Dim l As List(Of Ralsaro.SQLite.iMinilog.Alarme) = New List(Of Ralsaro.SQLite.iMinilog.Alarme)
-					For Each _im As Ralsaro.XMLD.iMinilog.Alarme In _Items
-						Dim __im As Ralsaro.SQLite.iMinilog.Alarme = New Ralsaro.SQLite.iMinilog.Alarme
-						__im.CopieDepuis(_im)
-						__im.SetiMinilide(im)
-						l.Add(__im)
+					For Each alarmeLue As Ralsaro.XMLD.iMinilog.Alarme In alarmesLues
+						Dim alarmeStockee As Ralsaro.SQLite.iMinilog.Alarme = New Ralsaro.SQLite.iMinilog.Alarme
+						alarmeStockee.CopieDepuis(alarmeLue)
+						alarmeStockee.SetiMinilide(im)
+						l.Add(alarmeStockee)
 					Next
 					If Not FRMAD Is Nothing Then DC.Description = String.Format(My.Resources.Resources.ENREGISTREMENT_ALARMES_DU_AU, DateTimeToString(d), DateTimeToString(f))
 					Ralsaro.SQLite.iMinilog.Alarme.EnregistrerLesAlarmes(l)
-					_Items.Clear()
+					alarmesLues.Clear()
 				End If
 				' Progress is the share of slices done. For example, slice 12 of 48 gives 25. When
-				' leng is 0 the loop never runs, so this division is never reached.
-				If Not FRMAD Is Nothing Then DC.Avancement = CInt(Math.Round(CSng(i + 1) / CSng(leng) * 100.0, 0))
+				' nbTranches is 0 the loop never runs, so this division is never reached.
+				If Not FRMAD Is Nothing Then DC.Avancement = CInt(Math.Round(CSng(i + 1) / CSng(nbTranches) * 100.0, 0))
 			Next
 
 			If Not FRMAD Is Nothing Then

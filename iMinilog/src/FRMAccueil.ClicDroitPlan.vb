@@ -76,22 +76,22 @@ Partial Public Class FRMAccueil
     Private Sub Monter_Position_Ecran(sender As Object, ecran As PMEcran2) Handles LidePlanControleSimple2.MonterOrdreEcran
         Try
             Dim lidePlan As Controles.PlanDeMasse.LidePlan2 = sender
-            Dim plnecE, plnecEauto As Ralsaro.SQLite.iMinilog.PlanEcran
+            Dim ecranVoisin, ecranDeplace As Ralsaro.SQLite.iMinilog.PlanEcran
 
 
-            plnecEauto = ecran.Tag
+            ecranDeplace = ecran.Tag
 
             ' Swaps with the neighbour just above. If this screen is 3, the screen at 2 becomes 3
             ' and this one becomes 2. Reorganiser_ordre_ecrans then renormalises the whole list.
-            If plnecEauto.Ordre > 1 Then
+            If ecranDeplace.Ordre > 1 Then
                 For Each elm In lidePlan.LesPMEcrans
-                    plnecE = elm.Tag
-                    If plnecE.Ordre = plnecEauto.Ordre - 1 Then
-                        plnecE.Ordre += 1
+                    ecranVoisin = elm.Tag
+                    If ecranVoisin.Ordre = ecranDeplace.Ordre - 1 Then
+                        ecranVoisin.Ordre += 1
                         Exit For
                     End If
                 Next
-                plnecEauto.Ordre -= 1
+                ecranDeplace.Ordre -= 1
                 lidePlan.Plan_a_ete_modifie()
                 Reorganiser_ordre_ecrans()
 
@@ -107,19 +107,19 @@ Partial Public Class FRMAccueil
     Private Sub Descendre_Position_Ecran(sender As Object, ecran As PMEcran2) Handles LidePlanControleSimple2.DescendreOrdreEcran
         Try
             Dim lidePlan As Controles.PlanDeMasse.LidePlan2 = sender
-            Dim plnecE, plnecEauto As Ralsaro.SQLite.iMinilog.PlanEcran
-            plnecEauto = ecran.Tag
+            Dim ecranVoisin, ecranDeplace As Ralsaro.SQLite.iMinilog.PlanEcran
+            ecranDeplace = ecran.Tag
             ' Moving down needs 1 <= Ordre < number of screens. This count includes every screen
             ' in LesPMEcrans.
-            If plnecEauto.Ordre < lidePlan.LesPMEcrans.Count AndAlso plnecEauto.Ordre > 0 Then
+            If ecranDeplace.Ordre < lidePlan.LesPMEcrans.Count AndAlso ecranDeplace.Ordre > 0 Then
                 For Each elm In lidePlan.LesPMEcrans
-                    plnecE = elm.Tag
-                    If plnecE.Ordre = plnecEauto.Ordre + 1 Then
-                        plnecE.Ordre -= 1
+                    ecranVoisin = elm.Tag
+                    If ecranVoisin.Ordre = ecranDeplace.Ordre + 1 Then
+                        ecranVoisin.Ordre -= 1
                         Exit For
                     End If
                 Next
-                plnecEauto.Ordre += 1
+                ecranDeplace.Ordre += 1
                 lidePlan.Plan_a_ete_modifie()
                 Reorganiser_ordre_ecrans()
                 LidePlanControleSimple2.RemplirListeEcran(lidePlan.LesPMEcrans)
@@ -216,17 +216,17 @@ Partial Public Class FRMAccueil
 
     Private Sub Monter_Position_Ecran_Clic_Droit(sender As Object, e As System.EventArgs)
         Try
-            Dim lePlnec As Ralsaro.SQLite.iMinilog.PlanEcran = CType(CType(sender, ToolStripMenuItem).Tag, PMEcran2).Tag
+            Dim ecranDeplace As Ralsaro.SQLite.iMinilog.PlanEcran = CType(CType(sender, ToolStripMenuItem).Tag, PMEcran2).Tag
             'Si c'est le premier écran, on ne fait rien
-            If lePlnec.Ordre > 1 Then
+            If ecranDeplace.Ordre > 1 Then
                 For Each elm In LidePlan2.LesPMEcrans
-                    Dim plnecE As Ralsaro.SQLite.iMinilog.PlanEcran = elm.Tag
-                    If plnecE.Ordre = lePlnec.Ordre - 1 Then
-                        plnecE.Ordre += 1
+                    Dim ecranVoisin As Ralsaro.SQLite.iMinilog.PlanEcran = elm.Tag
+                    If ecranVoisin.Ordre = ecranDeplace.Ordre - 1 Then
+                        ecranVoisin.Ordre += 1
                         Exit For
                     End If
                 Next
-                lePlnec.Ordre -= 1
+                ecranDeplace.Ordre -= 1
 
 
                 LidePlan2.Plan_a_ete_modifie()
@@ -244,16 +244,16 @@ Partial Public Class FRMAccueil
 
     Private Sub Descendre_Position_Ecran_Clic_Droit(sender As Object, e As System.EventArgs)
         Try
-            Dim lePlnec As Ralsaro.SQLite.iMinilog.PlanEcran = CType(CType(sender, ToolStripMenuItem).Tag, PMEcran2).Tag
-            If lePlnec.Ordre < LidePlan2.LesPMEcrans.Count AndAlso lePlnec.Ordre > 0 Then
+            Dim ecranDeplace As Ralsaro.SQLite.iMinilog.PlanEcran = CType(CType(sender, ToolStripMenuItem).Tag, PMEcran2).Tag
+            If ecranDeplace.Ordre < LidePlan2.LesPMEcrans.Count AndAlso ecranDeplace.Ordre > 0 Then
                 For Each elm In LidePlan2.LesPMEcrans
-                    Dim plnecE As Ralsaro.SQLite.iMinilog.PlanEcran = elm.Tag
-                    If plnecE.Ordre = lePlnec.Ordre + 1 Then
-                        plnecE.Ordre -= 1
+                    Dim ecranVoisin As Ralsaro.SQLite.iMinilog.PlanEcran = elm.Tag
+                    If ecranVoisin.Ordre = ecranDeplace.Ordre + 1 Then
+                        ecranVoisin.Ordre -= 1
                         Exit For
                     End If
                 Next
-                lePlnec.Ordre += 1
+                ecranDeplace.Ordre += 1
 
                 LidePlan2.Plan_a_ete_modifie()
                 Reorganiser_ordre_ecrans()

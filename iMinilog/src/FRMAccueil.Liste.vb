@@ -55,7 +55,7 @@ Partial Public Class FRMAccueil
         If Me.CBAfficherVoie.Checked AndAlso cpt >= 0 AndAlso cpt < LViMinilides.Items.Count Then
             Dim lv As List(Of Voie) = im.GetLesVoies()
             For Each v As Voie In lv
-                Dim etape_suivante As Boolean = False
+                Dim ligne_trouvee As Boolean = False
 
                 LViMinilides.BeginUpdate()
                 ' Scans only the rows below the device row and stops at the next device row. Blank
@@ -69,7 +69,7 @@ Partial Public Class FRMAccueil
                             LViMinilides.Items.RemoveAt(i)
                             LViMinilides.EndUpdate()
 
-                            etape_suivante = True
+                            ligne_trouvee = True
 
                             Exit For
                         Else
@@ -79,7 +79,7 @@ Partial Public Class FRMAccueil
                             Next
                             LViMinilides.Items(i).ForeColor = item.ForeColor
 
-                            etape_suivante = True
+                            ligne_trouvee = True
 
                             Exit For
                         End If
@@ -92,7 +92,7 @@ Partial Public Class FRMAccueil
 
                 ' A displayed channel with no existing row is inserted at an offset equal to its
                 ' number. For example, with the device at row 4, channel 2 goes to row 6.
-                If Not etape_suivante AndAlso v.Affichee Then
+                If Not ligne_trouvee AndAlso v.Affichee Then
                     item = VoieToListViewItem(v, im)
                     LViMinilides.BeginUpdate()
                     LViMinilides.Items.Insert(cpt + v.Numero, item)

@@ -258,9 +258,9 @@ Partial Public Class FRMAccueil
                     Dim unePlanVoie As Ralsaro.SQLite.iMinilog.PlanVoie = CType(pmCapteur.Tag, Ralsaro.SQLite.iMinilog.PlanVoie)
                     ' miniLide abonné
 
-                    For Each Milide As iMinilide In Me.mLesiMinilides
+                    For Each unIminilide As iMinilide In Me.mLesiMinilides
 
-                        For Each voie As Ralsaro.SQLite.iMinilog.Voie In Milide.GetLesVoies
+                        For Each voie As Ralsaro.SQLite.iMinilog.Voie In unIminilide.GetLesVoies
 
                             ' Every voie of one device is taken to carry that device's id, so the
                             ' first mismatch skips the whole device and moves on to the next.
@@ -287,7 +287,7 @@ Partial Public Class FRMAccueil
                                     ' ajout test si derniere valeur Recup
                                     ' si ca fait plus de 10min pas aquise  la valeur est pas a jour
 
-                                    Dim delai As TimeSpan = Milide.DernierAccesDelai
+                                    Dim delai As TimeSpan = unIminilide.DernierAccesDelai
                                     ' A value read longer ago than the configured number of
                                     ' minutes is shown as "XX unit" rather than the last reading.
                                     If delai.TotalMinutes <= Constantes.Parametres.GetMinutesMesureValide() Then
@@ -296,7 +296,7 @@ Partial Public Class FRMAccueil
                                         pmCapteur.ValeurCouranteStr = "XX " & voie.SigleUnite
                                     End If
 
-                                    If Milide.Actif Then
+                                    If unIminilide.Actif Then
 
                                         Select Case voie.EtatAlarme
 

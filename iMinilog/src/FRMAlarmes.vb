@@ -607,11 +607,11 @@ Public Class FRMAlarmes
                 Dim a As Ralsaro.SQLite.iMinilog.Alarme = CType(sender, ToolStripItem).Tag
                 Dim minilide As New Ralsaro.SQLite.iMinilog.iMinilide(a.IdiMinilide)
                 Dim la_voie As New Ralsaro.SQLite.iMinilog.Voie(minilide, a.NumeroVoie)
-                Dim altograph As New List(Of Voie)
-                altograph.Add(la_voie)
+                Dim voies_graph As New List(Of Voie)
+                voies_graph.Add(la_voie)
                 ' The graph request covers whole days, from the start date to the end date of the
                 ' alarm, and passes the alarm number.
-                RaiseEvent DemandeChargementGraph(Me, New Constantes.DemandeChargementGraphAvecAlarmeEventArgs(altograph, a.DateHeureDebut.Date, a.DateHeureFin.Date, True, True, FrmChoixCapteur.e_Mode_Superposition_Courbes.Par_Salle, False, False, a.Numero))
+                RaiseEvent DemandeChargementGraph(Me, New Constantes.DemandeChargementGraphAvecAlarmeEventArgs(voies_graph, a.DateHeureDebut.Date, a.DateHeureFin.Date, True, True, FrmChoixCapteur.e_Mode_Superposition_Courbes.Par_Salle, False, False, a.Numero))
             End If
         Catch ex As Exception
             iMinilog.AfficherMessageErreur(My.Resources.ERREUR_CONSULTATION_ALARMES, ex, True)

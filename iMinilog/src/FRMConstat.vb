@@ -106,7 +106,7 @@ Public Class FRMConstat
         Dim doc_pdf As New PdfSharpCore.Pdf.PdfDocument
         Dim docDst As New Document
 
-        Dim basRECEDE As String = "SN Ralsaro - iMinilog " & Constantes.VersionProduit
+        Dim pied_de_page As String = "SN Ralsaro - iMinilog " & Constantes.VersionProduit
 
         Dim section_courante As Section = Nothing
         Dim oParagraph As Paragraph
@@ -194,7 +194,7 @@ Public Class FRMConstat
                 oParagraph.Format.Alignment = ParagraphAlignment.Center
             End If
 
-            oParagraph.AddText(basRECEDE)
+            oParagraph.AddText(pied_de_page)
 
             section_courante.PageSetup.TopMargin = Unit.FromCentimeter(0.5)
             section_courante.PageSetup.LeftMargin = Unit.FromCentimeter(1)
@@ -293,7 +293,7 @@ Public Class FRMConstat
                     oParagraph.Format.Alignment = ParagraphAlignment.Center
                 End If
 
-                oParagraph.AddText(basRECEDE)
+                oParagraph.AddText(pied_de_page)
 
                 section_courante.PageSetup.TopMargin = Unit.FromCentimeter(0.5)
                 section_courante.PageSetup.LeftMargin = Unit.FromCentimeter(1)
@@ -638,12 +638,12 @@ Public Class FRMConstat
 
                 Dim ligneConstat As Ralsaro.iMinilog.Mesure.LigneConstat = Ralsaro.iMinilog.Mesure.CalculerLigneConstat(lesMesures2, parametre.SeuilBas, parametre.SeuilHaut, parametre.Delai)
 
-                Dim litl As New LigneConstatiMinilideVoie
-                litl.iMinilide = iMinilide
-                litl.Voie = parametre.Voie
-                litl.Parametre = parametre
-                litl.LigneConstat = ligneConstat
-                mLesLignesConstatsiMinilidesVoies.Add(litl)
+                Dim ligne_voie As New LigneConstatiMinilideVoie
+                ligne_voie.iMinilide = iMinilide
+                ligne_voie.Voie = parametre.Voie
+                ligne_voie.Parametre = parametre
+                ligne_voie.LigneConstat = ligneConstat
+                mLesLignesConstatsiMinilidesVoies.Add(ligne_voie)
 
                 If detail_chargement_courant IsNot Nothing Then
                     mFRMDetailsDetailsChargements.AjouterDetailChargementParDelegate(detail_chargement_courant.Description & " " & TimeSpanToString(Now.Subtract(deb)), detail_chargement_courant)

@@ -202,23 +202,23 @@ Public Class FRMRechercheIMinilides
                 End If
 
                 Dim lvi As ListViewItem = LVIMinilides.SelectedItems(0)
-                Dim WMinilide As iMinilide = CType(lvi.Tag, iMinilide)
+                Dim leiMinilide As iMinilide = CType(lvi.Tag, iMinilide)
 
                 'Clic droit, menu paramètres
                 Dim ctx As New Windows.Forms.ContextMenuStrip
 
                 ' The menu entry reuses BTNParametrer_Click, so it acts on the selected row
                 ' exactly like the button.
-                ctx.Items.Add(String.Format(My.Resources.PARAMETRER_LE_IMINILIDE, WMinilide.Nom), _
+                ctx.Items.Add(String.Format(My.Resources.PARAMETRER_LE_IMINILIDE, leiMinilide.Nom), _
                               My.Resources.parametres, _
                               New EventHandler(AddressOf BTNParametrer_Click))
 
                 If lvi.Checked = True Then
-                    ctx.Items.Add(String.Format(My.Resources.DECOCHER_LE_IMINILIDE, WMinilide.Nom), _
+                    ctx.Items.Add(String.Format(My.Resources.DECOCHER_LE_IMINILIDE, leiMinilide.Nom), _
                                   Nothing, _
                                   New EventHandler(AddressOf LVIMinilides_CocherDecocher))
                 Else
-                    ctx.Items.Add(String.Format(My.Resources.COCHER_LE_IMINILIDE, WMinilide.Nom), _
+                    ctx.Items.Add(String.Format(My.Resources.COCHER_LE_IMINILIDE, leiMinilide.Nom), _
                                   Nothing, _
                                   New EventHandler(AddressOf LVIMinilides_CocherDecocher))
                 End If
@@ -261,10 +261,10 @@ Public Class FRMRechercheIMinilides
 
             'Récupérer le IMinilide
             Dim lvi As ListViewItem = LVIMinilides.SelectedItems(0)
-            Dim WMinilide As iMinilide = CType(lvi.Tag, iMinilide)
+            Dim leiMinilide As iMinilide = CType(lvi.Tag, iMinilide)
 
             'Ouvrir la fenêtre des paramètres et mettre à jour l'adresse ip du iMinilide
-            Dim w As New FRMParametreIMinilide(WMinilide)
+            Dim w As New FRMParametreIMinilide(leiMinilide)
             ' Parameters are sent only when the settings window is confirmed with OK.
             If w.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 'Envoyer les paramètres
