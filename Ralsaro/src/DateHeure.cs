@@ -29,7 +29,7 @@ namespace Ralsaro
 
         public long UnixTimeStamp
         {
-            get { return checked((long)Math.Round((double)(Math.Floor(mInstant.ToUnixTimeTicks() / 1E7)))); }
+            get { return checked((long)Math.Floor(mInstant.ToUnixTimeTicks() / 1E7)); }
         }
 
         public DateTime DateTime

@@ -343,11 +343,11 @@ Partial Public Class SelviLin
                 ' Only downward crossings count: the previous value above 63, the current one at
                 ' or below it.
                 If precedentValeur > 63 AndAlso p.Valeur <= 63 Then
-                    pente = (precedentValeur - CDbl(p.Valeur)) / CDbl((p.DateHeure - precedentDateHeure).TotalSeconds)
+                    pente = (precedentValeur - CDbl(p.Valeur)) / (p.DateHeure - precedentDateHeure).TotalSeconds
                     ' Linear interpolation between the two points. Example: 70 at t0 and 60 at
                     ' t0+20 s gives a slope of 0.5/s, so the crossing is at t0 + (70-63)/0.5 =
                     ' t0+14 s.
-                    t = precedentDateHeure.AddSeconds(((CDbl(precedentValeur) - CDbl(63)) / pente))
+                    t = precedentDateHeure.AddSeconds(((precedentValeur - 63) / pente))
                     l = New LGLigne(Me, Nothing)
                     l.EchelleY = c.EchelleY
                     l.Orientation = LGLigne.e_Orientation.Verticale
@@ -361,8 +361,8 @@ Partial Public Class SelviLin
                 ' When one step crosses both thresholds, l and seuilFranchi are overwritten here, so
                 ' only the crossing of 10 is added for that step.
                 If precedentValeur > 10 AndAlso p.Valeur <= 10 Then
-                    pente = (precedentValeur - CDbl(p.Valeur)) / CDbl((p.DateHeure - precedentDateHeure).TotalSeconds)
-                    t = precedentDateHeure.AddSeconds(((CDbl(precedentValeur) - CDbl(10)) / pente))
+                    pente = (precedentValeur - CDbl(p.Valeur)) / (p.DateHeure - precedentDateHeure).TotalSeconds
+                    t = precedentDateHeure.AddSeconds(((precedentValeur - 10) / pente))
                     l = New LGLigne(Me, Nothing)
                     l.EchelleY = c.EchelleY
                     l.Orientation = LGLigne.e_Orientation.Verticale

@@ -479,7 +479,7 @@ Public Class LidePlanControleSimple2
     Private Sub Btn_Documentation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Btn_Documentation.Click
         Try
             ' The manual is looked up in a doc folder under the startup directory.
-            Dim pathDoc = Path.Combine(Application.StartupPath.ToString, "doc", My.Resources.NOM_PDF_DOCUMENTATION.ToString())
+            Dim pathDoc = Path.Combine(Application.StartupPath, "doc", My.Resources.NOM_PDF_DOCUMENTATION)
             If System.IO.File.Exists(pathDoc) Then
                 Try
                     System.Diagnostics.Process.Start(pathDoc)
@@ -488,7 +488,7 @@ Public Class LidePlanControleSimple2
                     System.Diagnostics.Process.Start("xdg-open", ControlChars.Quote & pathDoc & ControlChars.Quote)
                 End Try
             Else
-                MessageBox.Show(New Form() With {.TopMost = True}, String.Format(My.Resources.ERREUR_DOCUMENTATION_NON_TROUVEE, ControlChars.Quote & My.Resources.NOM_PDF_DOCUMENTATION.ToString() & ControlChars.Quote), My.Resources.ERREUR, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(New Form() With {.TopMost = True}, String.Format(My.Resources.ERREUR_DOCUMENTATION_NON_TROUVEE, ControlChars.Quote & My.Resources.NOM_PDF_DOCUMENTATION & ControlChars.Quote), My.Resources.ERREUR, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Catch ex As Exception
             ' The message adds the exception message and its full text below the resource text.

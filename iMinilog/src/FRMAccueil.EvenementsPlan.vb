@@ -101,10 +101,9 @@ Partial Public Class FRMAccueil
             If TypeOf objet_colle Is PMCapteur2 Then ' d'un capteur à un autre
                 Dim pmc As PMCapteur2 = CType(objet_colle, PMCapteur2)
                 If pmc.Tag.GetType() Is GetType(PlanVoie) Then
-                    Dim o As Object = ((CType(pmc.Tag, PlanVoie)).Clone())
-                    Dim p As PlanVoie = CType(o, PlanVoie)
+                    Dim p As PlanVoie = CType(CType(pmc.Tag, PlanVoie).Clone(), PlanVoie)
                     p.Id = -1
-                    pmc.Tag = o
+                    pmc.Tag = p
                 End If
             End If
         Catch ex As Exception

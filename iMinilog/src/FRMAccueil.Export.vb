@@ -58,7 +58,7 @@ Partial Public Class FRMAccueil
         ' Logo height keeps its aspect ratio at 150 wide. Example: a 300 x 100 logo gives 50. It
         ' is drawn 3 px from the bottom-right corner.
         Dim hauteur As Integer = CInt(Math.Round(CDbl(My.Resources.logo.Height) / My.Resources.logo.Width * largeur, 0))
-        dessin.DrawImage(My.Resources.logo, CInt(res_image.Width) - (largeur + offset), CInt(res_image.Height) - (hauteur + offset), largeur, hauteur)
+        dessin.DrawImage(My.Resources.logo, res_image.Width - (largeur + offset), res_image.Height - (hauteur + offset), largeur, hauteur)
 
         ' Any extension not listed, including one in capitals such as ".PNG", saves as BMP.
         format_image = Drawing.Imaging.ImageFormat.Bmp

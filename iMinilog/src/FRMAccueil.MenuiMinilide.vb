@@ -115,18 +115,18 @@ Partial Public Class FRMAccueil
                     End If
 
                     ' The Tag is the channel, so the handler takes its single-channel branch.
-                    Menu.Items.Add(My.Resources.CONSULTER_LES_MESURES, My.Resources.mesures, AddressOf iMinilide_ConsulterLesMesures).Tag = CType(Voie, Ralsaro.SQLite.iMinilog.Voie)
-                    Menu.Items.Add(My.Resources.CONSULTER_LES_ALARMES, My.Resources.alarme, AddressOf iMinilide_ConsulterLesAlarmes).Tag = CType(Voie, Ralsaro.SQLite.iMinilog.Voie)
+                    Menu.Items.Add(My.Resources.CONSULTER_LES_MESURES, My.Resources.mesures, AddressOf iMinilide_ConsulterLesMesures).Tag = Voie
+                    Menu.Items.Add(My.Resources.CONSULTER_LES_ALARMES, My.Resources.alarme, AddressOf iMinilide_ConsulterLesAlarmes).Tag = Voie
                     ' This matches the display text from TypeAppareilToString, not the enum used
                     ' in the logger branch. Changing that text hides the cycle entries for
                     ' channels.
                     If iMinilide.TypeAppareilToString = "i-MINILide Connect" Then
-                        Menu.Items.Add(My.Resources.CONSULTER_LES_CYCLES, My.Resources.cycle, AddressOf iMinilide_ConsulterLesCycles).Tag = CType(Voie, Ralsaro.SQLite.iMinilog.Voie)
-                        Menu.Items.Add(My.Resources.CONSULTER_LES_CYCLES_63_10, My.Resources.cycle, AddressOf iMinilide_ConsulterLesCycles63_10).Tag = CType(Voie, Ralsaro.SQLite.iMinilog.Voie)
+                        Menu.Items.Add(My.Resources.CONSULTER_LES_CYCLES, My.Resources.cycle, AddressOf iMinilide_ConsulterLesCycles).Tag = Voie
+                        Menu.Items.Add(My.Resources.CONSULTER_LES_CYCLES_63_10, My.Resources.cycle, AddressOf iMinilide_ConsulterLesCycles63_10).Tag = Voie
                     End If
 
                     Menu.Items.Add("-")
-                    Menu.Items.Add(My.Resources.AFFICHER_CONFIGURATION_VOIE_PAGE_WEB, My.Resources.parametres, AddressOf iMinilide_AfficherPageWebConfigurationVoie).Tag = CType(Voie, Ralsaro.SQLite.iMinilog.Voie)
+                    Menu.Items.Add(My.Resources.AFFICHER_CONFIGURATION_VOIE_PAGE_WEB, My.Resources.parametres, AddressOf iMinilide_AfficherPageWebConfigurationVoie).Tag = Voie
                 End If
 
                 ' Séparateur pour la gestion des iMinilides

@@ -436,8 +436,7 @@ Partial Public Class FRMCycles
     Public Sub Apercu() Implements IFenetreImprimable.Apercu
         Dim frm_apercu As New Ralsaro.Controles.Apercu.FrmApercu
         ' The preview form receives the document as DDL text and renders it itself.
-        Dim ligne_fine_renderer As String = MigraDocCore.DocumentObjectModel.IO.DdlWriter.WriteToString(Me.GenererDocumentExport())
-        frm_apercu.Ddl = ligne_fine_renderer
+        frm_apercu.Ddl = MigraDocCore.DocumentObjectModel.IO.DdlWriter.WriteToString(Me.GenererDocumentExport())
         frm_apercu.ShowDialog()
     End Sub
 

@@ -921,7 +921,7 @@ Public Class FRMMainMDI
             choix.AjouterImage(My.Resources.symbole_iminilidecuisine)
             For Each im As Ralsaro.SQLite.iMinilog.iMinilide In liste_iminilide
                 ' Only devices that manage cycles are offered.
-                If DirectCast(im, Ralsaro.iMinilog.iMinilide).GereLesCycles Then
+                If im.GereLesCycles Then
                     choix.AjouterElement(im, 0, False)
                 End If
             Next
@@ -998,7 +998,7 @@ Public Class FRMMainMDI
             choix.AjouterImage(My.Resources.symbole_iminilidecuisine)
             For Each im As Ralsaro.SQLite.iMinilog.iMinilide In liste_iminilide
                 ' Only devices of type iMinilideConnectCuisine are offered.
-                If DirectCast(im, Ralsaro.iMinilog.iMinilide).TypeAppareil = Ralsaro.iMinilog.iMinilide.eTypeAppareil.iMinilideConnectCuisine Then
+                If im.TypeAppareil = Ralsaro.iMinilog.iMinilide.eTypeAppareil.iMinilideConnectCuisine Then
                     choix.AjouterElement(im, 0, False)
                 End If
             Next
