@@ -103,10 +103,10 @@ Partial Public Class SelviLin
     ''' <summary>class interne permettant de stocker toutes les informations sur l'échelle Y</summary>
     Public Class EchelleY
         Public Unite As String = String.Empty
-        Public YMin As Single = 0
-        Public YMax As Single = 20
+        Public YMin As Single = DEFAULT_Y_MIN
+        Public YMax As Single = DEFAULT_Y_MAX
         ''' <summary>pas sur l'axe Y</summary>
-        Private mPasY As Single = 1
+        Private mPasY As Single = DEFAULT_PAS_Y
         ''' <summary>
         ''' The setter rounds the requested step, raises it to at least m_Min_Pas_Y, then widens it
         ''' so the scale shows no more than m_Max_Axe_Y lines.
@@ -441,15 +441,15 @@ Partial Public Class SelviLin
         Dim tropGrand As Boolean = False
         ' Infinite bounds are reset to the default range 0..20.
         If m_Y_Min <= Single.NegativeInfinity OrElse m_Y_Min >= Single.PositiveInfinity OrElse m_Y_Max <= Single.NegativeInfinity OrElse m_Y_Max >= Single.PositiveInfinity Then
-            m_Y_Min = 0
-            m_Y_Max = 20
+            m_Y_Min = DEFAULT_Y_MIN
+            m_Y_Max = DEFAULT_Y_MAX
         End If
 
         ' Each scale's bounds are checked and reset on their own.
         For Each yEch As EchelleY In Me.mLesEchellesY
             If yEch.YMin <= Single.NegativeInfinity OrElse yEch.YMin >= Single.PositiveInfinity OrElse yEch.YMax <= Single.NegativeInfinity OrElse yEch.YMax >= Single.PositiveInfinity Then
-                yEch.YMin = 0
-                yEch.YMax = 20
+                yEch.YMin = DEFAULT_Y_MIN
+                yEch.YMax = DEFAULT_Y_MAX
             End If
             ' One infinite step among the scales or the main Y step is enough to trigger a single
             ' call to NormaliserEchelle.

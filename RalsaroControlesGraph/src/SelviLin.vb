@@ -93,8 +93,8 @@ Partial Public Class SelviLin
     Private m_X_Min As DateTime = Now.AddDays(-1)
     Private m_X_Max As DateTime = Now
 
-    Private m_Y_Min As Single = 0 'Contiendra la valeur minimum en Y fournie à la création du graphic
-    Private m_Y_Max As Single = 20 'Contiendra la valeur maximum en Y fournie à la création du graphic
+    Private m_Y_Min As Single = DEFAULT_Y_MIN 'Contiendra la valeur minimum en Y fournie à la création du graphic
+    Private m_Y_Max As Single = DEFAULT_Y_MAX 'Contiendra la valeur maximum en Y fournie à la création du graphic
 
     Public Property Pas_X() As Integer
         Get
@@ -190,7 +190,7 @@ Partial Public Class SelviLin
             RaiseEvent OnPasModifie(Me, New EventArgs)
         End Set
     End Property
-    Private m_Pas_Y As Single = 1
+    Private m_Pas_Y As Single = DEFAULT_PAS_Y
 
     Private mLesEchellesY As New List(Of EchelleY)
 

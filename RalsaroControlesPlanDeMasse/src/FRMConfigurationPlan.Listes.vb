@@ -18,7 +18,7 @@ Partial Public Class FRMConfigurationPlan
     ''' <remarks></remarks>
     Private Sub ChargerListeObjectPlan()
         If mLidePlan IsNot Nothing Then
-            Dim pos As Integer = Native.GetScrollPos(TV_ListObject.Handle, 1)
+            Dim pos As Integer = Native.GetScrollPos(TV_ListObject.Handle, Native.SB_VERT)
 
             Dim TitreFont As New Font(Control.DefaultFont, FontStyle.Italic)
             Dim CapteurFont As New Font(Control.DefaultFont, FontStyle.Italic)
@@ -250,7 +250,7 @@ Partial Public Class FRMConfigurationPlan
             Set_Ancienne_selection_TreeView()
 
 
-            Native.SetScrollPos(TV_ListObject.Handle, 1, pos, False) 'Set the vertical scroll bar to pos
+            Native.SetScrollPos(TV_ListObject.Handle, Native.SB_VERT, pos, False) 'Set the vertical scroll bar to pos
 
             ' Liste qui sauvegarde les noeud ouvert.
             mSaveNodesOpen = listNodeOpen

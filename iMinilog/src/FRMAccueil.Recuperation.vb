@@ -670,7 +670,7 @@ Partial Public Class FRMAccueil
                 If (miMinilideAChargerEnPriorite Is Nothing) Then
                     ' This 5-second wait sets the interval between passes when no device is
                     ' given priority.
-                    System.Threading.Thread.Sleep(5000)
+                    System.Threading.Thread.Sleep(SECONDES_ENTRE_CHARGEMENT * 1000)
                 Else
                     miMinilideAChargerEnPriorite = Nothing
                 End If

@@ -1499,7 +1499,7 @@ Public Class FRMGraph
         Try
             While (True)
                 ' One pass every 10 seconds. The loop only ends through ThreadAbortException.
-                System.Threading.Thread.Sleep(10000) ' 10 secondes
+                System.Threading.Thread.Sleep(GRAPH_TEMPS_REEL_NB_SECONDES_CHARGEMENT * 1000)
 
                 ' Recuperer de La BDD toutes les courbes.
                 Dim index As Integer = 0
@@ -1663,7 +1663,7 @@ Public Class FRMGraph
 
                         ' The shift is a tenth of the visible width, in seconds. A 24 h window (86
                         ' 400 s) gives a delta of 8 640 s, that is 2 h 24 min.
-                        Dim delta As Integer = date_diff.TotalSeconds * 10 / 100
+                        Dim delta As Integer = date_diff.TotalSeconds * GRAPH_MOUVEMENT_AUTOMATIQUE_PCT_MARGE_ECHELLE_X / 100
 
                         ' Comparing a DateTime with Nothing compares it with DateTime.MinValue.
                         ' The shift only runs once all three dates have been filled by a graph.
