@@ -1,6 +1,6 @@
 Imports Ralsaro.Conversion.Conversion
 Imports Ralsaro.Sys
-Imports Magick
+Imports ImageMagick
 
 Partial Public Class FRMConfigurationPlan
     Inherits System.Windows.Forms.Form
