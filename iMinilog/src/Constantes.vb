@@ -250,13 +250,10 @@ Public Module Constantes
         ''' </summary>
         Public Shared Property LesConfigurationCapteurs() As List(Of ConfigurationCapteur)
             Get
-                Dim texte As String = GetPreference(NOM_PARAM_CONFIGURATION_CAPTEUR)
-                ' Nothing stored yet: no preset, rather than deserializing empty text, which throws.
-                If String.IsNullOrEmpty(texte) Then Return New List(Of ConfigurationCapteur)
-                Dim reader As New StringReader(texte)
-                Dim serializer As XmlSerializer = New XmlSerializer(GetType(List(Of String)))
-                Dim les_cc_string As List(Of String) = CType(serializer.Deserialize(reader), List(Of String))
+                Dim les_cc_string As List(Of String) = CType(GetPreferenceXmlType(NOM_PARAM_CONFIGURATION_CAPTEUR, GetType(List(Of String))), List(Of String))
                 Dim ret As New List(Of ConfigurationCapteur)
+                ' Nothing stored yet: no preset.
+                If les_cc_string Is Nothing Then Return ret
 
                 For Each s As String In les_cc_string
                     Dim f() As String = s.Split(","c)
