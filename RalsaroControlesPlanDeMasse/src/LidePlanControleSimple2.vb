@@ -445,7 +445,10 @@ Public Class LidePlanControleSimple2
                 ' holds the screen object that the handlers read back.
                 Me.ListView_Ecran.Items(Me.ListView_Ecran.Items.Count - 1).Tag = lesEcrans(k)
                 ' Selects the current screen. Only one can match while MultiSelect is off.
-                If lesEcrans(k).NumEcran = Me.LidePlan.EcranEnCours Then Me.ListView_Ecran.Items(k).Selected = True
+                If lesEcrans(k).NumEcran = Me.LidePlan.EcranEnCours Then
+                    Me.ListView_Ecran.Items(k).Selected = True
+                    Me.ListView_Ecran.Items(k).Focused = True
+                End If
             Next
 
         End If

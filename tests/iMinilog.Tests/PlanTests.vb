@@ -167,6 +167,39 @@ Public Class PlanTests
         End Try
     End Sub
 
+    ' Écrans, plan modifiable: right after Monter, a right-click on the screen still highlighted
+    ' opens the menu of that screen, as after a left click.
+    <Fact>
+    Public Sub UnClicDroitApresMonterOuvreLeMenuDeLEcranDeplace()
+        Dim accueil As Form = NouvelAccueil(Path.Combine(Path.GetTempPath(), "iminilog_plan_" & Guid.NewGuid.ToString("N"), "iMinilog.db"))
+        Dim plan = CType(Controle(accueil, "LidePlan2"), LidePlan2)
+        Dim panneau = CType(Controle(accueil, "LidePlanControleSimple2"), LidePlanControleSimple2)
+        accueil.Show()
+        CType(Controle(accueil, "TCiMinilides"), TabControl).SelectedTab = CType(Controle(accueil, "TPLidePlan"), TabPage)
+        Dim noms As New Queue(Of String)({"Salle A", "Salle B"})
+        Using garde = Repondre(New List(Of Integer), "FRMAjouterEcran", Sub(d)
+                                                                           d.GetType().GetProperty("Nom").SetValue(d, noms.Dequeue())
+                                                                           CType(Controle(d, "BTNValider"), Button).PerformClick()
+                                                                       End Sub)
+            Appeler(accueil, "AjouterEcran", plan)
+            Appeler(accueil, "AjouterEcran", plan)
+        End Using
+        Dim menu As String = Nothing
+        AddHandler panneau.ClickDroitListeEcran, Sub(lp, e, ecran) menu = ecran.Titre
+        Try
+            CType(Controle(panneau, "CheckBox_Modifiable"), CheckBox).Checked = True
+            panneau.Btn_Monter_Ordre_Ecran.PerformClick()
+            Dim liste = CType(Controle(panneau, "ListView_Ecran"), ListView)
+            Assert.Equal({"Salle B", "Salle A"}, liste.Items.Cast(Of ListViewItem).Skip(1).Select(Function(i) i.Text))
+            Assert.Equal("Salle B", liste.SelectedItems(0).Text)
+            Dim point = liste.SelectedItems(0).Bounds.Location + New Size(2, 2)
+            GetType(Control).GetMethod("OnMouseDown", Prive).Invoke(liste, {New MouseEventArgs(MouseButtons.Right, 1, point.X, point.Y, 0)})
+            Assert.Equal("Salle B", menu)
+        Finally
+            accueil.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub LaLicencePlanResteRefuseeAvecOuSansCle()
         Dim accueil As Form = NouvelAccueil(Path.Combine(Path.GetTempPath(), "iminilog_plan_" & Guid.NewGuid.ToString("N"), "iMinilog.db"))
