@@ -326,6 +326,7 @@ Public Class Voie
         mControleAlarme = v.mControleAlarme
         mAlarmeSeuilBas = v.mAlarmeSeuilBas
         mAlarmeSeuilHaut = v.mAlarmeSeuilHaut
+        mAlarmeDelai = v.mAlarmeDelai
         mEtatAlarme = v.mEtatAlarme
         mValeurEnCours = v.mValeurEnCours
         mLibelleUnite = v.mLibelleUnite

@@ -242,8 +242,8 @@ Public Class AccueilAppareilsTests
         End Try
     End Sub
 
-    ' A polling pass copies channels, alarms and cycles, then the measures numbered after the last
-    ' stored one as the device makes them.
+    ' A polling pass copies channels (with their alarm delay), alarms and cycles, then the measures
+    ' numbered after the last stored one as the device makes them.
     <Fact>
     Public Sub Interrogation_EnregistreLesMesuresApresLaDerniere()
         Dim f As Form = Ouvrir(mAppareils.Adresse)
@@ -251,6 +251,7 @@ Public Class AccueilAppareilsTests
             Assert.True(Interroge(mAppareils.Adresse))
             Dim im As Stockage.iMinilide = Enregistre(mAppareils.Adresse)
             Dim v As Stockage.Voie = CType(im.GetLesVoies()(0), Stockage.Voie)
+            Assert.Equal(15, v.AlarmeDelai)
             Assert.True(Attendre(Function() Enregistre(mAppareils.Adresse).GetNumeroDerniereMesure() >= 4))
             Dim derniere As Long = Enregistre(mAppareils.Adresse).GetNumeroDerniereMesure()
             Assert.True(Attendre(Function() Enregistre(mAppareils.Adresse).GetNumeroDerniereMesure() > derniere))
