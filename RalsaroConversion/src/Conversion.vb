@@ -477,17 +477,17 @@ Public Module Conversion
         Dim dimanche_paques As New DateTime(annee, mois_paques, jour_paques)
 
         'LUNDI DE PAQUE
-        If d = dimanche_paques.AddDays(1) Then
+        If d.Date = dimanche_paques.AddDays(1) Then
             nom_jour_ferie = "Lundi de Pâques"
             Return True
         End If
         'Ascension
-        If d = dimanche_paques.AddDays(39) Then
+        If d.Date = dimanche_paques.AddDays(39) Then
             nom_jour_ferie = "Ascension"
             Return True
         End If
         'Pentecôte
-        If d = dimanche_paques.AddDays(50) Then
+        If d.Date = dimanche_paques.AddDays(50) Then
             nom_jour_ferie = "Lundi de Pentecôte"
             Return True
         End If

@@ -40,6 +40,8 @@ Public Class BaseTests
         Assert.True(Ralsaro.Conversion.DateEstFeriee(New Date(2024, 4, 1)))
         Assert.True(Ralsaro.Conversion.DateEstFeriee(New Date(2024, 5, 9)))
         Assert.True(Ralsaro.Conversion.DateEstFeriee(New Date(2024, 5, 20)))
+        ' At any time of those days too.
+        Assert.True(Ralsaro.Conversion.DateEstFeriee(New Date(2026, 4, 6, 10, 30, 0)))
         nom = "inchangé"
         Assert.False(Ralsaro.Conversion.DateEstFeriee(New Date(2024, 4, 2), nom))
         Assert.Equal("inchangé", nom)
