@@ -663,11 +663,11 @@ Public Module Conversion
         For i As Integer = 1 To nb_caractere
             Dim rand = rnd.Next(1, nb_options + 1)
             If rand = 1 Then
-                o &= ChrW(rnd.Next(65, 90))
+                o &= ChrW(rnd.Next(65, 91))
             ElseIf rand = option_minuscule Then
-                o &= ChrW(rnd.Next(97, 122))
+                o &= ChrW(rnd.Next(97, 123))
             ElseIf rand = option_chiffre Then
-                o &= rnd.Next(0, 9).ToString
+                o &= rnd.Next(0, 10).ToString
             End If
         Next
 

@@ -29,6 +29,9 @@ Public Class BaseTests
         Assert.Equal("", Ralsaro.Conversion.TimeSpanToString(TimeSpan.FromMilliseconds(500)))
         Assert.Equal("01h 05min 03s ", Ralsaro.Conversion.TimeSpanToString(New TimeSpan(1, 5, 3)))
         Assert.Equal("2j 01s ", Ralsaro.Conversion.TimeSpanToString(New TimeSpan(2, 0, 0, 1)))
+
+        ' A random string draws from A-Z, a-z and 0-9, the last of each included.
+        Assert.Equal(62, Ralsaro.Conversion.RandString(5000).Distinct().Count())
     End Sub
 
     <Fact>
