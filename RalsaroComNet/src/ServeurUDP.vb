@@ -46,11 +46,11 @@ Public Class ServeurUDP
                 anyip = state.e
 
                 Dim newip As ConnexionUDP.UdpState = New ConnexionUDP.UdpState()
-                newip.e = anyip
                 newip.u = udpclient
                 newip.p = ipinfo
 
                 Dim Buffer As Byte() = udpclient.EndReceive(ar, anyip)
+                newip.e = anyip
                 ' The next receive is posted before the callback runs, so datagrams can be taken
                 ' in while the callback works.
                 udpclient.BeginReceive(AddressOf ReceiveCallback, state)

@@ -37,15 +37,19 @@ Public Class LibrairiesTests
     Public Sub ServeurUDP_RecoitUnDatagramme()
         Dim port = PortLibre(SocketType.Dgram, ProtocolType.Udp)
         Dim recu As Byte() = Nothing
+        Dim expediteur As IPEndPoint = Nothing
         Dim arrive As New ManualResetEvent(False)
         Dim serveur As New ServeurUDP(port, Sub(etat, data)
                                                 recu = data
+                                                expediteur = etat.e
                                                 arrive.Set()
                                             End Sub)
-        Using envoi As New UdpClient()
+        Using envoi As New UdpClient(New IPEndPoint(IPAddress.Loopback, 0))
             envoi.Send(New Byte() {7, 8, 9}, 3, "127.0.0.1", port)
+            Assert.True(arrive.WaitOne(5000))
+            ' The callback is handed the sender, to which an answer goes.
+            Assert.Equal(envoi.Client.LocalEndPoint, expediteur)
         End Using
-        Assert.True(arrive.WaitOne(5000))
         Assert.Equal(New Byte() {7, 8, 9}, recu)
     End Sub
 
