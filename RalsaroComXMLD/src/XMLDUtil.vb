@@ -140,7 +140,7 @@ Public Class XMLDConversion
             If s = "0" OrElse s = "True" OrElse s = "O" Then
                 resultat = True
                 Return True
-            ElseIf s = "-1" OrElse s = "False" OrElse s = "N" Then
+            ElseIf s = "1" OrElse s = "-1" OrElse s = "False" OrElse s = "N" Then
                 resultat = False
                 Return True
             Else

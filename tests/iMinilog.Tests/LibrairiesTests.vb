@@ -53,6 +53,17 @@ Public Class LibrairiesTests
         Assert.Equal(New Byte() {7, 8, 9}, recu)
     End Sub
 
+    ' RalsaroComXMLD: "1" reads as False whether a failure throws or not; other text throws.
+    <Fact>
+    Public Sub XMLDConversion_StringToBoolean()
+        For Each exception_si_echec In {False, True}
+            Dim resultat As Boolean = True
+            Assert.True(XMLDConversion.StringToBoolean("1", resultat, exception_si_echec))
+            Assert.False(resultat)
+        Next
+        Assert.Throws(Of Exception)(Function() XMLDConversion.StringToBoolean("oui", False, True))
+    End Sub
+
     <Fact>
     Public Sub Connexion_AdressesEtMasques()
         Assert.True(Connexion.AdresseIPValide("192.168.1.20"))
