@@ -68,6 +68,20 @@ Public Class PlanTests
         Return accueil
     End Function
 
+    ''' <summary>
+    ''' Runs ajouts with each new-screen window named by the next of noms and validated, as a user
+    ''' fills it in.
+    ''' </summary>
+    Private Shared Sub NommerLesNouveauxEcrans(ajouts As Action, ParamArray noms As String())
+        Dim suivants As New Queue(Of String)(noms)
+        Using garde = Repondre(New List(Of Integer), "FRMAjouterEcran", Sub(d)
+                                                                           d.GetType().GetProperty("Nom").SetValue(d, suivants.Dequeue())
+                                                                           CType(Controle(d, "BTNValider"), Button).PerformClick()
+                                                                       End Sub)
+            ajouts()
+        End Using
+    End Sub
+
     Private Shared Function Champ(o As Object, nom As String) As Object
         Return o.GetType().GetField(nom, Prive).GetValue(o)
     End Function
@@ -146,15 +160,11 @@ Public Class PlanTests
     Public Sub UnEcranAjouteApresUneSuppressionRevientAuDemarrage()
         Dim accueil As Form = NouvelAccueil(Path.Combine(Path.GetTempPath(), "iminilog_plan_" & Guid.NewGuid.ToString("N"), "iMinilog.db"))
         Dim plan = CType(Controle(accueil, "LidePlan2"), LidePlan2)
-        Dim noms As New Queue(Of String)({"Provisoire", "Serre RDC"})
-        Using garde = Repondre(New List(Of Integer), "FRMAjouterEcran", Sub(d)
-                                                                           d.GetType().GetProperty("Nom").SetValue(d, noms.Dequeue())
-                                                                           CType(Controle(d, "BTNValider"), Button).PerformClick()
-                                                                       End Sub)
-            Appeler(accueil, "AjouterEcran", plan)
-            Appeler(accueil, "SupprimerEcran", plan, plan.GetEcranEnCours)
-            Appeler(accueil, "AjouterEcran", plan)
-        End Using
+        NommerLesNouveauxEcrans(Sub()
+                                    Appeler(accueil, "AjouterEcran", plan)
+                                    Appeler(accueil, "SupprimerEcran", plan, plan.GetEcranEnCours)
+                                    Appeler(accueil, "AjouterEcran", plan)
+                                End Sub, "Provisoire", "Serre RDC")
         plan.LesPMCapteurs.Add(New PMCapteur2 With {.NumEcran = plan.GetEcranEnCours.NumEcran, .Titre = "Frigo", .Taille = 80,
                                .Tag = New PlanVoie With {.Id = -1, .IdIminilide = CType(iMinilide.LesiMinilides().Single(), iMinilide).Id, .NumeroVoie = 1}})
         accueil = EnregistrerEtRedemarrer(accueil, plan)
@@ -176,14 +186,10 @@ Public Class PlanTests
         Dim panneau = CType(Controle(accueil, "LidePlanControleSimple2"), LidePlanControleSimple2)
         accueil.Show()
         CType(Controle(accueil, "TCiMinilides"), TabControl).SelectedTab = CType(Controle(accueil, "TPLidePlan"), TabPage)
-        Dim noms As New Queue(Of String)({"Salle A", "Salle B"})
-        Using garde = Repondre(New List(Of Integer), "FRMAjouterEcran", Sub(d)
-                                                                           d.GetType().GetProperty("Nom").SetValue(d, noms.Dequeue())
-                                                                           CType(Controle(d, "BTNValider"), Button).PerformClick()
-                                                                       End Sub)
-            Appeler(accueil, "AjouterEcran", plan)
-            Appeler(accueil, "AjouterEcran", plan)
-        End Using
+        NommerLesNouveauxEcrans(Sub()
+                                    Appeler(accueil, "AjouterEcran", plan)
+                                    Appeler(accueil, "AjouterEcran", plan)
+                                End Sub, "Salle A", "Salle B")
         Dim menu As String = Nothing
         AddHandler panneau.ClickDroitListeEcran, Sub(lp, e, ecran) menu = ecran.Titre
         Try
@@ -196,7 +202,8 @@ Public Class PlanTests
             GetType(Control).GetMethod("OnMouseDown", Prive).Invoke(liste, {New MouseEventArgs(MouseButtons.Right, 1, point.X, point.Y, 0)})
             Assert.Equal("Salle B", menu)
         Finally
-            accueil.Dispose()
+            ' Closing, unlike Dispose, stops the window's polling threads.
+            accueil.Close()
         End Try
     End Sub
 
