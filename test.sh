@@ -2,7 +2,8 @@
 # Builds the whole solution and runs the xunit tests under Mono (Xvfb for the Forms). Each test class
 # runs in a Mono process of its own, since Mono's X11 driver is shared by every window thread of a
 # process; a class that runs longer than 5 minutes counts as failed. A class whose process gives no
-# result (Mono now and then hangs unloading the test domain after the last test) runs once more.
+# result (Mono now and then hangs unloading the test domain after the last test), or whose Xvfb could
+# not be opened (seen once), runs once more.
 # Arguments go to the xunit runner.
 set -o pipefail
 cd "$(dirname "$0")"
@@ -19,7 +20,7 @@ for c in $classes; do
       -noshadow -parallel none -class "$c" "$@" 2>&1 | tee "$log"
     rc=$?
     total=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' "$log" | tail -1)
-    [ -n "$total" ] && break
+    [ -n "$total" ] && ! grep -q "Could not open display" "$log" && break
   done
   rm -f "$log"
   if [ -z "$total" ]; then echo "$c: no result (exit $rc)"; failed=$((failed + 1)); continue; fi
