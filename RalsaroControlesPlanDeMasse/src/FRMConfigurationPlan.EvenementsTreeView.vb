@@ -120,7 +120,7 @@ Partial Public Class FRMConfigurationPlan
                                 ' selection to the parent node if it is tagged, otherwise to
                                 ' the first tagged root node, so a tagged node stays selected.
                                 If e.Node.Nodes.Count > 0 AndAlso ((Not mPosteSelected Is Nothing AndAlso TypeOf (e.Node.Nodes(0).Tag) Is PMPoste2) OrElse (Not mCapteurSelected Is Nothing AndAlso TypeOf (e.Node.Nodes(0).Tag) Is PMCapteur2) OrElse (Not mLienEcranSelected Is Nothing AndAlso TypeOf (e.Node.Nodes(0).Tag) Is lienEcran)) Then
-                                    If Not e.Node.Parent.Tag Is Nothing Then
+                                    If Not e.Node.Parent Is Nothing AndAlso Not e.Node.Parent.Tag Is Nothing Then
                                         Me.TV_ListObject.SelectedNode = e.Node.Parent
                                     Else
                                         For Each node As TreeNode In Me.TV_ListObject.Nodes
@@ -148,6 +148,7 @@ Partial Public Class FRMConfigurationPlan
                         Dim item As ToolStripItem
 
                         Dim copyitem As New ContextMenuStrip
+                        AddHandler copyitem.Closed, Sub() Me.BeginInvoke(New MethodInvoker(Sub() copyitem.Dispose()))
                         copyitem.ShowImageMargin = True
 
                         ' Disabled header showing the node's name.
