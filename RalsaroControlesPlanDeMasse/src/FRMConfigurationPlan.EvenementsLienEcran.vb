@@ -68,7 +68,7 @@ Partial Public Class FRMConfigurationPlan
         Try
             ' The picture is cleared and the object gets Nothing as its imported image. The delete
             ' button then hides itself, because there is no image left to remove.
-            Set_Champ_Image(PictureBox_Config_Image_Capteur, Btn_Config_Image_Supprimer_Ecran, Nothing)
+            Set_Champ_Image(PictureBox_Config_Image_Capteur, Btn_Config_Image_Supprimer_Capteur, Nothing)
             Modifier_Image_import(Nothing)
             If TypeOf sender Is Button Then : DirectCast(sender, Button).Hide()
             End If
@@ -374,13 +374,13 @@ Partial Public Class FRMConfigurationPlan
 #Region " Propriétés Image"
     Private Sub Btn_Config_Image_Software_LienEcran_Click(ByVal Sender As Object, ByVal e As System.EventArgs) Handles Btn_Config_Image_Software_LienEcran.Click
         Try
-            Selection_image(PictureBox_Config_Image_LienEcran, Btn_Config_Image_Supprimer_Capteur)
+            Selection_image(PictureBox_Config_Image_LienEcran, Btn_Config_Image_Supprimer_LienEcran)
         Catch
         End Try
     End Sub
     Private Sub Btn_Config_Image_LienEcran_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Btn_Config_Image_LienEcran.Click
         Try
-            Importer_image(PictureBox_Config_Image_LienEcran, Btn_Config_Image_Supprimer_Capteur)
+            Importer_image(PictureBox_Config_Image_LienEcran, Btn_Config_Image_Supprimer_LienEcran)
         Catch
         End Try
     End Sub
@@ -498,11 +498,12 @@ Partial Public Class FRMConfigurationPlan
     Private Sub Btn_Enregistrer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Btn_Enregistrer.Click
         Try
             ' The button is disabled before sending, so a second click cannot start another save.
-            ' Nothing in this handler enables it again, even when Envoi_Enregistrer_Plan throws.
+            ' It is enabled again here only when Envoi_Enregistrer_Plan throws.
             Btn_Enregistrer.Enabled = False
             Envoi_Enregistrer_Plan()
-        Catch
-
+        Catch ex As Exception
+            Btn_Enregistrer.Enabled = True
+            AfficherMessageBoxErreur(ex.Message)
         End Try
     End Sub
 
