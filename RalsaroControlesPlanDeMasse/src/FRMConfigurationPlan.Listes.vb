@@ -7,6 +7,9 @@ Partial Public Class FRMConfigurationPlan
 
 #Region "Déclaration des variables globales"
 
+    Private mTitreFontPrecedente As Font
+    Private mCapteurFontPrecedente As Font
+
 #End Region
 
 #Region "Lister objets sur le plan du TreeView"
@@ -30,6 +33,10 @@ Partial Public Class FRMConfigurationPlan
 
             TV_ListObject.BeginUpdate()
             TV_ListObject.Nodes.Clear()
+            If mTitreFontPrecedente IsNot Nothing Then mTitreFontPrecedente.Dispose()
+            If mCapteurFontPrecedente IsNot Nothing Then mCapteurFontPrecedente.Dispose()
+            mTitreFontPrecedente = TitreFont
+            mCapteurFontPrecedente = CapteurFont
 
             For Each e As PMEcran2 In mLidePlan.LesPMEcrans
                 Dim noeudEcran As New TreeNode
@@ -545,23 +552,27 @@ Partial Public Class FRMConfigurationPlan
     End Sub
 
     Private Sub Selection_image(ByVal pc As PictureBox, ByVal btn As Button)
-        Dim F As New FRMChoixImage
-        F.TopMost = True
-        If F.ShowDialog = DialogResult.OK Then
-            Try
-                Dim img As System.Drawing.Image = New Bitmap(F.ImageChoisie)
-                If img IsNot Nothing Then
-                    Set_Champ_Image(pc, btn, img)
+        Using F As New FRMChoixImage
+            F.TopMost = True
+            If F.ShowDialog = DialogResult.OK Then
+                Try
+                    Dim img As System.Drawing.Image = New Bitmap(F.ImageChoisie)
+                    If img IsNot Nothing Then
+                        Set_Champ_Image(pc, btn, img)
 
-                    Modifier_Image_Selection(img.Clone(), CStr(F.ImageChoisie.Tag))
-                End If
-            Catch ex As Exception
-            End Try
-        End If
+                        Modifier_Image_Selection(img.Clone(), CStr(F.ImageChoisie.Tag))
+                    End If
+                Catch ex As Exception
+                    AfficherMessageBoxErreur(ex.Message)
+                End Try
+            End If
+        End Using
     End Sub
 
     Private Sub AfficherMessageBoxErreur(ByVal message As String)
-        MessageBox.Show(New Form With {.TopMost = True}, message, My.Resources.ERREUR, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Using owner As New Form With {.TopMost = True}
+            MessageBox.Show(owner, message, My.Resources.ERREUR, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Using
     End Sub
 
 
