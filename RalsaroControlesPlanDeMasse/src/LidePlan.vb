@@ -270,7 +270,7 @@ Partial Public Class LidePlan
                         ' before zooming.
                         rect = New Rectangle(CoordonnesControlVersPlan(rect.Location), TailleControlVersPlan(rect.Size))
 
-                        EffectuerZoom(rect)
+                        If rect.Width > 0 AndAlso rect.Height > 0 Then EffectuerZoom(rect)
                 End Select
 
         End Select
@@ -378,6 +378,7 @@ Partial Public Class LidePlan
                         mGraphics.FillRectangle(P_.Brush, rect)
                         P_.Color = Color.FromArgb(255, 0, 82, 255)
                         mGraphics.DrawRectangle(P_, rect)
+                        P_.Dispose()
                 End Select
 
                 ' Covers the whole control with a half-transparent grey on top of everything
@@ -386,6 +387,7 @@ Partial Public Class LidePlan
                     Dim rect As New Rectangle(0, 0, Me.Width, Me.Height)
                     Dim P_ As New Pen(Color.FromArgb(125, 125, 125, 125))
                     mGraphics.FillRectangle(P_.Brush, rect)
+                    P_.Dispose()
 
                 End If
             Catch ex As Exception
