@@ -49,6 +49,7 @@ Public Class LidePlanControleSimple
     Private mTempsAcquittementB As Integer = -1
     Private mPeriodeAcquisition As Integer = 1
     Private mEnZoom As Boolean = False
+    Private mTimerBlink As Timers.Timer
 
 #End Region
 
@@ -331,9 +332,14 @@ Public Class LidePlanControleSimple
 
         ' Ajoutez une initialisation quelconque après l'appel InitializeComponent().
 
-        Dim t As New Timers.Timer With {.Interval = 500, .Enabled = False}
+        Dim t As New Timers.Timer With {.Interval = 500, .Enabled = False, .SynchronizingObject = Me}
+        mTimerBlink = t
         t.Start()
         AddHandler t.Elapsed, AddressOf TimerBlink_Elapbsed
+    End Sub
+
+    Private Sub LidePlanControleSimple_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If mTimerBlink IsNot Nothing Then mTimerBlink.Dispose()
     End Sub
 
     ''' <summary>
