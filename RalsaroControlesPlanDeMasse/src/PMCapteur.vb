@@ -184,22 +184,26 @@ Public Class PMCapteur
 
         Dim Rect As Rectangle = GetRectangle(pm, pmp)
 
-        pm.Graphics.FillRectangle(New Pen(mCouleurFond).Brush, Rect)
+        Using fond As New SolidBrush(mCouleurFond)
+            pm.Graphics.FillRectangle(fond, Rect)
+        End Using
         'Titre
         If mAfficherTitreVueGenerale = True Then
             Dim TailleGlobale As Single = 10.0F
             Dim texteTitre = mTitre & " (" & mNumCapteur.ToString & ")"
-            Dim Taille = pm.Graphics.MeasureString(texteTitre, New Font("Arial", TailleGlobale, FontStyle.Regular))
+            Dim Taille = Mesurer(pm.Graphics, texteTitre, New Font("Arial", TailleGlobale, FontStyle.Regular))
             While Taille.Width > Rect.Width
                 TailleGlobale = TailleGlobale - 1
                 If TailleGlobale <= 0 Then Exit While
-                Taille = pm.Graphics.MeasureString(texteTitre, New Font("Arial", TailleGlobale, FontStyle.Regular))
+                Taille = Mesurer(pm.Graphics, texteTitre, New Font("Arial", TailleGlobale, FontStyle.Regular))
             End While
             If TailleGlobale > 0 Then
                 Dim x As Integer = Conversion.DoubleToIntegerProche((Rect.Width - Taille.Width) / 2)
                 pm.Graphics.FillRectangle(Brushes.White, Rect.X, Rect.Y + Rect.Height, Rect.Width, Taille.Height)
                 pm.Graphics.DrawRectangle(Pens.Black, Rect.X, Rect.Y + Rect.Height, Rect.Width, Taille.Height)
-                pm.Graphics.DrawString(texteTitre, New Font("Arial", TailleGlobale, FontStyle.Regular), Brushes.Black, Rect.X + x, Rect.Y + Rect.Height)
+                Using police As New Font("Arial", TailleGlobale, FontStyle.Regular)
+                    pm.Graphics.DrawString(texteTitre, police, Brushes.Black, Rect.X + x, Rect.Y + Rect.Height)
+                End Using
                 Dim hauteurTitre As Integer = Conversion.DoubleToIntegerProche(Taille.Height)
             End If
         End If
@@ -214,25 +218,34 @@ Public Class PMCapteur
         End If
 
         Dim TailleGlobaleTexte As Single = 10.0F
-        Dim Taille2 = pm.Graphics.MeasureString(Texte, New Font(NomPolice, TailleGlobaleTexte, FontStyle.Bold, GraphicsUnit.Pixel))
+        Dim Taille2 = Mesurer(pm.Graphics, Texte, New Font(NomPolice, TailleGlobaleTexte, FontStyle.Bold, GraphicsUnit.Pixel))
         ' The value goes down 0.25 px at a time from 10 px until it fits both the height and the
         ' width, with 2 px of slack on the width, which takes at most 40 steps. If it reaches 0
         ' nothing is drawn.
         While Taille2.Width > Rect.Width + 2 OrElse Taille2.Height > Rect.Height 'Marge
             TailleGlobaleTexte = TailleGlobaleTexte - 0.25F
             If TailleGlobaleTexte <= 0 Then Exit While
-            Taille2 = pm.Graphics.MeasureString(Texte, New Font(NomPolice, TailleGlobaleTexte, FontStyle.Bold, GraphicsUnit.Pixel))
+            Taille2 = Mesurer(pm.Graphics, Texte, New Font(NomPolice, TailleGlobaleTexte, FontStyle.Bold, GraphicsUnit.Pixel))
         End While
         If TailleGlobaleTexte > 0 Then
             ' The same 2 px of slack is used so the text is centred over the widened width. For
             ' example, Rect 30 wide and text 28 wide gives x = 2.
             Dim x As Integer = Conversion.DoubleToIntegerProche((Rect.Width + 2 - Taille2.Width) / 2)
             Dim y As Integer = Conversion.DoubleToIntegerProche((Rect.Height / 2) - (Taille2.Height / 2))
-            pm.Graphics.DrawString(Texte, New Font(NomPolice, TailleGlobaleTexte, FontStyle.Bold, GraphicsUnit.Pixel), New Pen(mCouleurTexte).Brush, Rect.X + x, Rect.Y + y)
+            Using police As New Font(NomPolice, TailleGlobaleTexte, FontStyle.Bold, GraphicsUnit.Pixel), pinceau As New SolidBrush(mCouleurTexte)
+                pm.Graphics.DrawString(Texte, police, pinceau, Rect.X + x, Rect.Y + y)
+            End Using
         End If
         ' The border is drawn last so the value text cannot cover it.
         Dim stylo As New Pen(Color.Black, 1)
         pm.Graphics.DrawRectangle(stylo, Rect)
+        stylo.Dispose()
     End Sub
+
+    Private Shared Function Mesurer(ByVal g As Graphics, ByVal texte As String, ByVal police As Font) As SizeF
+        Using police
+            Return g.MeasureString(texte, police)
+        End Using
+    End Function
 
 End Class
