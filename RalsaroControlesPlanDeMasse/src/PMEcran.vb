@@ -116,11 +116,15 @@ Public Class PMEcran2
     ''' </summary>
     Friend Sub Dessiner(ByVal pm As LidePlan2, ByVal taille As Size)
         ' réalise le dessin de l'écran 
-        pm.Graphics.FillRectangle(New Pen(mCouleurFond).Brush, 0, 0, pm.ClientRectangle.Width, pm.ClientRectangle.Height)
+        Using brFond As New SolidBrush(mCouleurFond)
+            pm.Graphics.FillRectangle(brFond, 0, 0, pm.ClientRectangle.Width, pm.ClientRectangle.Height)
+        End Using
 
         ' le bord
         Dim rectEcran As Rectangle = New Rectangle
-        pm.Graphics.DrawRectangle(New Pen(mCouleurBord, mTailleBord), rectEcran.X - mTailleBord, rectEcran.Y - mTailleBord, rectEcran.Width + mTailleBord, rectEcran.Height + mTailleBord)
+        Using penBord As New Pen(mCouleurBord, mTailleBord)
+            pm.Graphics.DrawRectangle(penBord, rectEcran.X - mTailleBord, rectEcran.Y - mTailleBord, rectEcran.Width + mTailleBord, rectEcran.Height + mTailleBord)
+        End Using
 
         ' l'image éventuelle
         If ImageFond IsNot Nothing Then
@@ -157,7 +161,9 @@ Public Class PMEcran2
 
         ' le bord
         rectEcran = GetRectangleEcranZoom(pm)
-        pm.Graphics.DrawRectangle(New Pen(mCouleurBord, mTailleBord), rectEcran.X - mTailleBord, rectEcran.Y - mTailleBord, rectEcran.Width + mTailleBord, rectEcran.Height + mTailleBord)
+        Using penBord As New Pen(mCouleurBord, mTailleBord)
+            pm.Graphics.DrawRectangle(penBord, rectEcran.X - mTailleBord, rectEcran.Y - mTailleBord, rectEcran.Width + mTailleBord, rectEcran.Height + mTailleBord)
+        End Using
 
         If pm.DEBUG Then
             pm.Graphics.DrawString("InterpolationMode : " & pm.Graphics.InterpolationMode.ToString, New System.Drawing.Font(FontFamily.GenericSansSerif, 10), Brushes.Blue, New Point(10, 10))
