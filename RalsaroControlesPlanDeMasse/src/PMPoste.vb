@@ -107,7 +107,9 @@ Public Class PMPoste
                     CouleurEtat = CleCouleurCGLideToColor(3)
             End Select
 
-            pm.Graphics.FillRectangle(New Pen(CouleurEtat).Brush, RectanglePoste)
+            Using brosseEtat As New SolidBrush(CouleurEtat)
+                pm.Graphics.FillRectangle(brosseEtat, RectanglePoste)
+            End Using
             pm.Graphics.DrawRectangle(penPoste, RectanglePoste)
         Else
             ' A station that rounds to zero pixels is still marked, with a diagonal line and a red
@@ -115,6 +117,7 @@ Public Class PMPoste
             pm.Graphics.DrawLine(penPoste, RectanglePoste.Location, RectanglePoste.Location + RectanglePoste.Size)
             pm.Graphics.DrawRectangle(Pens.Red, RectanglePoste)
         End If
+        penPoste.Dispose()
 
         ' enfin son titre 
         Dim pt As Point = New Point(DoubleToIntegerProche(((mPositionTitre.X / pm.Taille.Width * Taille.Width) + mPosition.X) / pm.Taille.Width * pm.Width), DoubleToIntegerProche(((mPositionTitre.Y / pm.Taille.Height * Taille.Height) + mPosition.Y) / pm.Taille.Height * pm.Height))
@@ -126,7 +129,10 @@ Public Class PMPoste
             Dim fontT As String = "Arial"
             Dim Caption As String = mTitre & " (" & mNumPoste.ToString & ")"
             Dim fontSize As Double = 10
-            Dim sizeS As SizeF = pm.Graphics.MeasureString(Caption, New Font(fontT, CSng(fontSize), FontStyle.Underline, GraphicsUnit.Pixel))
+            Dim sizeS As SizeF
+            Using fontMesure As New Font(fontT, CSng(fontSize), FontStyle.Underline, GraphicsUnit.Pixel)
+                sizeS = pm.Graphics.MeasureString(Caption, fontMesure)
+            End Using
             ' The font shrinks by 0.25 px until the caption fits between its start and the
             ' station's right edge plus 2 px. Starting from 10 px, this takes at most 40 steps.
             While sizeS.Width > (RectanglePoste.X + RectanglePoste.Width) - pt.X + 2
@@ -134,13 +140,17 @@ Public Class PMPoste
                 If fontSize <= 0 Then
                     Exit While
                 End If
-                sizeS = pm.Graphics.MeasureString(Caption, New Font(fontT, CSng(fontSize), FontStyle.Underline, GraphicsUnit.Pixel))
+                Using fontBoucle As New Font(fontT, CSng(fontSize), FontStyle.Underline, GraphicsUnit.Pixel)
+                    sizeS = pm.Graphics.MeasureString(Caption, fontBoucle)
+                End Using
             End While
             ' If no size above zero fits, for example when the caption starts past the station's
             ' right edge, nothing is drawn.
             If fontSize > 0 Then
 
-                pm.Graphics.DrawString(Caption, New Font(fontT, CSng(fontSize), FontStyle.Underline, GraphicsUnit.Pixel), Brushes.Black, pt.X, pt.Y)
+                Using fontTitre As New Font(fontT, CSng(fontSize), FontStyle.Underline, GraphicsUnit.Pixel)
+                    pm.Graphics.DrawString(Caption, fontTitre, Brushes.Black, pt.X, pt.Y)
+                End Using
             End If
         End If
     End Sub
