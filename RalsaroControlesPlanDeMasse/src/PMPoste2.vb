@@ -237,9 +237,12 @@ Public Class PMPoste2
         ' Only a polygon with a positive area is outlined and filled. The title below is still
         ' handled when this is skipped.
         If aire > 0 Then
+            p.Dispose()
             p = GetPolygone(pm)
             'Dessiner l'îlot
-            pm.Graphics.DrawPath(New Pen(mCouleurBord, 2), p)
+            Using crayon As New Pen(mCouleurBord, 2)
+                pm.Graphics.DrawPath(crayon, p)
+            End Using
 
             If pm.EstModifiable = True Then
                 'En cours de modif on n'affiche pas la couleur du point
@@ -251,7 +254,9 @@ Public Class PMPoste2
                         pm.Graphics.FillEllipse(pm.CouleurSelection, CSng(pos.X - 4), CSng(pos.Y - 4), 8, 8)
                     Next
                 Else
-                    pm.Graphics.FillPath(New SolidBrush(mCouleurFond), p)
+                    Using pinceau_fond As New SolidBrush(mCouleurFond)
+                        pm.Graphics.FillPath(pinceau_fond, p)
+                    End Using
 
                     'Dessiner les points
                     For Each pos As PointF In mLesPoints
@@ -268,7 +273,9 @@ Public Class PMPoste2
                 End If
             Else
                 'Juste une couleur de fond joli couleur
-                pm.Graphics.FillPath(New SolidBrush(mCouleurFond), p)
+                Using pinceau_fond As New SolidBrush(mCouleurFond)
+                    pm.Graphics.FillPath(pinceau_fond, p)
+                End Using
             End If
 
         End If
@@ -287,11 +294,11 @@ Public Class PMPoste2
             Dim taille As Single = mPoliceTitre.SizeInPoints * ((CDec(100 - percentzone) / 100) + 1)
 
             ' At 6 or less the title is not drawn at all, so small zoom levels hide it.
-            If taille > mTailleCacherTexte Then
+            If taille > mTailleCacherTexte AndAlso mLesPoints IsNot Nothing AndAlso mLesPoints.Count >= 3 Then
                 'Calculer le centre du polygone
                 Dim centre As PointF = CentrePolygone(pm)
 
-                Dim police_dessin As New Font(mPoliceTitre.FontFamily, taille, mPoliceTitre.Style)
+                Using police_dessin As New Font(mPoliceTitre.FontFamily, taille, mPoliceTitre.Style)
 
                 'Calculer la taille du texte sur l'écran
                 Dim taille_texte As SizeF = pm.Graphics.MeasureString(mTitre, police_dessin)
@@ -303,13 +310,17 @@ Public Class PMPoste2
                 ' path and the offset is 0.
                 Dim p2 As New PointF(centre.X - taille_texte.Width / 2 + PositionTitre.Width / 100 * (rn.Width / 2), centre.Y - taille_texte.Height / 2 + PositionTitre.Height / 100 * (rn.Height / 2))
                 If police_dessin.SizeInPoints > 0 Then
-                    pm.Graphics.DrawString(mTitre, police_dessin, (New Pen(mCouleurTexte)).Brush, p2.X, p2.Y)
+                    Using pinceau As New SolidBrush(mCouleurTexte)
+                        pm.Graphics.DrawString(mTitre, police_dessin, pinceau, p2.X, p2.Y)
+                    End Using
                 End If
+                End Using
 
             End If
 
         End If
 
+        p.Dispose()
 
     End Sub
 
@@ -368,7 +379,10 @@ Public Class PMPoste2
             ' Shoelace formula over the outline in control coordinates. For example, the square
             ' (0,0),(10,0),(10,10),(0,10) gives 100. The absolute value makes clockwise and
             ' counter-clockwise outlines give the same area.
-            Dim sz() As PointF = GetPolygone(pm).PathPoints
+            Dim sz() As PointF
+            Using chemin As GraphicsPath = GetPolygone(pm)
+                sz = chemin.PathPoints
+            End Using
             Dim Area As Double = 0
             For i As Integer = 0 To sz.Length - 1
                 Dim j As Integer = (i + 1) Mod mLesPoints.Count
@@ -434,6 +448,7 @@ Public Class PMPoste2
             c.X = r.X + r.Width / 2
             c.Y = r.Y + r.Height / 2
         End If
+        g.Dispose()
         Return c
     End Function
 
