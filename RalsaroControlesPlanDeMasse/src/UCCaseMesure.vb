@@ -146,8 +146,10 @@ Public Class UCCaseMesure
         End Select
 
         'Fond du cadre
-        g.FillRectangle((New Pen(couleur_fond_cadre).Brush), r)
-        g.DrawRectangle(New Pen(couleur_cadre), r)
+        Using pinceau_fond_cadre As New SolidBrush(couleur_fond_cadre), stylo_cadre As New Pen(couleur_cadre)
+            g.FillRectangle(pinceau_fond_cadre, r)
+            g.DrawRectangle(stylo_cadre, r)
+        End Using
 
         'La mesure
         Dim texte As String = mMesure
@@ -158,6 +160,7 @@ Public Class UCCaseMesure
         ' Shrink the font until the text fits strictly inside the frame. The counter ends one
         ' below the size of the last font measured, and 0 means nothing is drawn.
         While (taille_texte.Width >= r.Width OrElse taille_texte.Height >= r.Height) AndAlso taille_police_texte > 0
+            police_texte.Dispose()
             police_texte = New Font("Arial", taille_police_texte)
             taille_police_texte = taille_police_texte - 1
             taille_texte = g.MeasureString(texte, police_texte)
@@ -169,12 +172,14 @@ Public Class UCCaseMesure
 
 
         'Détails1
+        police_texte.Dispose()
         police_texte = New Font("Arial", 12, FontStyle.Bold)
         texte = mDetails1
         taille_texte = g.MeasureString(texte, police_texte)
         g.DrawString(texte, police_texte, Brushes.Black, r.X + (r.Width - taille_texte.Width) / 2, r.Y + 2)
 
         'Détails2
+        police_texte.Dispose()
         police_texte = New Font("Arial", 10)
         texte = mDetails2
         taille_texte = g.MeasureString(texte, police_texte)
@@ -183,6 +188,7 @@ Public Class UCCaseMesure
         g.DrawString(texte, police_texte, Brushes.Black, r.X + (r.Width - taille_texte.Width) / 2, r.Y + (r.Height - ((taille_texte.Height + 2) * 2 - 4)))
 
         'Détails3
+        police_texte.Dispose()
         police_texte = New Font("Arial", 10, FontStyle.Bold)
         texte = mDetails3
         taille_texte = g.MeasureString(texte, police_texte)
@@ -192,10 +198,12 @@ Public Class UCCaseMesure
         r = New Rectangle(10, 10, Width - 20, HAUTEUR_TITRE)
         taille_texte = New SizeF(Single.MaxValue, Single.MaxValue)
         taille_police_texte = 30
+        police_texte.Dispose()
         police_texte = New Font("Arial", taille_police_texte)
 
         ' Same shrinking rule as for the measurement, starting at 30 and fitted to the title band.
         While (taille_texte.Width >= r.Width OrElse taille_texte.Height >= r.Height) AndAlso taille_police_texte > 0
+            police_texte.Dispose()
             police_texte = New Font("Arial", taille_police_texte)
             taille_police_texte = taille_police_texte - 1
             taille_texte = g.MeasureString(mNom, police_texte)
@@ -204,6 +212,7 @@ Public Class UCCaseMesure
         If taille_police_texte > 0 Then
             g.DrawString(mNom, police_texte, Brushes.Black, r.X + (r.Width - taille_texte.Width) / 2, r.Y + (r.Height - taille_texte.Height) / 2)
         End If
+        police_texte.Dispose()
 
     End Sub
 
