@@ -330,6 +330,7 @@ Imports System.Runtime.Serialization
             Dim Taille As Single = mPoliceTitre.SizeInPoints * ((restantSur100 / 100) + 1)
             Dim p As New Font(mPoliceTitre.FontFamily, Taille, mPoliceTitre.Style, GraphicsUnit.Point)
             Dim TailleTexte As Size = TextRenderer.MeasureText(s, p)
+            p.Dispose()
             If mPoliceTitre.SizeInPoints > 0 Then
                 Dim rect As RectangleF = Me.GetRectangle(pm)
                 ' The offset is negative when the text is wider than the box, so the title
@@ -404,8 +405,12 @@ Imports System.Runtime.Serialization
         End If
         ' The fill is painted after the icon, so a CouleurFond that is not transparent covers the
         ' icon. The default, Transparent, leaves the icon visible.
-        pm.Graphics.FillRectangle(New Pen(mCouleurFond).Brush, rect)
-        pm.Graphics.DrawRectangle(New Pen(Me.CouleurBord, mTailleBord), rect.X, rect.Y, rect.Width, rect.Height)
+        Using brFond As New SolidBrush(mCouleurFond)
+            pm.Graphics.FillRectangle(brFond, rect)
+        End Using
+        Using penBord As New Pen(Me.CouleurBord, mTailleBord)
+            pm.Graphics.DrawRectangle(penBord, rect.X, rect.Y, rect.Width, rect.Height)
+        End Using
 
         'Titre
         If mAfficherTitre = True Then
@@ -456,9 +461,15 @@ Imports System.Runtime.Serialization
                 End Select
                 ' The background and frame are drawn before the text, otherwise they would hide
                 ' it. The text starts at the frame's top-left corner.
-                pm.Graphics.FillRectangle(New Pen(mCouleurFondTitre).Brush, rectTitre)
-                pm.Graphics.DrawRectangle(New Pen(mCouleurBordTitre), rectTitre)
-                pm.Graphics.DrawString(mTitre, mPoliceTitre, New Pen(mCouleurTexte).Brush, rectTitre.Location)
+                Using brFondTitre As New SolidBrush(mCouleurFondTitre)
+                    pm.Graphics.FillRectangle(brFondTitre, rectTitre)
+                End Using
+                Using penBordTitre As New Pen(mCouleurBordTitre)
+                    pm.Graphics.DrawRectangle(penBordTitre, rectTitre)
+                End Using
+                Using brTexte As New SolidBrush(mCouleurTexte)
+                    pm.Graphics.DrawString(mTitre, mPoliceTitre, brTexte, rectTitre.Location)
+                End Using
             End If
         End If
         ' The overlay covers the box only and leaves the title as it is.
@@ -522,6 +533,7 @@ Imports System.Runtime.Serialization
 
         mAfficherTitre = le.mAfficherTitre
         mAfficherTitre = le.mAfficherTitre
+        mBaseTailleSansIcone = le.mBaseTailleSansIcone
         mCouleurBord = le.mCouleurBord
         mCouleurBordTitre = le.mCouleurBordTitre
         mCouleurFond = le.mCouleurFond
