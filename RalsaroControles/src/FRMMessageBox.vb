@@ -162,7 +162,7 @@ Public Class FRMMessageBox
         ' the padding around it, as AutoSize does (Mono's form does not grow by itself, and its
         ' table may end above its last row, which hid the buttons: the table reaches that row).
         TableLayoutPanel.MinimumSize = New Size(TableLayoutPanel.MinimumSize.Width, FLPButtons.Bottom + FLPButtons.Margin.Bottom)
-        Me.Size = TableLayoutPanel.Size
+        Me.ClientSize = TableLayoutPanel.Size
         Me.ClientSize = New Size(TableLayoutPanel.Right + Padding.Right, TableLayoutPanel.Bottom + Padding.Bottom)
     End Sub
 
