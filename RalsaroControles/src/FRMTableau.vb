@@ -121,6 +121,7 @@ Public Class FRMTableau
             ' changes nothing.
             If elt.Code = code Then
                 elt.Valeur = valeur
+                elt.LesValeurs = Nothing
             End If
         Next
     End Sub
@@ -155,12 +156,12 @@ Public Class FRMTableau
                     ' An element added with a name and a single value fills the first two columns.
                     ' Any further columns stay empty.
                     cel(0) = elt.Nom
-                    cel(1) = elt.Valeur.ToString
+                    If cel.Length > 1 AndAlso elt.Valeur IsNot Nothing Then cel(1) = elt.Valeur.ToString
                 Else
                     ' Columns beyond the supplied values stay empty, and values past the last
                     ' column are dropped.
                     For i As Integer = 0 To Math.Min(elt.LesValeurs.Count, cel.Length) - 1
-                        cel(i) = elt.LesValeurs(i).ToString
+                        If elt.LesValeurs(i) IsNot Nothing Then cel(i) = elt.LesValeurs(i).ToString
                     Next
                 End If
                 'Créé un élément à partir des valeurs de l'élément et l'ajoute à la liste.
