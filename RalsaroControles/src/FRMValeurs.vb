@@ -113,11 +113,14 @@ Public Class FRMValeurs
 
     Private Sub BTNValider_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNValider.Click
         Dim i As Integer = 0
+        ' The first invalid value stops here and leaves the form open with a non-OK result,
+        ' before any element is copied.
+        For Each c As Control In FLPGeneral.Controls
+            If TypeOf c Is UCValeur AndAlso Not CType(c, UCValeur).ValeurCorrecte Then Exit Sub
+        Next
         For Each c As Control In FLPGeneral.Controls
             If TypeOf c Is UCValeur Then
                 Dim uc As UCValeur = CType(c, UCValeur)
-                ' The first invalid value stops here and leaves the form open with a non-OK
-                ' result. Elements already copied stay replaced.
                 If Not uc.ValeurCorrecte Then Exit Sub
                 ' The index relies on the panel's row order matching mLesElements, as built by
                 ' RemplirLesElements.
