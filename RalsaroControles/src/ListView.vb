@@ -186,18 +186,27 @@ Public Class ListView : Inherits System.Windows.Forms.ListView
                 If mCouleurDegradeeHeader Then
                     ' Top half uses the base colour, bottom half the same colour with each RGB
                     ' channel times 0.8 and alpha kept. Example: 200,100,50 becomes 160,80,40.
-                    e.Graphics.FillRectangle(New Pen(mCouleurFondEntete).Brush, e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height \ 2)
-                    e.Graphics.FillRectangle(New Pen(Color.FromArgb(mCouleurFondEntete.A, mCouleurFondEntete.R * 0.8, _
-                                                                    mCouleurFondEntete.G * 0.8, _
-                                                                    mCouleurFondEntete.B * 0.8)) _
-                                             .Brush, e.Bounds.X, e.Bounds.Y + e.Bounds.Height \ 2, _
-                                             e.Bounds.Width, e.Bounds.Height \ 2)
+                    Using b As New SolidBrush(mCouleurFondEntete)
+                        e.Graphics.FillRectangle(b, e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height \ 2)
+                    End Using
+                    Using b As New SolidBrush(Color.FromArgb(mCouleurFondEntete.A, mCouleurFondEntete.R * 0.8, _
+                                                             mCouleurFondEntete.G * 0.8, _
+                                                             mCouleurFondEntete.B * 0.8))
+                        e.Graphics.FillRectangle(b, e.Bounds.X, e.Bounds.Y + e.Bounds.Height \ 2, _
+                                                 e.Bounds.Width, e.Bounds.Height \ 2)
+                    End Using
                 Else
-                    e.Graphics.FillRectangle(New Pen(mCouleurFondEntete).Brush, e.Bounds.X, e.Bounds.Y, _
-                                             e.Bounds.Width, e.Bounds.Height)
+                    Using b As New SolidBrush(mCouleurFondEntete)
+                        e.Graphics.FillRectangle(b, e.Bounds.X, e.Bounds.Y, _
+                                                 e.Bounds.Width, e.Bounds.Height)
+                    End Using
                 End If
-                e.Graphics.DrawRectangle(New Pen(mCouleurSeparations, mEpaisseurSeparations), e.Bounds)
-                e.Graphics.DrawString(e.Header.Text, f, New Pen(mCouleurTexte).Brush, e.Bounds, sf)
+                Using p As New Pen(mCouleurSeparations, mEpaisseurSeparations)
+                    e.Graphics.DrawRectangle(p, e.Bounds)
+                End Using
+                Using b As New SolidBrush(mCouleurTexte)
+                    e.Graphics.DrawString(e.Header.Text, f, b, e.Bounds, sf)
+                End Using
 
                 Dim avecTC As Boolean = False
                 'On mémorise la taille de la colonne 
@@ -249,7 +258,7 @@ Public Class ListView : Inherits System.Windows.Forms.ListView
             ' lower.
             Dim cbRec As System.Drawing.Rectangle = New Rectangle(e.Bounds.X, e.Bounds.Y, 15, 15)
             'On change les couleurs pour montrer que la collone est selectionnée
-            If Me.SelectedItems.Count > 0 AndAlso Me.SelectedItems.Item(0).SubItems.Contains(e.SubItem) Then
+            If e.Item.Selected Then
                 If e.SubItem.BackColor = MyBase.BackColor Then backC = SystemColors.Highlight
                 If e.SubItem.ForeColor = MyBase.ForeColor Then foreC = SystemColors.HighlightText
             End If
@@ -266,6 +275,7 @@ Public Class ListView : Inherits System.Windows.Forms.ListView
 
             'Si la colonne est la 1ère on regarde si elle a une icone
             If e.ColumnIndex = 0 AndAlso e.Item.ImageIndex >= 0 Then
+                If iconeSI IsNot Nothing Then iconeSI.Dispose()
                 iconeSI = e.Item.ImageList.Images.Item(e.Item.ImageIndex)
                 bnds.X += iconeSI.Width
             End If
@@ -284,7 +294,9 @@ Public Class ListView : Inherits System.Windows.Forms.ListView
             Using f As StringFormat = aligne
                 ' The background goes first so the checkbox, text and icon are painted over
                 ' it.
-                e.Graphics.FillRectangle(New Pen(backC).Brush, e.SubItem.Bounds)
+                Using b As New SolidBrush(backC)
+                    e.Graphics.FillRectangle(b, e.SubItem.Bounds)
+                End Using
                 If cbWidth > 0 Then
                     If e.Item.Checked Then
                         ControlPaint.DrawCheckBox(e.Graphics, cbRec.X, cbRec.Y + 1, _
@@ -297,13 +309,17 @@ Public Class ListView : Inherits System.Windows.Forms.ListView
                     End If
                 End If
 
-                e.Graphics.DrawString(e.SubItem.Text, e.SubItem.Font, New Pen(foreC).Brush, bnds, f)
+                bnds.Width -= bnds.X - e.SubItem.Bounds.X
+                Using b As New SolidBrush(foreC)
+                    e.Graphics.DrawString(e.SubItem.Text, e.SubItem.Font, b, bnds, f)
+                End Using
                 If iconeSI IsNot Nothing Then
                     ' The icon sits after the checkbox at the subitem's top-left, while the
                     ' text starts after both.
                     e.Graphics.DrawImage(iconeSI, e.SubItem.Bounds.Location.X + cbWidth, e.SubItem.Bounds.Location.Y)
                 End If
             End Using
+            If iconeSI IsNot Nothing Then iconeSI.Dispose()
         End If
     End Sub
 
