@@ -20,10 +20,10 @@ Public Class TreeView : Inherits System.Windows.Forms.TreeView
     ''' </summary>
     Private Sub DrawNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs) Handles MyBase.DrawNode
         If e.State And e.Node.IsSelected Then
-            e.Graphics.FillRectangle(New Pen(SystemColors.Highlight).Brush, e.Node.Bounds)
+            e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Node.Bounds)
             Dim f As Font = e.Node.NodeFont
             If f Is Nothing Then f = CType(sender, TreeView).Font
-            e.Graphics.DrawString(e.Node.Text, f, New Pen(SystemColors.HighlightText).Brush, e.Node.Bounds.Location)
+            e.Graphics.DrawString(e.Node.Text, f, SystemBrushes.HighlightText, e.Node.Bounds.Location)
         Else
             e.DrawDefault = True
         End If
