@@ -45,9 +45,9 @@ Public Class UCValeur
         Select Case mElement.Type
             Case FRMValeurs.Element.eType.EntierPositif
                 Dim nombre As Integer
-                If Not Integer.TryParse(TXTChaineEntier.Text, nombre) Then
+                If Not Integer.TryParse(TXTChaineEntier.Text, nombre) OrElse nombre < 0 Then
                     MessageBox.Show("La valeur entrée pour la donnée '" & _
-                                    mElement.Nom & "' doit être numérique.", _
+                                    mElement.Nom & "' doit être numérique et positive.", _
                                     "Valeur incorrecte", MessageBoxButtons.OK, _
                                     MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
 
@@ -89,7 +89,7 @@ Public Class UCValeur
 
             Case Else
                 TXTChaineEntier.Visible = True
-                TXTChaineEntier.Text = mElement.Valeur.ToString
+                TXTChaineEntier.Text = If(mElement.Valeur Is Nothing, "", mElement.Valeur.ToString)
 
         End Select
     End Sub
