@@ -91,7 +91,12 @@ Public Module Constantes
         Try
             Dim cleRegistre As Microsoft.Win32.RegistryKey
             cleRegistre = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\NET Framework Setup\NDP")
-            Dim f() As String = cleRegistre.GetSubKeyNames
+            Dim f() As String = Nothing
+            Try
+                f = cleRegistre.GetSubKeyNames
+            Finally
+                If cleRegistre IsNot Nothing Then cleRegistre.Close()
+            End Try
             For Each os As String In f
                 Try
                     ' Drops the first character of each subkey name before comparing, so "v4"
@@ -147,6 +152,8 @@ Public Module Constantes
                     End Try
                 Catch ex1 As Exception
 
+                Finally
+                    If cleRegistre IsNot Nothing Then cleRegistre.Close()
                 End Try
             End If
 
