@@ -136,6 +136,7 @@ Partial Public Class FRMAccueil : Inherits FRMEnfantMainMDI
         apercuform.Ddl = texte
         ' Modal, so this returns only once the preview is closed.
         apercuform.ShowDialog()
+        apercuform.Dispose()
     End Sub
 
     ''' <summary>
