@@ -73,6 +73,8 @@ Partial Public Class FRMAccueil
 
 
         res_image.Save(chemin_fichier_image, format_image)
+        dessin.Dispose()
+        res_image.Dispose()
     End Sub
     ''' <summary>
     ''' Builds a one-page A4 document, 1 cm margins, holding the plan image at full printable width.
@@ -209,21 +211,21 @@ Partial Public Class FRMAccueil
 
                 ' Device row has six cells; channel rows below start with an empty cell to line up
                 ' under it.
-                html.WriteLine(" <tr><td>" & ligne_iminilide & "</td>" &
-                                          "<td>" & un_iminilide.Nom & "</td>" &
-                                          "<td>" & type_app & "</td>" &
-                                          "<td>" & un_iminilide.DernierAcces.ToString & "</td>" &
-                                          "<td>" & un_iminilide.Adresse & "</td>" &
-                                          "<td>" & un_iminilide.EtatToString & "</td></tr>")
+                html.WriteLine(" <tr><td>" & HttpUtility.HtmlEncode(ligne_iminilide) & "</td>" &
+                                          "<td>" & HttpUtility.HtmlEncode(un_iminilide.Nom) & "</td>" &
+                                          "<td>" & HttpUtility.HtmlEncode(type_app) & "</td>" &
+                                          "<td>" & HttpUtility.HtmlEncode(un_iminilide.DernierAcces.ToString) & "</td>" &
+                                          "<td>" & HttpUtility.HtmlEncode(un_iminilide.Adresse) & "</td>" &
+                                          "<td>" & HttpUtility.HtmlEncode(un_iminilide.EtatToString) & "</td></tr>")
 
                 ''--- Variables ---
                 For Each une_voie As Voie In un_iminilide.GetLesVoies
                     ' Ligne voie
                     html.WriteLine("<tr><td></td>" &
-                                           "<td>" & une_voie.Numero & "-" & une_voie.NomSansSautsDeLigne & "</td>" &
-                                           "<td>" & une_voie.TypeToString & "</td>" &
-                                           "<td>" & une_voie.EtatToString & "</td>" &
-                                           "<td>" & une_voie.ValeurEnCoursToString & "</td></tr>")
+                                           "<td>" & HttpUtility.HtmlEncode(une_voie.Numero & "-" & une_voie.NomSansSautsDeLigne) & "</td>" &
+                                           "<td>" & HttpUtility.HtmlEncode(une_voie.TypeToString) & "</td>" &
+                                           "<td>" & HttpUtility.HtmlEncode(une_voie.EtatToString) & "</td>" &
+                                           "<td>" & HttpUtility.HtmlEncode(une_voie.ValeurEnCoursToString) & "</td></tr>")
                 Next
 
             Next
@@ -244,7 +246,7 @@ Partial Public Class FRMAccueil
     Private Sub GenererMosaique(Optional ByVal avec_suppression As Boolean = False)
         Dim iminilidesACreer As List(Of iMinilide)
         SyncLock (mLesiMinilides)
-            iminilidesACreer = mLesiMinilides
+            iminilidesACreer = New List(Of iMinilide)(mLesiMinilides)
         End SyncLock
         '**** Positionnement des UC *****
         Dim nb_colonnes_min As Integer = CInt(Math.Round(Math.Sqrt(CDbl(iminilidesACreer.Count)), 0, MidpointRounding.AwayFromZero))
@@ -258,7 +260,12 @@ Partial Public Class FRMAccueil
         ' tile replaces the one already in its cell.
         If ((Me.TLPMosaique.RowCount <> nb_colonnes_min) OrElse (Me.TLPMosaique.ColumnCount <> nb_lignes)) OrElse avec_suppression Then
             'Création d'un nouvel écran
+            Dim anciens_controles(Me.TLPMosaique.Controls.Count - 1) As Control
+            Me.TLPMosaique.Controls.CopyTo(anciens_controles, 0)
             Me.TLPMosaique.Controls.Clear()
+            For Each ancien_controle As Control In anciens_controles
+                ancien_controle.Dispose()
+            Next
             Me.TLPMosaique.RowCount = nb_colonnes_min
             Me.TLPMosaique.ColumnCount = nb_lignes
             Me.TLPMosaique.RowStyles.Clear()
