@@ -194,7 +194,7 @@ Partial Public Class FRMAccueil
             LidePlanControleSimple2.RemplirListeEcran(LidePlan2.LesPMEcrans)
 
             ' Must run after both screens and sensors are filled: any file in the PM folder not
-            ' named by a loaded screen or sensor is deleted, so running it earlier would remove
+            ' named by a loaded screen or a sensor stored in the database is deleted, so running it earlier would remove
             ' images still in use.
             SupprimerImageNonUtiliseeSurLePlan()
 
@@ -454,7 +454,7 @@ Partial Public Class FRMAccueil
 
 
         Catch ex As Exception
-
+            Console.WriteLine("Erreur de mise a jour du plan de masse : " & ex.ToString)
         End Try
 
     End Sub
@@ -532,6 +532,8 @@ Partial Public Class FRMAccueil
 
         If Directory.Exists(dirPM) Then
 
+            Dim lesPlanVoies As List(Of PlanVoie) = Ralsaro.SQLite.iMinilog.PlanVoie.GetLesPlanVoies()
+
             For Each fichier In Directory.GetFiles(dirPM)
 
                 Dim utilisee As Boolean = False
@@ -558,6 +560,19 @@ Partial Public Class FRMAccueil
                         Dim capteurIcone As String = CType(pmCapteur.Tag, Ralsaro.SQLite.iMinilog.PlanVoie).Icone
 
                         If fichier = dirPM + capteurIcone Then
+                            utilisee = True
+                            Exit For
+                        End If
+
+                    Next
+
+                End If
+
+                If Not utilisee Then
+
+                    For Each planVoie As Ralsaro.SQLite.iMinilog.PlanVoie In lesPlanVoies
+
+                        If fichier = dirPM + planVoie.Icone Then
                             utilisee = True
                             Exit For
                         End If
