@@ -20,6 +20,8 @@ Partial Public Class FRMAccueil
 
 #Region "Threads iMinilide"
 
+    Private ReadOnly mVerrouThreadiMinilide As New Object
+
 #End Region
 
 #Region "Controles"
@@ -33,6 +35,7 @@ Partial Public Class FRMAccueil
             If e IsNot Nothing Then
                 'Création du menu contextuel
                 Dim menu As New ContextMenuStrip
+                AddHandler menu.Closed, AddressOf MenuContextuel_Closed
                 menu.ShowImageMargin = True
 
                 Dim MenuItm As ToolStripItem
@@ -203,6 +206,11 @@ Partial Public Class FRMAccueil
                 lidePlan.Invalidate()
             End If
         Catch
+            Dim lp As Controles.PlanDeMasse.LidePlan2 = TryCast(sender, Controles.PlanDeMasse.LidePlan2)
+            If lp IsNot Nothing Then
+                lp.Plan_a_ete_modifie()
+                lp.Invalidate()
+            End If
         End Try
     End Sub
 
@@ -311,6 +319,7 @@ Partial Public Class FRMAccueil
 
                 ' The default button is No, so pressing Enter does not delete anything.
                 resp = MessageBox.Show(fen, My.Resources.CONFIRMEZ_VOUS_SUPPRESSION & pmc.Titre, My.Resources.SUPPRIMER, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+                fen.Dispose()
                 If resp = Windows.Forms.DialogResult.Yes Then
                     ' Records the sensor before removing it, so that saving or refreshing the
                     ' screen does not take it into account.
@@ -328,7 +337,7 @@ Partial Public Class FRMAccueil
                 For i = 0 To lo.Count - 1
                     If lo(i).GetType = GetType(PMCapteur2) Then
                         Dim pmc As PMCapteur2 = CType(lo(i), PMCapteur2)
-                        If i <> 0 Then
+                        If tx <> vbNewLine Then
                             tx &= ", "
                         End If
                         tx &= pmc.Titre
@@ -341,6 +350,7 @@ Partial Public Class FRMAccueil
                 fen.TopMost = True
 
                 resp = MessageBox.Show(fen, My.Resources.CONFIRMEZ_VOUS_SUPPRESSION & tx, My.Resources.SUPPRIMER, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+                fen.Dispose()
                 If resp = Windows.Forms.DialogResult.Yes Then
                     ' Only PMCapteur2 items from the selection are recorded and removed. Other
                     ' objects stay on the plan.
@@ -493,19 +503,25 @@ Partial Public Class FRMAccueil
     ''' <remarks></remarks>
     Friend Sub StopperThreadiMinilide()
         'On arrete le thread de récupération
-        If mThreadTimeriMinilide IsNot Nothing Then
-            Try
-                ' Abort raises ThreadAbortException in the fetch thread. Any exception from Abort
-                ' itself is ignored.
-                mThreadTimeriMinilide.Abort()
-            Catch ex As Exception
-            End Try
+        Dim arrete As Boolean = False
+        SyncLock mVerrouThreadiMinilide
+            If mThreadTimeriMinilide IsNot Nothing Then
+                Try
+                    ' Abort raises ThreadAbortException in the fetch thread. Any exception from Abort
+                    ' itself is ignored.
+                    mThreadTimeriMinilide.Abort()
+                Catch ex As Exception
+                End Try
 
-            Try
-                mThreadTimeriMinilide = Nothing
-            Catch ex As Exception
-            End Try
+                Try
+                    mThreadTimeriMinilide = Nothing
+                Catch ex As Exception
+                End Try
+                arrete = True
+            End If
+        End SyncLock
 
+        If arrete Then
             SetTSSLPrincipale(My.Resources.RECUPERATION_INFORMATIONS_IMINILIDES_STOPPEE)
         End If
 
@@ -521,8 +537,12 @@ Partial Public Class FRMAccueil
         StopperThreadiMinilide()
         'On lance le thread de récupération
 
-        mThreadTimeriMinilide = New Thread(AddressOf RecupererInformationsiMinilides)
-        mThreadTimeriMinilide.Start()
+        SyncLock mVerrouThreadiMinilide
+            If mThreadTimeriMinilide Is Nothing Then
+                mThreadTimeriMinilide = New Thread(AddressOf RecupererInformationsiMinilides)
+                mThreadTimeriMinilide.Start()
+            End If
+        End SyncLock
     End Sub
 
     Friend Sub StopperThreadVerificationBoucleiMinilide()
