@@ -39,6 +39,7 @@ Partial Public Class FRMAccueil
 
                 ' Action génére par click droit
                 Dim Menu As New ContextMenuStrip
+                AddHandler Menu.Closed, AddressOf MenuContextuel_Closed
 
                 ' Keeps the icon column so the images passed with each item are drawn.
                 Menu.ShowImageMargin = True
@@ -451,10 +452,19 @@ Partial Public Class FRMAccueil
                 End If
             End If
         Catch ex As Exception
-            ' Unlike the other handlers, this one does not call AfficherMessageErreur, so failures
-            ' reach only the console.
+            ' Failures are written to the console and also shown through AfficherMessageErreur.
             Console.WriteLine(My.Resources.ERREUR_TELECHARGEMENT & ": " & ex.ToString & " : " & ex.Message)
+            AfficherMessageErreur(My.Resources.ERREUR_TELECHARGEMENT, ex, True)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Releases a context menu once it has closed, after pending item clicks have run.
+    ''' </summary>
+    Private Sub MenuContextuel_Closed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs)
+        Dim m As ContextMenuStrip = CType(sender, ContextMenuStrip)
+        RemoveHandler m.Closed, AddressOf MenuContextuel_Closed
+        Me.BeginInvoke(New MethodInvoker(AddressOf m.Dispose))
     End Sub
 
 #End Region
