@@ -90,35 +90,45 @@ Public Class FRMAjouterEcran
                         Dim x As System.Drawing.Image = Ralsaro.Controles.PlanDeMasse.LidePlan2.ImageDepuisFichier(strFileName)
                         Me.Invoke(New SimpleCallBack(AddressOf MasquerChargementEnCours))
                         If (Not IsNothing(x)) Then
-                            PictureBox1.InitialImage = Nothing
-                            PictureBox1.SizeMode = PictureBoxSizeMode.Zoom
-                            PictureBox1.Image = x
+                            Me.Invoke(New SimpleCallBack(
+                                Sub()
+                                    Dim ancienne As System.Drawing.Image = PictureBox1.Image
+                                    PictureBox1.InitialImage = Nothing
+                                    PictureBox1.SizeMode = PictureBoxSizeMode.Zoom
+                                    PictureBox1.Image = x
+                                    If ancienne IsNot Nothing Then ancienne.Dispose()
+                                End Sub))
                             ' Set only after a successful load, so a failed pick keeps the
                             ' previous path.
                             mImageLocation = strFileName
                         ElseIf (x Is Nothing) Then
                             ' A throwaway TopMost form is the owner so the box shows above this
                             ' dialog.
-                            MessageBox.Show(New System.Windows.Forms.Form With {
+                            Using proprietaire As New System.Windows.Forms.Form With {
                                                 .TopMost = True
-                                            },
+                                            }
+                                MessageBox.Show(proprietaire,
                                             My.Resources.ERREUR_IMAGE_NA_PAS_PU_ETRE_CHARGEE,
                                             My.Resources.ERREUR,
                                             MessageBoxButtons.OK,
                                             MessageBoxIcon.Error)
+                            End Using
                         End If
                     Catch ex2 As Threading.ThreadAbortException
                     Catch ex As System.Exception
+                        Me.Invoke(New SimpleCallBack(AddressOf MasquerChargementEnCours))
                         Dim m As String = My.Resources.ERREUR_IMAGE_NA_PAS_PU_ETRE_CHARGEE
                         If Not ex Is Nothing Then
                             m += vbCrLf + ex.Message + vbCrLf + vbCrLf + ex.ToString
                         End If
-                        MessageBox.Show(New System.Windows.Forms.Form With {
+                        Using proprietaire As New System.Windows.Forms.Form With {
                                             .TopMost = True
-                                        }, m,
+                                        }
+                            MessageBox.Show(proprietaire, m,
                                         My.Resources.ERREUR,
                                         MessageBoxButtons.OK,
                                         MessageBoxIcon.Error)
+                        End Using
                     End Try
                 End Sub))
 
