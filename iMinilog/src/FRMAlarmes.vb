@@ -96,12 +96,20 @@ Public Class FRMAlarmes
         ' of the resource image.
         Dim bmp As New Bitmap(16, 16)
         Dim g As Graphics = Graphics.FromImage(bmp)
-        g.DrawImage(My.Resources.alarme, New RectangleF(0, 0, bmp.Width, bmp.Height), New RectangleF(0, 0, My.Resources.alarme.Width, My.Resources.alarme.Height), GraphicsUnit.Pixel)
+        Dim img As Image = My.Resources.alarme
+        g.DrawImage(img, New RectangleF(0, 0, bmp.Width, bmp.Height), New RectangleF(0, 0, img.Width, img.Height), GraphicsUnit.Pixel)
         bmp.Save(nomautre, System.Drawing.Imaging.ImageFormat.Png)
+        img.Dispose()
+        g.Dispose()
+        bmp.Dispose()
         bmp = New Bitmap(16, 16)
         g = Graphics.FromImage(bmp)
-        g.DrawImage(My.Resources.acquitte, New RectangleF(0, 0, bmp.Width, bmp.Height), New RectangleF(0, 0, My.Resources.acquitte.Width, My.Resources.acquitte.Height), GraphicsUnit.Pixel)
+        img = My.Resources.acquitte
+        g.DrawImage(img, New RectangleF(0, 0, bmp.Width, bmp.Height), New RectangleF(0, 0, img.Width, img.Height), GraphicsUnit.Pixel)
         bmp.Save(nomautre2, System.Drawing.Imaging.ImageFormat.Png)
+        img.Dispose()
+        g.Dispose()
+        bmp.Dispose()
 
         ' With no alarms, a single section is built with the column headings and a "no line"
         ' message. The loop below then adds nothing.
@@ -202,6 +210,9 @@ Public Class FRMAlarmes
             ' grows for each day heading row, so a section holds at most about 10000 rows,
             ' headings included.
             If compteur_lignes Mod 10000 = 1 Then
+                If tableau IsNot Nothing Then
+                    section.Add(tableau)
+                End If
                 section = doc.AddSection
                 section.PageSetup.PageFormat = MigraDocCore.DocumentObjectModel.PageFormat.A4
                 section.PageSetup.Orientation = orientation
@@ -386,6 +397,7 @@ Public Class FRMAlarmes
         Dim DDL As String = MigraDocCore.DocumentObjectModel.IO.DdlWriter.WriteToString(Me.GenererDocumentExport)
         aperçu.Ddl = DDL
         aperçu.ShowDialog()
+        aperçu.Dispose()
     End Sub
 
     Public Sub Imprimer(parametres_impression As System.Drawing.Printing.PrinterSettings) Implements IFenetreImprimable.Imprimer
@@ -573,6 +585,7 @@ Public Class FRMAlarmes
         Try
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 Dim cms As New ContextMenuStrip
+                AddHandler cms.Closed, Sub(s As Object, ev As ToolStripDropDownClosedEventArgs) Me.BeginInvoke(New MethodInvoker(AddressOf cms.Dispose))
                 cms.ShowImageMargin = True
                 Dim a As Ralsaro.iMinilog.Alarme = Nothing
                 If TypeOf sender Is ListView Then
@@ -592,6 +605,8 @@ Public Class FRMAlarmes
                             cms.Show(e.Location)
                         End If
                     End If
+                Else
+                    cms.Dispose()
                 End If
             End If
         Catch ex As Exception
