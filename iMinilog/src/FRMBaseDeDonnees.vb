@@ -156,8 +156,8 @@ Public Class FRMBaseDeDonnees
                 nomdossier = nomdossier.Substring(2)
             End If
 
-            ' Explorer opens at the database path and selects the file by its name.
-            Process.Start("explorer.exe", "/select,""" & Path.GetFileName(nomdossier) & """ /root,""" & nomdossier & """")
+            ' Explorer opens the database folder and selects the file by its full path.
+            Process.Start("explorer.exe", "/select,""" & nomdossier & """")
         Catch ex As Exception
             iMinilog.AfficherMessageErreur(My.Resources.IMPOSSIBLE_OUVRIR_EXPLORATEUR, ex, True)
         End Try

@@ -110,6 +110,12 @@ Public Class ParametresTests
             Controle(Of Button)(f, "BtnOuvrirRepertoirePlan").PerformClick()
             Assert.Equal(Path.Combine(rep, "PM") & Path.DirectorySeparatorChar, explorateur.Recu())
         End Using
+        ' The database's own button selects the file by its full path.
+        Using garde = Repondre(New List(Of Integer)), explorateur As New Ouvreur("explorer.exe"), f = Fenetre("FRMBaseDeDonnees")
+            f.Show()
+            Controle(Of Button)(f, "BTNOuvrirRepertoire").PerformClick()
+            Assert.Equal("/select," & Path.Combine(rep, "iMinilog.db"), explorateur.Recu())
+        End Using
     End Sub
 
     ' The Contact window's portal link goes to the desktop's opener (a script on PATH).
