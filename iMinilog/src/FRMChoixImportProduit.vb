@@ -20,6 +20,7 @@ Public Class FRMChoixImportProduit
 	''' appended as typed.
 	''' </summary>
 	Function GetSeparation() As String
+		mSeparator = Nothing
 		If CKB_Tab.Checked Then mSeparator += Convert.ToChar(Keys.Tab)
 		If CKB_Space.Checked Then mSeparator += " "
 		If CKB_Semicolon.Checked Then mSeparator += ";"
