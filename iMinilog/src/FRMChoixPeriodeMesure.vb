@@ -5,6 +5,8 @@ Public Class FRMChoixPeriodeMesure
     ''' </summary>
     Private mDialogResult As DialogResult = DialogResult.Cancel
     Private mAfficherGraphMemeFenetre As Boolean = False
+    Private mDateDebutDefinie As Boolean = False
+    Private mDateFinDefinie As Boolean = False
 
     Public Property DateDebut() As Date
         Get
@@ -12,6 +14,7 @@ Public Class FRMChoixPeriodeMesure
         End Get
         Set(ByVal val As Date)
             DTPDebut.Value = val.Date
+            mDateDebutDefinie = True
         End Set
     End Property
 
@@ -23,6 +26,7 @@ Public Class FRMChoixPeriodeMesure
         End Get
         Set(ByVal val As Date)
             DTPFin.Value = val
+            mDateFinDefinie = True
         End Set
     End Property
 
@@ -123,10 +127,10 @@ Public Class FRMChoixPeriodeMesure
 
     Private Sub FRMChoixPeriodeMesure_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Try
-            ' Load runs on first show, so these defaults (last 7 days) replace any dates set
+            ' Load runs on first show. These defaults (last 7 days) apply only to dates not set
             ' through DateDebut or DateFin before ShowDialog.
-            Me.DTPDebut.Value = (Now.AddDays(-7)).Date
-            Me.DTPFin.Value = Now.Date
+            If Not Me.mDateDebutDefinie Then Me.DTPDebut.Value = (Now.AddDays(-7)).Date
+            If Not Me.mDateFinDefinie Then Me.DTPFin.Value = Now.Date
         Catch ex As Exception
             AfficherMessageErreur(My.Resources.ERREUR_CHARGEMENT_FENETRE, ex, True)
         End Try
