@@ -150,6 +150,8 @@ Public Class FRMConstat
                     New RectangleF(0, 0, My.Resources.constats.Width, My.Resources.constats.Height),
                     GraphicsUnit.Pixel)
         vignette.Save(filename_image, System.Drawing.Imaging.ImageFormat.Png)
+        g.Dispose()
+        vignette.Dispose()
 
         vignette = New Bitmap(16, 16)
         g = Graphics.FromImage(vignette)
@@ -158,6 +160,8 @@ Public Class FRMConstat
                     New RectangleF(0, 0, My.Resources.acquitte.Width, My.Resources.acquitte.Height),
                     GraphicsUnit.Pixel)
         vignette.Save(filename_image_2, System.Drawing.Imaging.ImageFormat.Png)
+        g.Dispose()
+        vignette.Dispose()
 
         ' With no rows, a single section still shows the title, the header row and a "no line"
         ' message.
@@ -257,9 +261,13 @@ Public Class FRMConstat
             compteur += 1
             nombre_points += 1
 
-            ' A new section and table start when compteur is 1, 10001, 20001 and so on, which
-            ' keeps each table to at most 10000 rows after its header.
-            If compteur Mod 10000 = 1 Then
+            ' A new section and table start with the first item and then whenever the current
+            ' table already holds 10000 rows after its header; the finished table is first added
+            ' to its own section.
+            If tableau_adresse Is Nothing OrElse tableau_adresse.Rows.Count > 10000 Then
+                If tableau_adresse IsNot Nothing Then
+                    section_courante.Add(tableau_adresse)
+                End If
                 section_courante = document_export.AddSection
                 section_courante.PageSetup.PageFormat = PageFormat.A4
                 section_courante.PageSetup.Orientation = orientation
@@ -387,8 +395,7 @@ Public Class FRMConstat
 
                 current_groupe = elt.Group
 
-                ' A group header row takes a table row, so it is counted here to keep compteur in
-                ' step with the row index used below.
+                ' A group header row takes a table row, so it is counted in compteur as well.
                 compteur += 1
             End If
 
@@ -411,11 +418,9 @@ Public Class FRMConstat
                 ' last cell.
                 If current_column >= tableau_adresse.Columns.Count Then Exit For
 
-                ' The row index follows compteur, which counts table rows, group header rows
-                ' included; row 0 is the column header. For example, the first item of a section
-                ' that also opens a group: compteur is 1, the group row becomes row 1 and compteur
-                ' becomes 2, so the item's cells are filled in Rows(2).
-                cellule = tableau_adresse.Rows(compteur Mod 10000).Cells(current_column)
+                ' The item's cells are filled in the row just added for it, after any group header
+                ' row; row 0 is the column header.
+                cellule = ligne_tableau.Cells(current_column)
                 cellule.VerticalAlignment = VerticalAlignment.Center
                 Select Case LVConstat.Columns(current_column).TextAlign
                     Case HorizontalAlignment.Left
@@ -474,6 +479,7 @@ Public Class FRMConstat
 
         fenetre.Ddl = t
         fenetre.ShowDialog()
+        fenetre.Dispose()
     End Sub
 
     Public Sub Imprimer(parametres_impression As System.Drawing.Printing.PrinterSettings) Implements IFenetreImprimable.Imprimer
@@ -598,7 +604,13 @@ Public Class FRMConstat
     End Sub
 
     Private Sub ThreadChargerEtRemplirLesLignesConstats()
-        tChargerEtRemplirLesLignesConstats()
+        Try
+            tChargerEtRemplirLesLignesConstats()
+        Catch ex As Threading.ThreadAbortException
+        Catch ex As Exception
+            If mFRMDetailsDetailsChargements IsNot Nothing Then mFRMDetailsDetailsChargements.Terminer()
+            Me.BeginInvoke(New Action(Sub() iMinilog.AfficherMessageErreur(My.Resources.ERREUR, ex, True)))
+        End Try
     End Sub
 
     ''' <summary>
@@ -804,6 +816,7 @@ Public Class FRMConstat
                 If vp IsNot Nothing Then
                     Dim MenuContextuel As New ContextMenuStrip
                     MenuContextuel.ShowImageMargin = True
+                    AddHandler MenuContextuel.Closed, Sub(s As Object, a As ToolStripDropDownClosedEventArgs) Me.BeginInvoke(New Action(AddressOf MenuContextuel.Dispose))
 
                     Dim it As ToolStripItem
 
