@@ -23,6 +23,7 @@ Partial Public Class FRMCycles
     Private mDateDebut As DateTime = Now.Date.AddDays(-1)
     Private mDateFin As DateTime = Now.Date
     Private mLesCycles As List(Of Ralsaro.iMinilog.Cycle)
+    Private mMenuContextuel As ContextMenuStrip
 #End Region
 
     Public Event DemandeChargementGraph(ByVal sender As Object, ByVal e As Constantes.DemandeChargementGraphAvecCycleEventArgs)
@@ -125,11 +126,15 @@ Partial Public Class FRMCycles
         grimage = Graphics.FromImage(bmimage)
         grimage.DrawImage(My.Resources.alarme, New RectangleF(0, 0, bmimage.Width, bmimage.Height), New RectangleF(0, 0, My.Resources.alarme.Width, My.Resources.alarme.Height), GraphicsUnit.Pixel)
         bmimage.Save(chemin_sans_ack, System.Drawing.Imaging.ImageFormat.Png)
+        grimage.Dispose()
+        bmimage.Dispose()
 
         bmimage = New Bitmap(16, 16)
         grimage = Graphics.FromImage(bmimage)
         grimage.DrawImage(My.Resources.acquitte, New RectangleF(0, 0, bmimage.Width, bmimage.Height), New RectangleF(0, 0, My.Resources.acquitte.Width, My.Resources.acquitte.Height), GraphicsUnit.Pixel)
         bmimage.Save(chemin_ack, System.Drawing.Imaging.ImageFormat.Png)
+        grimage.Dispose()
+        bmimage.Dispose()
 
         ' With no rows, the document still gets one section with the footer, title, header row and
         ' a notice, so it always has a page.
@@ -236,6 +241,9 @@ Partial Public Class FRMCycles
             ' 10001 and so on. Group heading rows also advance numero_ligne, so they count toward
             ' the 10000.
             If numero_ligne Mod 10000 = 1 Then
+                If Not table Is Nothing Then
+                    section.Add(table)
+                End If
                 section = document.AddSection
                 section.PageSetup.PageFormat = MigraDocCore.DocumentObjectModel.PageFormat.A4
                 section.PageSetup.Orientation = orientation
@@ -438,6 +446,7 @@ Partial Public Class FRMCycles
         ' The preview form receives the document as DDL text and renders it itself.
         frm_apercu.Ddl = MigraDocCore.DocumentObjectModel.IO.DdlWriter.WriteToString(Me.GenererDocumentExport())
         frm_apercu.ShowDialog()
+        frm_apercu.Dispose()
     End Sub
 
     Public Sub Imprimer(ByVal parametres_impression As System.Drawing.Printing.PrinterSettings) Implements IFenetreImprimable.Imprimer
@@ -652,7 +661,11 @@ Partial Public Class FRMCycles
     Private Sub LVCycles_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LVCycles.MouseDown
         Try
             If (e.Button = Windows.Forms.MouseButtons.Right) Then
+                If Not Me.mMenuContextuel Is Nothing Then
+                    Me.mMenuContextuel.Dispose()
+                End If
                 Dim contextual_menu As New ContextMenuStrip
+                Me.mMenuContextuel = contextual_menu
                 contextual_menu.ShowImageMargin = True
                 Dim contextual_menu_item As ToolStripItem
 
