@@ -99,11 +99,15 @@ Public Class FRMCycles6310
         Dim Graphique As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Bmp)
         Graphique.DrawImage(My.Resources.alarme, New System.Drawing.RectangleF(0, 0, Bmp.Width, Bmp.Height), New System.Drawing.RectangleF(0, 0, My.Resources.alarme.Width, My.Resources.alarme.Height), System.Drawing.GraphicsUnit.Pixel)
         Bmp.Save(FichierAlarmeNonAcquittee, System.Drawing.Imaging.ImageFormat.Png)
+        Graphique.Dispose()
+        Bmp.Dispose()
 
         Bmp = New System.Drawing.Bitmap(16, 16)
         Graphique = System.Drawing.Graphics.FromImage(Bmp)
         Graphique.DrawImage(My.Resources.acquitte, New System.Drawing.RectangleF(0, 0, Bmp.Width, Bmp.Height), New System.Drawing.RectangleF(0, 0, My.Resources.acquitte.Width, My.Resources.acquitte.Height), System.Drawing.GraphicsUnit.Pixel)
         Bmp.Save(FichierAlarmeAcquittee, System.Drawing.Imaging.ImageFormat.Png)
+        Graphique.Dispose()
+        Bmp.Dispose()
 
         ' With no rows, the loop below never runs. This branch builds the only section, with a
         ' header row and a "no line" message.
@@ -200,6 +204,9 @@ Public Class FRMCycles6310
             ' A new section with its own footer, title and header row starts at counts 1, 10001,
             ' 20001 and so on. Day header rows also raise compteur_item.
             If compteur_item Mod 10000 = 1 Then
+                If Not table Is Nothing Then
+                    section_courante.Add(table)
+                End If
                 section_courante = document_a_exporter.AddSection
                 section_courante.PageSetup.PageFormat = MigraDocCore.DocumentObjectModel.PageFormat.A4
                 section_courante.PageSetup.Orientation = orientation
@@ -371,6 +378,7 @@ Public Class FRMCycles6310
 
         frmApercu.Ddl = DDL
         frmApercu.ShowDialog()
+        frmApercu.Dispose()
     End Sub
 
     Public Sub Imprimer(ByVal parametres_impression As System.Drawing.Printing.PrinterSettings) Implements IFenetreImprimable.Imprimer
@@ -674,6 +682,7 @@ Public Class FRMCycles6310
             Dim menu As ContextMenuStrip
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 menu = New ContextMenuStrip
+                AddHandler menu.Closed, Sub(s As Object, ev As ToolStripDropDownClosedEventArgs) Me.BeginInvoke(New MethodInvoker(AddressOf CType(s, ContextMenuStrip).Dispose))
                 menu.ShowImageMargin = True
                 Dim Cycle As Ralsaro.iMinilog.Cycle = Nothing
                 If TypeOf sender Is ListView Then
