@@ -102,28 +102,42 @@ Public Class FRMParametreIMinilide
                 End If
             End If
 
-            mIminilide.Nom = TXTNom1.Text
-            ' When the first line is empty, a line break is stored first so the second line is
-            ' read back into TXTNom2.
-            If (mIminilide.Nom.Length <= 0) Then
-                mIminilide.Nom += vbNewLine
+            ' All values are prepared before any is written to the object.
+            Dim Adresse As String = mIminilide.Adresse
+            Dim Masque As String = mIminilide.Masque
+            Dim Passerelle As String = mIminilide.Passerelle
+            Dim ServeurDNS As String = mIminilide.DNS
+            ' Addresses are stored as IPAddress renders them, not as typed; in automatic mode they
+            ' are kept as they were.
+            If (CBDHCP.SelectedIndex <> 0) Then
+                Adresse = IPAddress.Parse(TXTIp.Text).ToString()
+                Masque = IPAddress.Parse(TXTMasque.Text).ToString()
+                ' Gateway and name server are optional, and an empty box is stored as "".
+                If (TXTPasserelle.Text.Length > 0) Then
+                    Passerelle = IPAddress.Parse(TXTPasserelle.Text).ToString()
+                Else
+                    Passerelle = ""
+                End If
+                If (TXTDNS.Text.Length > 0) Then
+                    ServeurDNS = IPAddress.Parse(TXTDNS.Text).ToString()
+                Else
+                    ServeurDNS = ""
+                End If
             End If
-            mIminilide.Nom += TXTNom2.Text
+
+            Dim Nom As String = TXTNom1.Text
+            ' When the first line is empty or the second is filled in, a line break is stored
+            ' before the second line so it is read back into TXTNom2.
+            If (Nom.Length <= 0 OrElse TXTNom2.Text.Length > 0) Then
+                Nom += vbNewLine
+            End If
+            Nom += TXTNom2.Text
+            mIminilide.Nom = Nom
             mIminilide.DHCP = CBDHCP.SelectedIndex = 0
-            ' Addresses are stored as IPAddress renders them, not as typed.
-            mIminilide.Adresse = IPAddress.Parse(TXTIp.Text).ToString()
-            mIminilide.Masque = IPAddress.Parse(TXTMasque.Text).ToString()
-            ' Gateway and name server are optional, and an empty box is stored as "".
-            If (TXTPasserelle.Text.Length > 0) Then
-                mIminilide.Passerelle = IPAddress.Parse(TXTPasserelle.Text).ToString()
-            Else
-                mIminilide.Passerelle = ""
-            End If
-            If (TXTDNS.Text.Length > 0) Then
-                mIminilide.DNS = IPAddress.Parse(TXTDNS.Text).ToString()
-            Else
-                mIminilide.DNS = ""
-            End If
+            mIminilide.Adresse = Adresse
+            mIminilide.Masque = Masque
+            mIminilide.Passerelle = Passerelle
+            mIminilide.DNS = ServeurDNS
             mDialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         Catch ex As Exception
