@@ -348,10 +348,15 @@ Public Class FRMRechercheIMinilides
                                 End If
                             Next
 
+                            If trouve = False Then
+                                Dim dSuppr As New dSupprimerItemListe(AddressOf SupprimerItemListe)
+                                Me.Invoke(dSuppr, New Object() {lvi})
+                            End If
+
                         End If
                     Next
 
-                Catch ex As InvalidOperationException
+                Catch ex As Exception
                     Console.WriteLine("ERREUR Thread_RechercherIMinilides dans boucle " & ex.ToString & " " & ex.Message)
                 End Try
 
@@ -379,6 +384,8 @@ Public Class FRMRechercheIMinilides
 #Region " Supprimer un item de la liste "
     Private Sub SupprimerItemListe(ByVal lvi As ListViewItem)
         LVIMinilides.BeginUpdate()
+        ' Unticking first takes the device out of the chosen list as well.
+        lvi.Checked = False
         LVIMinilides.Items.Remove(lvi)
         LVIMinilides.EndUpdate()
     End Sub
@@ -475,6 +482,13 @@ Public Class FRMRechercheIMinilides
 
 #Region " Retirer un IMinilide des iMinilides choisis "
     Private Sub RetirerIMinilideChoisi(ByVal im As iMinilide)
+
+        For Each autre As ListViewItem In LVIMinilides.CheckedItems
+            If TypeOf autre.Tag Is iMinilide AndAlso CType(autre.Tag, iMinilide).NumeroSerie = im.NumeroSerie Then
+                AjouterIMinilideChoisi(CType(autre.Tag, iMinilide))
+                Exit Sub
+            End If
+        Next
 
         If mLesiMinilidesChoisis.Count > 0 Then
             ' There is at most one entry per serial number, so removing the first match is enough.
