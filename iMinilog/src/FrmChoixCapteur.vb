@@ -100,6 +100,7 @@ Public Class FrmChoixCapteur
         mEnChargement = True
         Dim i As Integer = 0
         TVPostesCapteurs.BeginUpdate()
+        Try
         TVPostesCapteurs.Nodes.Clear()
         ' With a logger given to the constructor, only that one is listed. Otherwise the list is
         ' reloaded from the database on every call, which includes every keystroke in a filter
@@ -154,7 +155,10 @@ Public Class FrmChoixCapteur
         If TVPostesCapteurs.Nodes.Count > 0 Then
             TVPostesCapteurs.Nodes(0).EnsureVisible()
         End If
-        TVPostesCapteurs.EndUpdate()
+        Finally
+            TVPostesCapteurs.EndUpdate()
+            mEnChargement = False
+        End Try
 
         ' The label is only ever hidden here, never shown again.
         If mLesiMinilides.Count > 0 Then
@@ -704,6 +708,7 @@ Public Class FrmChoixCapteur
                 Next
             End If
         Catch ex As Exception
+            AfficherMessageErreur(My.Resources.CONFIGURATION_PRE_CHARGEE, ex, True)
         End Try
     End Sub
 
@@ -793,6 +798,9 @@ Public Class FrmChoixCapteur
                 e.DrawBackground()
                 e.Graphics.DrawString(labelText, textFont, textColor, e.Bounds)
                 e.DrawFocusRectangle()
+                If e.Index = 0 Then
+                    textFont.Dispose()
+                End If
             End If
         Catch ex As Exception
         End Try
