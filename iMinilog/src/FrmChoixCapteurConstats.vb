@@ -146,7 +146,7 @@ Public Class FrmChoixCapteurConstats
         For Each unIminilide As Ralsaro.iMinilog.iMinilide In mLesiMinilides
             If Not mSeulementiMinilidesAvecCycles OrElse unIminilide.GereLesCycles Then
                 ' An empty filter keeps every logger. The name is matched without regard to case.
-                If TXTNomiMinilide.Text.Length <= 0 OrElse unIminilide.Nom.ToUpper.Contains(TXTNomiMinilide.Text.ToUpper) OrElse unIminilide.NumeroSerieToString.ToUpper.Contains(TXTNomiMinilide.Text) Then
+                If TXTNomiMinilide.Text.Length <= 0 OrElse unIminilide.Nom.ToUpper.Contains(TXTNomiMinilide.Text.ToUpper) OrElse unIminilide.NumeroSerieToString.ToUpper.Contains(TXTNomiMinilide.Text.ToUpper) Then
                     Nodes = TVPostesCapteurs.Nodes.Add(unIminilide.Nom)
                     ' A negative serial number is treated as unknown, and the logger address is
                     ' shown instead.
@@ -836,6 +836,9 @@ Public Class FrmChoixCapteurConstats
                 ' Applying a list starts from an empty selection, so channels absent from the list
                 ' end up unticked.
                 DeselectionnerTousLesCapteurs()
+                For Each vs As Voie In mLesVoiesSelectionnees.ToArray
+                    Retirer_Capteur_Selectionne(vs)
+                Next
                 Dim lp As ListePredefinieConstat = CBListePredefinie.SelectedItem
                 TVPostesCapteurs.BeginUpdate()
                 For Each l As ListePredefinieConstat.sLigneListePredefinieConstat In lp.LesLignesListePredefinieConstat
