@@ -20,6 +20,8 @@ Public Class UCiMinilide
 
     Private mThread As System.Threading.Thread
 
+    Private mPoliceDernierAcces As Font
+
     Private Delegate Sub ChargerEtRemplirLesTemperaturesCallBack()
     Private Shared ReadOnly COULEUR_FOND_DERNIER_ACCES_LOINTAIN As Color = Color.Wheat
     Private Shared ReadOnly COULEUR_TEXTE_DERNIER_ACCES_LOINTAIN As Color = Color.DarkOrange
@@ -61,15 +63,19 @@ Public Class UCiMinilide
 
         ' Contact older than ten minutes counts as stale. The larger orange text on a wheat
         ' background flags it, and a later reload restores the normal look.
+        Dim anciennePolice As Font = mPoliceDernierAcces
         If miMinilide.DernierAccesDelai.TotalMinutes < 10 Then
-            LBLDernierAcces.Font = New Font(LBLDernierAcces.Font.FontFamily, 8, FontStyle.Regular)
+            mPoliceDernierAcces = New Font(LBLDernierAcces.Font.FontFamily, 8, FontStyle.Regular)
+            LBLDernierAcces.Font = mPoliceDernierAcces
             LBLDernierAcces.ForeColor = SystemColors.ControlText
             Me.BackColor = Color.White
         Else
-            LBLDernierAcces.Font = New Font(LBLDernierAcces.Font.FontFamily, 14, FontStyle.Regular)
+            mPoliceDernierAcces = New Font(LBLDernierAcces.Font.FontFamily, 14, FontStyle.Regular)
+            LBLDernierAcces.Font = mPoliceDernierAcces
             LBLDernierAcces.ForeColor = COULEUR_TEXTE_DERNIER_ACCES_LOINTAIN
             Me.BackColor = COULEUR_FOND_DERNIER_ACCES_LOINTAIN
         End If
+        If anciennePolice IsNot Nothing Then anciennePolice.Dispose()
 
         ' Grid aims at about four tiles per row. With 6 channels, 6/4 = 1.5 rounds to 2 rows and
         ' Ceiling(6/2) gives 3 columns. With 5 channels, 1.25 gives 1 row of 5. With none, 1 row
@@ -81,6 +87,9 @@ Public Class UCiMinilide
             nb_colonnes = Math.Ceiling(mLesVoies.Count / nb_lignes)
         End If
 
+        Do While TLPMesures.Controls.Count > 0
+            TLPMesures.Controls(0).Dispose()
+        Loop
         TLPMesures.Controls.Clear()
         TLPMesures.RowCount = nb_lignes
         TLPMesures.ColumnCount = nb_colonnes
