@@ -438,7 +438,7 @@ Public Class XMLDCom
 
 
         ' The response is returned open. The caller owns it and must read and close it; each
-        ' public Envoyer method below does this except on paths that throw or that build an image.
+        ' public Envoyer method below does this except on paths that throw.
         Dim httpResponse As HttpWebResponse = CType(httpReq.GetResponse(), HttpWebResponse)
         Dim LeStream As StreamReader = New StreamReader(httpResponse.GetResponseStream())
         Dim LaDateFinOperation As Date = Now
@@ -707,9 +707,23 @@ Public Class XMLDCom
         Dim LeContentType As String = LeHTTPResponse.ContentType
         Dim LImage As Image
         ' A Bitmap built from a stream needs that stream to stay readable for its whole lifetime.
-        ' The response is therefore left open on this path.
+        ' The body is therefore copied into memory and the response is closed.
         If LeContentType.StartsWith("image/") Then
-            LImage = New Bitmap(LeHTTPResponse.GetResponseStream())
+            Dim LeFluxImage As MemoryStream = New MemoryStream()
+            Dim LeTampon(4095) As Byte
+            Dim NbLus As Integer
+            Try
+                Dim LeStreamImage As Stream = LeHTTPResponse.GetResponseStream()
+                NbLus = LeStreamImage.Read(LeTampon, 0, LeTampon.Length)
+                Do While NbLus > 0
+                    LeFluxImage.Write(LeTampon, 0, NbLus)
+                    NbLus = LeStreamImage.Read(LeTampon, 0, LeTampon.Length)
+                Loop
+            Finally
+                LeHTTPResponse.Close()
+            End Try
+            LeFluxImage.Position = 0
+            LImage = New Bitmap(LeFluxImage)
 
         Else
             Dim LeFluxRecu As String
