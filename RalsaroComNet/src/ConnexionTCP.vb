@@ -115,6 +115,7 @@ Public Class ConnexionTCP
                     End If
                 End If
             End While
+            mThreadRecevoir.Join()
 
             mCarFin = -1 ' pour qu'une nouvelle utilisation de la fonction on ne refasse pas œuvre de lire les données jusqu'à ce caractère!!!
             Return mDonneesRecues
@@ -145,6 +146,7 @@ Public Class ConnexionTCP
                     End If
                 End If
             End While
+            mThreadRecevoir.Join()
 
             mNbOctet = -1 ' pour qu'une nouvelle utilisation de la fonction avec nbOctet ne calcule pas un nombre maxi par rapport à ce nombre!
             Return mDonneesRecues
@@ -175,6 +177,7 @@ Public Class ConnexionTCP
                     End If
                 End If
             End While
+            mThreadRecevoir.Join()
 
             mNbOctet = -1 ' pour qu'une nouvelle utilisation de la fonction avec nbOctet ne calcule pas un nombre maxi par rapport à ce nombre!
 
@@ -209,6 +212,10 @@ Public Class ConnexionTCP
 
                 Do
                     Dim data(0) As Byte
+
+                    ' Wait in short steps so that Abort can stop the thread between two calls.
+                    While Not mTcpClient.Client.Poll(10000, SelectMode.SelectRead)
+                    End While
 
                     ' Read returns 0 when the peer closed the connection. Only SeDeconnecter
                     ' records the disconnection time.
