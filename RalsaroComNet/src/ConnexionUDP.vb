@@ -13,7 +13,8 @@ Public Class ConnexionUDP
 
         Private mLesUDPClients As List(Of UdpClient) = New List(Of UdpClient)
         Private mDonneesRecues As Boolean = False
-        Private mDonnees As Byte()
+        Private mDonnees As New Queue(Of Byte())
+        Private ReadOnly mVerrou As New Object()
 
         Public Sub New()
             For Each networkadapter As NetworkInterface In NetworkInterface.GetAllNetworkInterfaces()
@@ -64,27 +65,35 @@ Public Class ConnexionUDP
                 Threading.Thread.Sleep(10)
             End While
 
-            If mDonneesRecues Then
-                result = mDonnees
-            End If
-            ' The flag and data are cleared so the next call waits for a new datagram.
-            mDonneesRecues = False
-            mDonnees = New Byte(-1) {}
+            SyncLock mVerrou
+                If mDonneesRecues Then
+                    result = mDonnees.Dequeue()
+                End If
+                ' Datagrams not yet read stay queued for the next calls.
+                mDonneesRecues = mDonnees.Count > 0
+            End SyncLock
             Return result
         End Function
 
 
         Private Sub ReceiveCallback(ByVal ar As IAsyncResult)
+            Dim state As UdpState = CType(ar.AsyncState, UdpState)
             Try
-                Dim state As UdpState = CType(ar.AsyncState, UdpState)
                 Dim udpclient As UdpClient = state.u
                 Dim anyip As IPEndPoint = state.e
                 Dim Buffer As Byte() = udpclient.EndReceive(ar, anyip)
 
-                mDonneesRecues = True
-                mDonnees = Buffer
+                SyncLock mVerrou
+                    mDonnees.Enqueue(Buffer)
+                    mDonneesRecues = True
+                End SyncLock
             Catch ex As SocketException
                 Console.WriteLine("Recherche UDP : Erreur socket : " & ex.ErrorCode.ToString() & " : " & ex.Message)
+                Try
+                    state.u.BeginReceive(AddressOf ReceiveCallback, state)
+                Catch ex2 As Exception
+                    Console.WriteLine("Recherche UDP : Erreur " & ex2.ToString())
+                End Try
             Catch ex As Exception
                 Console.WriteLine("Recherche UDP : Erreur " & ex.ToString() & " : " & ex.ToString())
             End Try
