@@ -20,8 +20,8 @@ Public Class ServeurTCP
             mTcpListener = New TcpListener(IPAddress.Any, port)
             ' Start throws if the port is already in use.
             mTcpListener.Start()
-            mTcpListener.BeginAcceptSocket(AddressOf DoAcceptTcpClientCallback, mTcpListener)
             mFonctionNouvelleConnexion = fonction_nouvelle_connexion
+            mTcpListener.BeginAcceptSocket(AddressOf DoAcceptTcpClientCallback, mTcpListener)
         End Sub
 
         ' Accepts a new connection and calls the EndAcceptTcpClient method
@@ -32,8 +32,8 @@ Public Class ServeurTCP
             ' Get the listener that handles the client request.
             Dim listener As TcpListener = CType(ar.AsyncState, TcpListener)
 
-            ' Any exception ends the accept loop without notice. After StopperServeur the pending
-            ' accept fails this way, which stops further accepts.
+            ' A failed accept is skipped and listening goes on. After StopperServeur the pending
+            ' accept fails and listening cannot restart, which stops further accepts.
             Try
                 ' Get the client object of the incoming connection.
                 Dim client As TcpClient = CType(listener.EndAcceptTcpClient(ar), TcpClient)
@@ -50,7 +50,10 @@ Public Class ServeurTCP
                 mTcpListener.BeginAcceptSocket(AddressOf DoAcceptTcpClientCallback, listener)
 
             Catch ex As Exception
-
+                Try
+                    listener.BeginAcceptSocket(AddressOf DoAcceptTcpClientCallback, listener)
+                Catch
+                End Try
             End Try
         End Sub
 
