@@ -36,10 +36,11 @@ Public Class ServeurUDP
             Dim udpclient As UdpClient
             Dim anyip As IPEndPoint
             Dim ipinfo As IPPacketInformation
+            Dim relance As Boolean = False
 
             ' An exception thrown by the callback is logged and receiving continues, since the
-            ' next receive is already posted. A failure in EndReceive happens before reposting, so
-            ' it ends reception.
+            ' next receive is already posted. A socket error in EndReceive happens before reposting,
+            ' so the next receive is posted from the error handler.
             Try
                 state = CType(ar.AsyncState, ConnexionUDP.UdpState)
                 udpclient = state.u
@@ -54,6 +55,7 @@ Public Class ServeurUDP
                 ' The next receive is posted before the callback runs, so datagrams can be taken
                 ' in while the callback works.
                 udpclient.BeginReceive(AddressOf ReceiveCallback, state)
+                relance = True
 
                 ' si gros traitement à faire c'est déconseiller de le faire sur cette fonction appelé par le socket
                 ' car le temps de traitement pourrait empecher de recevoir les données! (impossible de lire le socket 
@@ -63,6 +65,13 @@ Public Class ServeurUDP
                 If mFonctionsDonneesRecuesCallBack IsNot Nothing Then mFonctionsDonneesRecuesCallBack.Invoke(newip, Buffer)
             Catch ex As SocketException
                 Console.WriteLine("Réception UDP : Erreur socket : " & ex.ErrorCode.ToString() & " : " & ex.Message)
+                If Not relance AndAlso udpclient IsNot Nothing Then
+                    Try
+                        udpclient.BeginReceive(AddressOf ReceiveCallback, state)
+                    Catch ex2 As Exception
+                        Console.WriteLine("Réception UDP : Erreur " & ex2.ToString())
+                    End Try
+                End If
             Catch ex As Exception
                 Console.WriteLine("Réception UDP : Erreur " & ex.ToString() & " : " & ex.ToString())
             End Try
