@@ -108,7 +108,7 @@ Public Class Alarme
     ''' end lies within the bounds, inclusive at both ends.
     ''' </summary>
     Public Shared Function GetLesAlarmes(ByVal v As Voie, ByVal date_debut As DateTime, ByVal date_fin As DateTime, ByVal tz As String) As List(Of Global.Ralsaro.iMinilog.Alarme)
-        date_debut = DateTime.SpecifyKind(date_debut, date_debut.Kind)
+        date_debut = DateTime.SpecifyKind(date_debut, DateTimeKind.Unspecified)
         ' TimeZoneInfo.ConvertTime throws if a bound's Kind is Local or Utc and does not match the
         ' source zone. Both bounds carry the start bound's Kind.
         date_fin = DateTime.SpecifyKind(date_fin, date_debut.Kind)
@@ -182,7 +182,7 @@ Public Class Alarme
         a.mDateHeureFin = New DateTime(dr.GetDateTime(5).Ticks, DateTimeKind.Utc).ToLocalTime
         ' NULL becomes DateTime.MinValue, the same value Enregistrer turns into NULL.
         If Not dr.IsDBNull(6) Then
-            a.mDateHeureAcquitte = TimeZoneInfo.ConvertTime(dr.GetDateTime(6), TimeZoneInfo.Utc, Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz))
+            a.mDateHeureAcquitte = New DateTime(dr.GetDateTime(6).Ticks, DateTimeKind.Utc).ToLocalTime
         Else
             a.mDateHeureAcquitte = DateTime.MinValue
         End If
