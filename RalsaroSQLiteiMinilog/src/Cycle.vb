@@ -134,7 +134,7 @@ Public Class Cycle
     ''' holds. Both ends of the range are inclusive.
     ''' </summary>
     Public Shared Function GetLesCycles(ByVal v As Voie, ByVal date_debut As DateTime, ByVal date_fin As DateTime, ByVal tz As String) As List(Of Global.Ralsaro.iMinilog.Cycle)
-        date_debut = DateTime.SpecifyKind(date_debut, date_debut.Kind)
+        date_debut = DateTime.SpecifyKind(date_debut, DateTimeKind.Unspecified)
         ' TimeZoneInfo.ConvertTime throws if a bound's Kind is Local or Utc and does not match the
         ' source zone. Both bounds carry the start bound's Kind.
         date_fin = DateTime.SpecifyKind(date_fin, date_debut.Kind)
