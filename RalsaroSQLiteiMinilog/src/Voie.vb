@@ -457,6 +457,10 @@ Public Class Voie
     End Sub
 
     Friend Shared Sub SetIds(les_voies As List(Of Voie))
+        If les_voies.Count = 0 Then
+            Return
+        End If
+
         ' One OR clause is added for each voie, so a single query fetches all known ids.
         Dim sql As String = "SELECT id,id_iminilide,numero FROM voies WHERE"
         Dim i As Integer = 0
