@@ -42,10 +42,13 @@ Public Class iMinilide
         End Try
 
         ' id is the primary key, so at most one row can match.
-        If dr.Read() Then
-            FromSQLiteDataReader(dr, Me)
-        End If
-        iMinilog.FermerDataReader(dr)
+        Try
+            If dr.Read() Then
+                FromSQLiteDataReader(dr, Me)
+            End If
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
     End Sub
 
     ''' <summary>
@@ -265,14 +268,17 @@ Public Class iMinilide
 
         ' Each row becomes a fresh object whose Id is taken from the row, so calling Enregistrer
         ' on it updates that row.
-        While dr.Read()
-            Dim im As New SQLite.iMinilog.iMinilide
+        Try
+            While dr.Read()
+                Dim im As New SQLite.iMinilog.iMinilide
 
-            FromSQLiteDataReader(dr, im)
+                FromSQLiteDataReader(dr, im)
 
-            r.Add(im)
-        End While
-        iMinilog.FermerDataReader(dr)
+                r.Add(im)
+            End While
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
 
         Return r
     End Function
