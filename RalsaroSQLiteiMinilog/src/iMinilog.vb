@@ -270,7 +270,7 @@ Public Module iMinilog
 					RaiseEvent OnMessageLog(Nothing, New MessageLogEventArgs(String.Format(My.Resources.TENTATIVE_REQUETE_CPT_ECHOUEE, nb_tentatives) & " : " & ex.Message, General.eTypeMessageLog.Erreur, False))
 					ex_exec = ex
 				End Try
-			Loop While nb_tentatives <= iMinilog.NB_TENTATIVES_REQUETE AndAlso Not req_ok
+			Loop While nb_tentatives < iMinilog.NB_TENTATIVES_REQUETE AndAlso Not req_ok
 
 			If Not req_ok Then
 				Throw ex_exec
@@ -350,7 +350,7 @@ Public Module iMinilog
 			ExecuterRequeteSimple("CREATE TABLE parametres (id integer primary key autoincrement, nom int not null, id_iminilide int not null, valeur varchar(100) not null, unique(nom, id_iminilide))", Nothing, 1)
 
 			' Valeur par défaut
-			ExecuterRequeteSimple("INSERT INTO parametres (nom, id_iminilide, valeur) VALUES ('methode_table_mesures', '-1', '1')")
+			ExecuterRequeteSimple("INSERT INTO parametres (nom, id_iminilide, valeur) SELECT 'methode_table_mesures', '-1', CASE WHEN EXISTS (SELECT 1 FROM mesures) THEN '0' ELSE '1' END")
 		Catch ex As SQLiteException
 			' Detection of an existing table depends on the text of the SQLite error message.
 			If ex.Message.Contains("table parametres already exists") Then
@@ -460,7 +460,7 @@ Public Module iMinilog
 	''' </summary>
 	''' <remarks>Lance une exception si la base de donnée est déjà paramétrée correctement</remarks>
 	Public Sub DeplacerMesuresVersUnFichierParIminilideParVoie(Optional ByRef nb_action As Integer = 0, Optional ByRef pct_action_en_cours As Double = 0, Optional ByRef txt_avancement As String = "", Optional ByRef traitement_termine As Boolean = False)
-		RaiseEvent OnMessageLog(Nothing, New MessageLogEventArgs("Début du déplacement des mesures", General.eTypeMessageLog.Erreur, False))
+		RaiseEvent OnMessageLog(Nothing, New MessageLogEventArgs("Début du déplacement des mesures", General.eTypeMessageLog.Information, False))
 
 		' A database already in per-channel mode is refused, so measurements are never moved
 		' twice.
