@@ -104,7 +104,7 @@ Public Class FrmApercu
 
             TraiterVisibiliteSeparateurExport()
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show("Une erreur est survenue pendant le chargement de l'aperçu : " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
