@@ -43,9 +43,9 @@ Public Class Produits
 
         Dim com As XMLDCom = constantes.CreerXMLDComiMinilide(im)
         com.setAction(XMLDCom.eTypeDonnees.CSVONLY, "setProduits")
-        For Each p As Produits In les_produits
-            com.addParametre("N", p.mNom)
-            com.addParametreAdditionnelDernierParametre("code", p.mCode)
+        For Each p As Ralsaro.iMinilog.Produits In les_produits
+            com.addParametre("N", p.Nom)
+            com.addParametreAdditionnelDernierParametre("code", p.Code)
         Next
         com.EnvoyerDemande()
 
