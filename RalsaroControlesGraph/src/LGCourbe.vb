@@ -5,8 +5,8 @@ Public Class LGCourbe
 
     Private m_Les_Points As New List(Of LGPoint)
     ''' <summary>
-    ''' A read-only view over the live list, so later additions show through it. A list replaced
-    ''' by SupprimerLGPoint(List) does not show through it.
+    ''' A read-only view over the live list, so later additions show through it. Removals made
+    ''' by SupprimerLGPoint(List) also show through it.
     ''' </summary>
     Public ReadOnly Property Les_Points() As ReadOnlyCollection(Of LGPoint)
         Get
@@ -52,7 +52,9 @@ Public Class LGCourbe
     Public Sub SupprimerLGPoint(ByVal les_lgp As List(Of LGPoint))
         SyncLock m_Les_Points
             ' Except also collapses duplicate points into one.
-            m_Les_Points = m_Les_Points.Except(les_lgp).ToList
+            Dim reste As List(Of LGPoint) = m_Les_Points.Except(les_lgp).ToList
+            m_Les_Points.Clear()
+            m_Les_Points.AddRange(reste)
         End SyncLock
     End Sub
 
