@@ -23,6 +23,7 @@ Partial Public Class SelviLin
     Private Sub Dessiner_Legendes()
         Dim c_black As New Pen(Color.Black)
         Dim c_black_fill As New Pen(Color.Black)
+        Dim c_black_brush As Brush = c_black.Brush
         Dim SF As SizeF
         Dim rang_actuel As Integer
         Dim point_en_cours As Point
@@ -54,7 +55,7 @@ Partial Public Class SelviLin
                 End If
                 SF = Me.m_Graphics.MeasureString(s, Me.m_Police_Legende_Poste)
                 point_en_cours = New Point(0, Math.Round(point_en_cours.Y + Me.m_Espacement_Legende + SF.Height, 0))
-                Me.m_Graphics.DrawString(s, Me.m_Police_Legende_Poste, c_black.Brush, Me.DISTANCE_ECHELLE_GAUCHE, point_en_cours.Y)
+                Me.m_Graphics.DrawString(s, Me.m_Police_Legende_Poste, c_black_brush, Me.DISTANCE_ECHELLE_GAUCHE, point_en_cours.Y)
                 ' The heading takes a full row, so entries start one row below it.
                 point_en_cours = New Point(0, point_en_cours.Y + CInt(Math.Round(Me.m_Espacement_Legende + SF.Height, 0)))
                 rang_actuel = Courbe.NumPoste
@@ -95,15 +96,20 @@ Partial Public Class SelviLin
             c_black_fill.Color = Courbe.Couleur
 
             ' Rectangle de couleur de la courbe associée à la légende
-            Me.m_Graphics.FillRectangle(c_black_fill.Brush, point_en_cours.X + Me.DISTANCE_ECHELLE_GAUCHE + 10, point_en_cours.Y, SF.Height, SF.Height)
+            Using b_fill As Brush = c_black_fill.Brush
+                Me.m_Graphics.FillRectangle(b_fill, point_en_cours.X + Me.DISTANCE_ECHELLE_GAUCHE + 10, point_en_cours.Y, SF.Height, SF.Height)
+            End Using
             ' Bordure de ce rectangle
             Me.m_Graphics.DrawRectangle(c_black, point_en_cours.X + Me.DISTANCE_ECHELLE_GAUCHE + 10, point_en_cours.Y, SF.Height, SF.Height)
             ' Texte de la légende 
-            Me.m_Graphics.DrawString(s, Me.m_Police_Legende, c_black.Brush, point_en_cours.X + Me.DISTANCE_ECHELLE_GAUCHE + SF.Height + 15, point_en_cours.Y)
+            Me.m_Graphics.DrawString(s, Me.m_Police_Legende, c_black_brush, point_en_cours.X + Me.DISTANCE_ECHELLE_GAUCHE + SF.Height + 15, point_en_cours.Y)
             ' Déplacement par rapport à l'origine de la légende
             point_en_cours = New Point(Math.Round(point_en_cours.X + (Me.DISTANCE_ECHELLE_GAUCHE + 10 + SF.Height) + SF.Width, 0), point_en_cours.Y)
         Next
 
+        c_black_brush.Dispose()
+        c_black_fill.Dispose()
+        c_black.Dispose()
     End Sub
 
     ''' <summary>
@@ -557,7 +563,7 @@ Partial Public Class SelviLin
         If exact_trouve Then
             If Not p Is Nothing Then
                 p.Copie(p_exact)
-                p.Valeur = Pixel_En_Valeur(CInt(Math.Round(Me.DISTANCE_ECHELLE_BAS + Me.m_Longueur_Axe_Y * (pourcentage_placement_Y / 100), 0, MidpointRounding.ToEven)), Nothing)
+                p.Valeur = Pixel_En_Valeur(CInt(Math.Round(Me.DISTANCE_ECHELLE_HAUT + Me.m_Longueur_Axe_Y * (pourcentage_placement_Y / 100), 0, MidpointRounding.ToEven)), Nothing)
             End If
 
             Return LGPoint.e_Placement.Exact
@@ -582,7 +588,7 @@ Partial Public Class SelviLin
                     exact_trouve = True
                     If Not p Is Nothing Then
                         p.Copie(p_apres)
-                        p.Valeur = Pixel_En_Valeur(CInt(Math.Round(Me.DISTANCE_ECHELLE_HAUT + Me.m_Longueur_Axe_Y * (100 - (pourcentage_placement_Y / 100)), 0, MidpointRounding.ToEven)), Nothing)
+                        p.Valeur = Pixel_En_Valeur(CInt(Math.Round(Me.DISTANCE_ECHELLE_HAUT + Me.m_Longueur_Axe_Y * (pourcentage_placement_Y / 100), 0, MidpointRounding.ToEven)), Nothing)
                     End If
                     Return LGPoint.e_Placement.Exact
                 End If
@@ -591,9 +597,9 @@ Partial Public Class SelviLin
                 If Not p Is Nothing Then
                     p.DateHeure = d
                     If p_avant.Valeur <> 0 Or p_apres.Valeur <> 0 Then
-                        p.Valeur = Pixel_En_Valeur(CInt(Math.Round(Me.DISTANCE_ECHELLE_BAS + Me.m_Longueur_Axe_Y * (pourcentage_placement_Y / 100), 0, MidpointRounding.ToEven)), Nothing)
+                        p.Valeur = Pixel_En_Valeur(CInt(Math.Round(Me.DISTANCE_ECHELLE_HAUT + Me.m_Longueur_Axe_Y * (pourcentage_placement_Y / 100), 0, MidpointRounding.ToEven)), Nothing)
                     Else
-                        p.Valeur = Pixel_En_Valeur(CInt(Math.Round(Me.DISTANCE_ECHELLE_BAS + Me.m_Longueur_Axe_Y * (pourcentage_placement_Y / 100), 0, MidpointRounding.ToEven)), Nothing)
+                        p.Valeur = Pixel_En_Valeur(CInt(Math.Round(Me.DISTANCE_ECHELLE_HAUT + Me.m_Longueur_Axe_Y * (pourcentage_placement_Y / 100), 0, MidpointRounding.ToEven)), Nothing)
                     End If
                 End If
 
@@ -676,6 +682,9 @@ Partial Public Class SelviLin
 
         s_ret = ""
         inserer_espace = False
+        If ts.Minutes <> 0 AndAlso ts.Seconds >= 30 Then
+            ts = ts.Add(TimeSpan.FromSeconds(60 - ts.Seconds))
+        End If
         If ts.Days <> 0 Then
             s_ret += ts.Days.ToString & My.Resources.J
             inserer_espace = True
