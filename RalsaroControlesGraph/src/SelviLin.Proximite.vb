@@ -63,9 +63,9 @@ Partial Public Class SelviLin
           ' only the padding.
           Select Case l.Type_Texte
             Case LGLigne.e_Type_Texte.Commentaire
-              taille_rectangle_en_cours = CreateGraphics().MeasureString(chaine_en_cours, m_Police_Commentaire)
+              taille_rectangle_en_cours = Mesurer_Texte(chaine_en_cours, m_Police_Commentaire)
             Case LGLigne.e_Type_Texte.Petit
-              taille_rectangle_en_cours = CreateGraphics().MeasureString(chaine_en_cours, m_Police_Petit_Texte)
+              taille_rectangle_en_cours = Mesurer_Texte(chaine_en_cours, m_Police_Petit_Texte)
           End Select
 
           ' Padding is added on both sides. Example: text 40 x 14 with padding 3 gives a 46 x 20
@@ -94,9 +94,9 @@ Partial Public Class SelviLin
 
           Select Case l.Type_Texte
             Case LGLigne.e_Type_Texte.Commentaire
-              taille_rectangle_en_cours = CreateGraphics().MeasureString(chaine_en_cours, m_Police_Commentaire)
+              taille_rectangle_en_cours = Mesurer_Texte(chaine_en_cours, m_Police_Commentaire)
             Case LGLigne.e_Type_Texte.Petit
-              taille_rectangle_en_cours = CreateGraphics().MeasureString(chaine_en_cours, m_Police_Petit_Texte)
+              taille_rectangle_en_cours = Mesurer_Texte(chaine_en_cours, m_Police_Petit_Texte)
           End Select
 
           rectangle_libelle_texte_bordure_ligne.Width = Math.Round(taille_rectangle_en_cours.Width + (m_Espacement_Commentaire_Texte_Bordure * 2), 0)
@@ -128,9 +128,9 @@ Partial Public Class SelviLin
 
           Select Case l.Type_Texte
             Case LGLigne.e_Type_Texte.Commentaire
-              taille_rectangle_en_cours = CreateGraphics().MeasureString(chaine_en_cours, m_Police_Commentaire)
+              taille_rectangle_en_cours = Mesurer_Texte(chaine_en_cours, m_Police_Commentaire)
             Case LGLigne.e_Type_Texte.Petit
-              taille_rectangle_en_cours = CreateGraphics().MeasureString(chaine_en_cours, m_Police_Petit_Texte)
+              taille_rectangle_en_cours = Mesurer_Texte(chaine_en_cours, m_Police_Petit_Texte)
           End Select
 
           rectangle_libelle_texte_bordure_ligne.Width = Math.Round(taille_rectangle_en_cours.Width + (m_Espacement_Commentaire_Texte_Bordure * 2), 0)
@@ -145,9 +145,9 @@ Partial Public Class SelviLin
 
           Select Case l.Type_Texte
             Case LGLigne.e_Type_Texte.Commentaire
-              taille_rectangle_en_cours = CreateGraphics().MeasureString(chaine_en_cours, m_Police_Commentaire)
+              taille_rectangle_en_cours = Mesurer_Texte(chaine_en_cours, m_Police_Commentaire)
             Case LGLigne.e_Type_Texte.Petit
-              taille_rectangle_en_cours = CreateGraphics().MeasureString(chaine_en_cours, m_Police_Petit_Texte)
+              taille_rectangle_en_cours = Mesurer_Texte(chaine_en_cours, m_Police_Petit_Texte)
           End Select
 
           rectangle_libelle_texte_bordure_ligne.Width = Math.Round(taille_rectangle_en_cours.Width + (m_Espacement_Commentaire_Texte_Bordure * 2), 0)
@@ -222,7 +222,7 @@ Partial Public Class SelviLin
             chaine_en_cours &= vbCrLf & m.Texte
           End If
 
-          taille_rectangle_en_cours = CreateGraphics().MeasureString(chaine_en_cours, m_Police_Commentaire)
+          taille_rectangle_en_cours = Mesurer_Texte(chaine_en_cours, m_Police_Commentaire)
 
           ' Rectangle fields are Integer, so the Single results are narrowed implicitly under
           ' Option Strict Off.
@@ -266,7 +266,7 @@ Partial Public Class SelviLin
             chaine_en_cours &= vbCrLf & m.Texte
           End If
 
-          taille_rectangle_en_cours = CreateGraphics().MeasureString(chaine_en_cours, m_Police_Commentaire)
+          taille_rectangle_en_cours = Mesurer_Texte(chaine_en_cours, m_Police_Commentaire)
 
           rectangle_libelle_texte_bordure_ligne.Width = taille_rectangle_en_cours.Width + (m_Espacement_Commentaire_Texte_Bordure * 2)
           rectangle_libelle_texte_bordure_ligne.Height = taille_rectangle_en_cours.Height + (m_Espacement_Commentaire_Texte_Bordure * 2)
@@ -304,7 +304,7 @@ Partial Public Class SelviLin
 
           chaine_en_cours = " "
 
-          taille_rectangle_en_cours = CreateGraphics().MeasureString(chaine_en_cours, m_Police_Commentaire)
+          taille_rectangle_en_cours = Mesurer_Texte(chaine_en_cours, m_Police_Commentaire)
 
           rectangle_libelle_texte_bordure_ligne.Width = taille_rectangle_en_cours.Width + (m_Espacement_Commentaire_Texte_Bordure * 2)
           rectangle_libelle_texte_bordure_ligne.Height = taille_rectangle_en_cours.Height + (m_Espacement_Commentaire_Texte_Bordure * 2)
@@ -328,7 +328,7 @@ Partial Public Class SelviLin
 
           chaine_en_cours = " "
 
-          taille_rectangle_en_cours = CreateGraphics().MeasureString(chaine_en_cours, m_Police_Commentaire)
+          taille_rectangle_en_cours = Mesurer_Texte(chaine_en_cours, m_Police_Commentaire)
 
           rectangle_libelle_texte_bordure_ligne.Width = taille_rectangle_en_cours.Width + (m_Espacement_Commentaire_Texte_Bordure * 2)
           rectangle_libelle_texte_bordure_ligne.Height = taille_rectangle_en_cours.Height + (m_Espacement_Commentaire_Texte_Bordure * 2)
@@ -579,7 +579,7 @@ Partial Public Class SelviLin
                 ecart_pixel = CType(IIf(pixel_y_min < pixel_y_max, pixel_y_min, pixel_y_max), Double)
                 ecart_pixel -= position_souris_sur_graphe.X
 
-                Dim distance_y As Double = (100 - la_structure_marqueur.Marqueur.Pourcentage_Placement_Ligne) / 100 * m_Longueur_Axe_Y
+                Dim distance_y As Double = DISTANCE_ECHELLE_HAUT + (100 - la_structure_marqueur.Marqueur.Pourcentage_Placement_Ligne) / 100 * m_Longueur_Axe_Y
                 distance_y -= position_souris_sur_graphe.Y
 
                 ecart_pixel = Math.Sqrt(ecart_pixel ^ 2 + distance_y ^ 2)
@@ -590,21 +590,21 @@ Partial Public Class SelviLin
                 ecart_pixel = CType(IIf(pixel_y_min > pixel_y_max, pixel_y_min, pixel_y_max), Double)
                 ecart_pixel -= position_souris_sur_graphe.X
 
-                Dim distance_y As Double = (100 - la_structure_marqueur.Marqueur.Pourcentage_Placement_Ligne) / 100 * m_Longueur_Axe_Y
+                Dim distance_y As Double = DISTANCE_ECHELLE_HAUT + (100 - la_structure_marqueur.Marqueur.Pourcentage_Placement_Ligne) / 100 * m_Longueur_Axe_Y
                 distance_y -= position_souris_sur_graphe.Y
 
                 ecart_pixel = Math.Sqrt(ecart_pixel ^ 2 + distance_y ^ 2)
 
               Else
                 ' Le placement du curseur est situé entre les bornes de la ligne
-                ecart_pixel = (100 - la_structure_marqueur.Marqueur.Pourcentage_Placement_Ligne) / 100 * m_Longueur_Axe_Y
+                ecart_pixel = DISTANCE_ECHELLE_HAUT + (100 - la_structure_marqueur.Marqueur.Pourcentage_Placement_Ligne) / 100 * m_Longueur_Axe_Y
                 ecart_pixel -= position_souris_sur_graphe.Y
               End If
 
             Case LGLigne.e_Orientation.Verticale
 
-              pixel_y_min = Valeur_En_Pixel(la_structure_marqueur.Marqueur.LGLigne_Debut.Valeur, Nothing)
-              pixel_y_max = Valeur_En_Pixel(la_structure_marqueur.Marqueur.LGLigne_Fin.Valeur, Nothing)
+              pixel_y_min = Valeur_En_Pixel(la_structure_marqueur.Marqueur.LGLigne_Debut.Valeur, la_structure_marqueur.Marqueur.LGLigne_Debut.EchelleY)
+              pixel_y_max = Valeur_En_Pixel(la_structure_marqueur.Marqueur.LGLigne_Fin.Valeur, la_structure_marqueur.Marqueur.LGLigne_Fin.EchelleY)
 
               ' Same rule with X and Y swapped: outside the two value pixels, the distance is to
               ' the nearer end; between them, it is the horizontal gap to the marker's X.
@@ -696,6 +696,7 @@ Partial Public Class SelviLin
     ' Width is always 18, so this only trips when m_Longueur_Axe_Y is 0. LinearGradientBrush
     ' rejects an empty rectangle.
     If rectangle_jour.Width = 0 Or rectangle_jour.Height = 0 Then
+      le_stylo.Dispose()
       Exit Sub
     End If
 
@@ -741,9 +742,26 @@ Partial Public Class SelviLin
     LaRotation.RotateAt(270.0F, position_point_rotation, MatrixOrder.Append)
     leGraphicPath.Transform(LaRotation)
 
-    m_Graphics.FillPath(New SolidBrush(Drawing.Color.Black), leGraphicPath)
+    Using brosse_texte As New SolidBrush(Drawing.Color.Black)
+      m_Graphics.FillPath(brosse_texte, leGraphicPath)
+    End Using
+
+    LaRotation.Dispose()
+    leGraphicPath.Dispose()
+    stringalignsens2.Dispose()
+    brosse_jour.Dispose()
+    le_stylo.Dispose()
 
   End Sub
+
+  ''' <summary>
+  ''' Measures a string with a temporary Graphics of the control, released after use.
+  ''' </summary>
+  Private Function Mesurer_Texte(ByVal chaine As String, ByVal police As Font) As SizeF
+    Using g As Graphics = CreateGraphics()
+      Return g.MeasureString(chaine, police)
+    End Using
+  End Function
 
   ''' <summary>
   ''' Draws a separator at each midnight of the visible range, unless the range spans more than
