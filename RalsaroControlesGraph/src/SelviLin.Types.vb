@@ -310,10 +310,11 @@ Partial Public Class SelviLin
     ''' L'action annullée est stockée dans les actions retablissables</summary>
     ''' <param name="index_action">permet d'indiquer le nombre d'actions à annuller en paramètre</param>
     Public Sub Annuller_Action(Optional ByVal index_action As Integer = 0)
-        ' index_action 0 undoes one action; index_action n undoes n + 1.
+        ' index_action 0 undoes one action; index_action n undoes at most n + 1.
         If m_Les_Actions_Annullables.Count > 0 Then
             'on annulle toutes les actions jusqu'à l'élément spécifié par l'index
             For n As Integer = 0 To index_action
+                If m_Les_Actions_Annullables.Count = 0 Then Exit For
                 Dim sAct As s_Action_Annullable = m_Les_Actions_Annullables.Item(0)
                 With sAct
                     Select Case .Type_Action
@@ -379,6 +380,7 @@ Partial Public Class SelviLin
     Public Sub Retablir_Action(Optional ByVal index_action As Integer = 0)
         'on rétablie toutes les actions jusqu'à l'élément spécifié par l'index
         For n As Integer = 0 To index_action
+            If m_Les_Actions_Retablissable.Count = 0 Then Exit For
             ' The newest undone action is taken off the redo list before it is replayed.
             Dim sAct As s_Action_Annullable = m_Les_Actions_Retablissable.Item(0)
             m_Les_Actions_Retablissable.RemoveAt(0)
