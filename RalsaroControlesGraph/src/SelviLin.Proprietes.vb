@@ -463,6 +463,7 @@ Partial Public Class SelviLin
                 ' Repaints after every left press so selection changes show.
                 If Not mBloquerInvalidate Then Invalidate()
             ElseIf e.Button = Windows.Forms.MouseButtons.Right Then
+                If m_Menu IsNot Nothing Then m_Menu.Dispose()
                 Select Case m_Mode_Souris
                     Case e_Mode_Souris.Normal
                         ' The X axis band runs from the bottom of the plot down to the control
