@@ -235,9 +235,9 @@ Partial Public Class SelviLin
                     'Changement de l'échelle horizontale
                     Dim Date_Nouvelle As Date = Pixel_En_DateHeure(e.Location.X)
                     Dim Ecart As TimeSpan = Date_Nouvelle.Subtract(Pixel_En_DateHeure(m_Position_Souris.X))
-                    ' Assigning TotalSeconds to an Integer rounds it to whole seconds. A move
-                    ' worth less than half a second per event leaves the date scale unchanged.
-                    Dim Ecart_En_Secondes As Integer = Ecart.TotalSeconds  'Le total des secondes peut encore s'appeler avec des décimales d'où cette conversion
+                    ' TotalSeconds is kept with its decimals, so a move worth less than a second
+                    ' per event still shifts the date scale.
+                    Dim Ecart_En_Secondes As Double = Ecart.TotalSeconds  'Le total des secondes conserve ses décimales
                     m_X_Min = m_X_Min.AddSeconds(Ecart_En_Secondes * -1)
                     m_X_Max = m_X_Max.AddSeconds(Ecart_En_Secondes * -1)
                     'Tracer
