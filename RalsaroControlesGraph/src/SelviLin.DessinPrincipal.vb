@@ -245,7 +245,8 @@ Partial Public Class SelviLin
                     'Construction de la pointe
                     m_Graphics.DrawLine(Pen_Temp, Point_Courbe_Souris.X, RectangleLibelle.Y + CInt(IIf(InverserPositionLibelleSelonHaut = True, 0, RectangleLibelle.Height)), Point_Courbe_Souris.X, Point_Courbe_Souris.Y)
                     m_Graphics.DrawEllipse(Pen_Temp, Point_Courbe_Souris.X - 5, Point_Courbe_Souris.Y - 5, 10, 10)
-                    m_Graphics.DrawString(TexteInfoLibelle, m_Police_Infos_Point, New Pen(Color.Black).Brush, RectangleLibelle.X + 4, RectangleLibelle.Y + 4)
+                    m_Graphics.DrawString(TexteInfoLibelle, m_Police_Infos_Point, Brushes.Black, RectangleLibelle.X + 4, RectangleLibelle.Y + 4)
+                    Pen_Temp.Dispose()
 
                 End If
 
@@ -273,6 +274,7 @@ Partial Public Class SelviLin
                         m_Graphics.FillRectangle(Pen_Temp.Brush, Rectang)
                         Pen_Temp.Color = Color.FromArgb(255, 0, 82, 255)
                         m_Graphics.DrawRectangle(Pen_Temp, Rectang)
+                        Pen_Temp.Dispose()
                     End If
                 ElseIf (m_Mode_Souris = e_Mode_Souris.Zoom_Date) Then
                     If (m_MouseDown_Gauche = True) Then
@@ -290,6 +292,7 @@ Partial Public Class SelviLin
                         m_Graphics.FillRectangle(Pen_Temp.Brush, Rectang)
                         Pen_Temp.Color = Color.FromArgb(255, 0, 82, 255)
                         m_Graphics.DrawRectangle(Pen_Temp, Rectang)
+                        Pen_Temp.Dispose()
                     End If
                 End If
 
@@ -302,8 +305,8 @@ Partial Public Class SelviLin
                     Dessiner_Legendes()
                 End If
 
-                e.Dispose()
                 MyBase.OnPaint(e)
+                e.Dispose()
             End If
         Catch ex As Exception
             ' Drawing is turned off first, so paints that happen while the message box is open
@@ -313,7 +316,7 @@ Partial Public Class SelviLin
                 If (MessageBox.Show(My.Resources.ERREUR_SURVENUE_DESSIN_GRAPHIQUE & " :" & vbCrLf & vbCrLf & ex.Message & vbCrLf & vbCrLf & ex.StackTrace & vbCrLf & vbCrLf & My.Resources.CES_INFORMATIONS_SERVIRONT_FINALISATION_PROGRAMME & vbCrLf & vbCrLf & My.Resources.SOUHAITEZ_VOUS_CONTINUER_AFFICHAGE_GRAPHIQUE, My.Resources.ERREUR, MessageBoxButtons.YesNo, MessageBoxIcon.Error) = Windows.Forms.DialogResult.No) Then
                     ' No leaves drawing disabled on a white surface. Yes turns drawing back on for
                     ' the next paint.
-                    m_Graphics.Clear(Color.White)
+                    e.Graphics.Clear(Color.White)
                 Else
                     m_Doit_Dessiner = True
                 End If
@@ -356,6 +359,7 @@ Partial Public Class SelviLin
             End If
         End If
         m_Index_Commentaire_MouseDown = -1
+        DlgComment.Dispose()
     End Sub
 
     Private Sub MenuItemSupprimerCommentaire(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -442,6 +446,7 @@ Partial Public Class SelviLin
                 Me.Invalidate()
             End If
         End If
+        DlgChoixEchelle.Dispose()
     End Sub
 
 
@@ -459,6 +464,7 @@ Partial Public Class SelviLin
                 Me.Invalidate()
             End If
         End If
+        DlgChoixEchelle.Dispose()
     End Sub
 
 #End Region
@@ -480,6 +486,7 @@ Partial Public Class SelviLin
                 Me.Invalidate()
             End If
         End If
+        DlgDefEchelleDate.Dispose()
     End Sub
 
     Private Sub MenuItemModifierPasEchelleDate(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -494,6 +501,7 @@ Partial Public Class SelviLin
                 Me.Invalidate()
             End If
         End If
+        DlgPasEchelle.Dispose()
     End Sub
 
     Private Sub MenuItemDefinirEchelleValeur(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -519,6 +527,7 @@ Partial Public Class SelviLin
                 Me.Invalidate()
             End If
         End If
+        DlgDefEchelleValeur.Dispose()
     End Sub
 
     Private Sub MenuItemModifierPasEchelleValeur(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -548,6 +557,7 @@ Partial Public Class SelviLin
                 Me.Invalidate()
             End If
         End If
+        DlgPasEchelle.Dispose()
     End Sub
 
 #End Region
@@ -573,6 +583,7 @@ Partial Public Class SelviLin
                 Me.Invalidate()
             End If
         End If
+        DlgComment.Dispose()
     End Sub
 
 
@@ -593,12 +604,14 @@ Partial Public Class SelviLin
 
             ' Cancelling, or making no choice, adds no line.
             If (ChoixListe.ShowDialog() <> Windows.Forms.DialogResult.OK OrElse ChoixListe.Element Is Nothing) Then
+                ChoixListe.Dispose()
                 Exit Sub
             End If
 
             If (TypeOf ChoixListe.Element Is EchelleY) Then
                 EchelleYChoisie = DirectCast(ChoixListe.Element, EchelleY)
             End If
+            ChoixListe.Dispose()
 
         End If
 
@@ -642,6 +655,7 @@ Partial Public Class SelviLin
                 m_Les_Lignes.Item(Index) = DlgModifLigne.Ligne
                 Modifier_Ligne_Pour_Marqueur(Index, DlgModifLigne.Ligne)
             End If
+            DlgModifLigne.Dispose()
         End If
     End Sub
 
