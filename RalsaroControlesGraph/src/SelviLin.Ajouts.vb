@@ -73,6 +73,7 @@ Partial Public Class SelviLin
 					m_Les_Marqueurs(idx) = s
 
 				End If
+				dlg.Dispose()
 			End If
 		End If
 
@@ -601,8 +602,9 @@ Partial Public Class SelviLin
         ' With no points at all, the sentinels are untouched and the scale is not changed.
         If Ymin < Integer.MaxValue AndAlso Ymax > Integer.MinValue Then
             'Marge 10 %
-            Ymin -= CInt(Math.Floor((Ymax - Ymin) * 0.1))
-            Ymax += CInt(Math.Floor((Ymax - Ymin) * 0.1))
+            Dim marge As Integer = CInt(Math.Floor((Ymax - Ymin) * 0.1))
+            Ymin -= marge
+            Ymax += marge
             ' A flat curve, e.g. every value at 25, gets no margin and becomes 20..30.
             If Ymin = Ymax Then
                 Ymin -= 5
