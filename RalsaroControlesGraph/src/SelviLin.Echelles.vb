@@ -214,18 +214,20 @@ Partial Public Class SelviLin
             End If
         Next
 
-        ' on respect une ampitude mini de yminmax
-        If amplitude_mini > 0 AndAlso valeur_max - valeur_min < amplitude_mini Then
-            ' Applied only when amplitude_mini is positive; the missing height is split evenly on
-            ' both sides.
-            Dim temp_amp As Single
-            temp_amp = amplitude_mini - (valeur_max - valeur_min)
-            valeur_max += temp_amp / 2
-            valeur_min -= temp_amp / 2
-        End If
+        If valeur_min < Single.MaxValue AndAlso valeur_max > Single.MinValue Then
+            ' on respect une ampitude mini de yminmax
+            If amplitude_mini > 0 AndAlso valeur_max - valeur_min < amplitude_mini Then
+                ' Applied only when amplitude_mini is positive; the missing height is split evenly on
+                ' both sides.
+                Dim temp_amp As Single
+                temp_amp = amplitude_mini - (valeur_max - valeur_min)
+                valeur_max += temp_amp / 2
+                valeur_min -= temp_amp / 2
+            End If
 
-        ' ----- REDIMENSIONNER
-        Me.Definir_Echelle_Y(valeur_min, valeur_max, Nothing, True)
+            ' ----- REDIMENSIONNER
+            Me.Definir_Echelle_Y(valeur_min, valeur_max, Nothing, True)
+        End If
     End Sub
 
     ''' <summary>
@@ -516,7 +518,7 @@ Partial Public Class SelviLin
                 Next
             Else
                 ' ----- DéZoom std
-                Definir_Echelle_Y(Me.Y_Min - v, Me.Y_Max + v, Nothing, True)
+                Definir_Echelle_Y(Me.Y_Min - v, Me.Y_Max + v, Nothing, False)
 
                 ' ----- DéZoom DateHeure
                 i = New System.TimeSpan(Me.X_Min.Ticks)
@@ -560,12 +562,12 @@ Partial Public Class SelviLin
                         Next
                     Else
                         ' ----- DéZoom std
-                        Definir_Echelle_Y(echelle.YMin - v, echelle.YMax + v, Nothing, True)
+                        Definir_Echelle_Y(echelle.YMin - v, echelle.YMax + v, echelle, True)
 
                         ' ----- DéZoom DateHeure
                         i = New System.TimeSpan(Me.X_Min.Ticks)
                         i2 = New System.TimeSpan(Me.X_Max.Ticks)
-                        Definir_Echelle_X(Me.X_Min.AddSeconds(t * -1), Me.X_Max.AddSeconds(t), False)
+                        Definir_Echelle_X(Me.X_Min, Me.X_Max, False)
 
                         If Not Me.mBloquerInvalidate Then Me.Invalidate()
                     End If
@@ -603,7 +605,7 @@ Partial Public Class SelviLin
                 Next
             Else
                 ' ----- DéZoom std
-                Definir_Echelle_Y(e.YMin - v, e.YMax + v, Nothing, True)
+                Definir_Echelle_Y(e.YMin - v, e.YMax + v, e, True)
 
                 ' ----- DéZoom DateHeure
                 i = New System.TimeSpan(Me.X_Min.Ticks)
@@ -819,7 +821,7 @@ Partial Public Class SelviLin
                 Next
             Else
                 ' ----- DéZoom std
-                Definir_Echelle_Y(Me.Y_Min + v, Me.Y_Max - v, Nothing, True)
+                Definir_Echelle_Y(Me.Y_Min + v, Me.Y_Max - v, Nothing, False)
 
                 ' ----- DéZoom DateHeure
                 Definir_Echelle_X(Me.X_Min.AddSeconds(t), Me.X_Max.AddSeconds(t * -1), False)
@@ -865,10 +867,10 @@ Partial Public Class SelviLin
                         Next
                     Else
                         ' ----- DéZoom std
-                        Definir_Echelle_Y(echelle.YMin + v, echelle.YMax - v, Nothing, True)
+                        Definir_Echelle_Y(echelle.YMin + v, echelle.YMax - v, echelle, True)
 
                         ' ----- DéZoom DateHeure
-                        Definir_Echelle_X(Me.X_Min.AddSeconds(t), Me.X_Max.AddSeconds(t * -1), False)
+                        Definir_Echelle_X(Me.X_Min, Me.X_Max, False)
 
                         If Not Me.mBloquerInvalidate Then Me.Invalidate()
                     End If
@@ -909,7 +911,7 @@ Partial Public Class SelviLin
                 Next
             Else
                 ' ----- DéZoom std
-                Definir_Echelle_Y(e.YMin + v, e.YMax - v, Nothing, True)
+                Definir_Echelle_Y(e.YMin + v, e.YMax - v, e, True)
 
                 ' ----- DéZoom DateHeure
                 Definir_Echelle_X(Me.X_Min.AddSeconds(t), Me.X_Max.AddSeconds(t * -1), False)
