@@ -120,6 +120,7 @@ Partial Public Class SelviLin
         ' Dessin de l'axe des Y et de l'axe des X
         Dim laCouleurDesEchelles As New Pen(m_Couleur_Echelles, m_Epaisseur_Echelle)
         Dim laCouleurFonDuControle As New Pen(Color.White)
+        Dim leFondDuControle As Brush = laCouleurFonDuControle.Brush
 
         Dim DateHeure_Courante As DateTime = m_X_Min
 
@@ -128,11 +129,11 @@ Partial Public Class SelviLin
         laCouleurDesEchelles.EndCap = Drawing2D.LineCap.ArrowAnchor
         ' The three white fills cover whatever was drawn in the left, bottom and right margins
         ' before this call. Starting at -1 also covers the edge row and column.
-        m_Graphics.FillRectangle(laCouleurFonDuControle.Brush, New Rectangle(-1, -1, DISTANCE_ECHELLE_GAUCHE + 1, m_Hauteur_Controle + 1))
-        m_Graphics.FillRectangle(laCouleurFonDuControle.Brush, New Rectangle(DISTANCE_ECHELLE_GAUCHE - 1, m_Hauteur_Controle - DISTANCE_ECHELLE_BAS, m_Largeur_Controle - DISTANCE_ECHELLE_GAUCHE + 1, m_Hauteur_Controle))
+        m_Graphics.FillRectangle(leFondDuControle, New Rectangle(-1, -1, DISTANCE_ECHELLE_GAUCHE + 1, m_Hauteur_Controle + 1))
+        m_Graphics.FillRectangle(leFondDuControle, New Rectangle(DISTANCE_ECHELLE_GAUCHE - 1, m_Hauteur_Controle - DISTANCE_ECHELLE_BAS, m_Largeur_Controle - DISTANCE_ECHELLE_GAUCHE + 1, m_Hauteur_Controle))
         ' The right margin holds one DISTANCE_ECHELLE_DROITE per extra Y scale, and still one
         ' when the list is empty, matching where the X axis ends.
-        m_Graphics.FillRectangle(laCouleurFonDuControle.Brush, New Rectangle(m_Largeur_Controle - (If(mLesEchellesY.Count <= 0, 1, mLesEchellesY.Count) * DISTANCE_ECHELLE_DROITE), -1, m_Largeur_Controle, m_Hauteur_Controle + 1))
+        m_Graphics.FillRectangle(leFondDuControle, New Rectangle(m_Largeur_Controle - (If(mLesEchellesY.Count <= 0, 1, mLesEchellesY.Count) * DISTANCE_ECHELLE_DROITE), -1, m_Largeur_Controle, m_Hauteur_Controle + 1))
 
         m_Graphics.DrawLine(laCouleurDesEchelles, DISTANCE_ECHELLE_GAUCHE, Me.Height - DISTANCE_ECHELLE_BAS, DISTANCE_ECHELLE_GAUCHE, DISTANCE_ECHELLE_HAUT)
 
@@ -144,6 +145,9 @@ Partial Public Class SelviLin
             INT_Compteur += 1
         Next
         m_Graphics.DrawLine(laCouleurDesEchelles, DISTANCE_ECHELLE_GAUCHE, Me.Height - DISTANCE_ECHELLE_BAS, Me.Width - (If(mLesEchellesY.Count <= 0, 1, mLesEchellesY.Count) * DISTANCE_ECHELLE_DROITE), Me.Height - DISTANCE_ECHELLE_BAS)
+        leFondDuControle.Dispose()
+        laCouleurFonDuControle.Dispose()
+        laCouleurDesEchelles.Dispose()
     End Sub
 
     Private Sub Dessiner_Les_Lignes_Commentaires()
@@ -179,10 +183,11 @@ Partial Public Class SelviLin
                     ' The line runs from the box corner that Point_Plus_Proche picks to the
                     ' target. The target is placed on its curve's own Y scale, or on the main
                     ' scale when the curve or its scale is Nothing.
-                    m_Graphics.DrawLine(laCouleurDesEchelles, Point_Plus_Proche(LGPoint_En_Point(pointCible, Nothing), Les_Points), LGPoint_En_Point(pointCible, echelleDuPoint))
+                    m_Graphics.DrawLine(laCouleurDesEchelles, Point_Plus_Proche(LGPoint_En_Point(pointCible, echelleDuPoint), Les_Points), LGPoint_En_Point(pointCible, echelleDuPoint))
                 Next
             End If
         Next
+        laCouleurDesEchelles.Dispose()
     End Sub
 
     Private Sub Dessiner_Les_Libelles_Commentaires()
@@ -280,6 +285,7 @@ Partial Public Class SelviLin
                 End If
             Next
         End If
+        laCouleurDesEchelles.Dispose()
     End Sub
 
     Private Sub Dessiner_Libelles_Y()
@@ -430,6 +436,9 @@ Partial Public Class SelviLin
             m_Graphics.DrawString(echelleY.Unite, m_Police_Echelle, laCouleurDeDessin.Brush, Largeur_Max + locMaxLargeurTexteEchelle, Valeur_En_Pixel(echelleY.YMax, echelleY) - (TailleDuTexteDeL_echelleYCourante.Height / 2))
             INT_Compteur += 1
         Next
+        laCouleurDeDessin_Axe_Moyen_Ligne_Echelle.Dispose()
+        laCouleurDeDessin.Dispose()
+        laCouleurDeDessin_Axe.Dispose()
     End Sub
 
     Private Sub Dessiner_Axes_X()
@@ -490,6 +499,8 @@ Partial Public Class SelviLin
             End If
             DateHeureCourante = DateHeureCourante.AddSeconds(m_Pas_X)
         End While
+        laCouleurDesEchellesHeure.Dispose()
+        laCouleurDesEchelles.Dispose()
     End Sub
 
     Private Sub Dessiner_Libelles_X()
@@ -582,6 +593,9 @@ Partial Public Class SelviLin
             End If
             DateHeureCourante = DateHeureCourante.AddSeconds(m_Pas_X)
         End While
+        laCouleurDesEchelleAxeEnMoyenne.Dispose()
+        laCouleurDesEchellesHeure.Dispose()
+        laCouleurDesEchelles.Dispose()
     End Sub
 #End Region
 End Class
