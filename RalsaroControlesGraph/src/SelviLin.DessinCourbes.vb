@@ -307,6 +307,8 @@ DessinerCourbe:
 
             End If
         End If
+        crayon.Dispose()
+        crayonAlarme.Dispose()
     End Sub
 
     ''' <summary>
@@ -322,7 +324,7 @@ DessinerCourbe:
             If m_Dessin_En_Escalier Then les_points = Points_En_Escalier(les_points)
             m_Graphics.DrawLines(crayon, les_points)
         ElseIf les_points.Length = 1 Then
-            Me.Dessiner_Point(Me.Point_En_LGPoint(les_points(0), Nothing), crayon.Color, e)
+            Me.Dessiner_Point(Me.Point_En_LGPoint(les_points(0), e), crayon.Color, e)
         End If
     End Sub
 
@@ -356,7 +358,7 @@ DessinerCourbe:
                     Console.WriteLine(ex)
                 End Try
             Else
-                Me.Dessiner_Point(Me.Point_En_LGPoint(les_points(0), Nothing), crayon.Color, e)
+                Me.Dessiner_Point(Me.Point_En_LGPoint(les_points(0), e), crayon.Color, e)
             End If
         End If
     End Sub
@@ -578,6 +580,8 @@ pointSuivant:
                 point_precedent = Nothing
             End If
         Next
+        crayon.Dispose()
+        crayonAlarme.Dispose()
     End Sub
 
     ''' <summary>
@@ -609,7 +613,9 @@ pointSuivant:
         points(1) = p2_haut
         points(2) = p2_bas
         ' The fill uses the pen's colour, including the transparency of the normal pen.
-        m_Graphics.FillPolygon(crayon.Brush, points)
+        Using pinceau As Brush = crayon.Brush
+            m_Graphics.FillPolygon(pinceau, points)
+        End Using
     End Sub
     ''' <summary>
     ''' The band runs from p1 to p2 and is centred on the contact line. Its height is twice the
@@ -622,7 +628,9 @@ pointSuivant:
         hauteur = Math.Round(m_Longueur_Axe_Y * (2.5 / 100))
         y = p1.Y - hauteur
         hauteur = hauteur * 2
-        m_Graphics.FillRectangle(crayon.Brush, p1.X, y, largeur, hauteur)
+        Using pinceau As Brush = crayon.Brush
+            m_Graphics.FillRectangle(pinceau, p1.X, y, largeur, hauteur)
+        End Using
     End Sub
     ''' <summary>
     ''' This is the mirror of the opening wedge: the wide edge is at p1 and the tip is at p2.
@@ -643,7 +651,9 @@ pointSuivant:
         points(0) = p2
         points(1) = p1_haut
         points(2) = p1_bas
-        m_Graphics.FillPolygon(crayon.Brush, points)
+        Using pinceau As Brush = crayon.Brush
+            m_Graphics.FillPolygon(pinceau, points)
+        End Using
     End Sub
 
     ''' <summary>
@@ -656,6 +666,7 @@ pointSuivant:
         Dim crayon As New Pen(couleur_point, 1.5)
         Dim p_to_draw As Point = Me.LGPoint_En_Point(p, e)
         m_Graphics.DrawEllipse(crayon, p_to_draw.X - 2, p_to_draw.Y - 2, 4, 4)
+        crayon.Dispose()
     End Sub
 
     Private Sub Dessiner_Point_Contact_Sec(ByVal p As LGPoint, ByVal couleur_point As Color, ByVal pourcentage_point As Int32)
@@ -670,6 +681,7 @@ pointSuivant:
         Catch ex As Exception
 
         End Try
+        crayon.Dispose()
     End Sub
 
     ''' <summary>
