@@ -77,6 +77,7 @@ Partial Public Class SelviLin
                     End Select
                 End If
             End If
+            l_stylo_trait.Dispose()
         Catch ex As Exception
 
         End Try
@@ -389,6 +390,7 @@ Partial Public Class SelviLin
                     End If
             End Select
         End If
+        l_stylo_Fond.Dispose()
 
     End Sub
 
@@ -646,6 +648,7 @@ Partial Public Class SelviLin
             Case Else
 
         End Select
+        l_stylo.Dispose()
 
 
     End Sub
