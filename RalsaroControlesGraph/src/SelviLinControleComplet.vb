@@ -440,7 +440,7 @@ Public Class SelviLinControleComplet
 
                 Dim ech As SelviLin.EchelleY = GetEchelleYChoisie(g)
 
-                g.Zoom((g.Nombre_Points_Courbes_Dessines <= m_Nb_Points_Mini_Animation), 4, CType(Nothing, SelviLin.EchelleY), True)
+                g.Zoom((g.Nombre_Points_Courbes_Dessines <= m_Nb_Points_Mini_Animation), 4, ech, Tout_y)
 
             End If
 
