@@ -59,7 +59,7 @@ Public Class dlgAjoutLigneMarqueurTemps
                     ' On a DropDownList, setting Text selects the item with equal text. HEURES
                     ' must therefore equal one of the resource items for hours to be preselected.
                     Me.CBTypePeriode.Text = My.Resources.Resources.HEURES
-                    Me.MCDate.SelectionStart = New Date(m_Ligne_Depart.DateHeure.Year, m_Ligne_Depart.DateHeure.Month, m_Ligne_Depart.DateHeure.Day)
+                    Me.MCDate.SelectionStart = m_Ligne_Depart.DateHeure.AddHours(2).Date
                     Me.MCDate.SelectionEnd = Me.MCDate.SelectionStart
                     Me.MCDate.Update()
                     ' Pre-fills the start time plus two hours to match the default interval of 2
@@ -150,7 +150,7 @@ Public Class dlgAjoutLigneMarqueurTemps
 
                             ' TXTHeure is read as "HH:MM": hours come from characters 0-1 and
                             ' minutes from characters 3-4.
-                            If Not Integer.TryParse(TXTHeure.Text.Substring(0, 2), heure) Then
+                            If TXTHeure.Text.Length < 2 OrElse Not Integer.TryParse(TXTHeure.Text.Substring(0, 2), heure) Then
                                 MessageBox.Show(My.Resources.Resources.L_HEURE_DONNEE_DOIT_ETRE_NUMERIQUE, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 TXTHeure.Focus()
                                 TXTHeure.SelectAll()
