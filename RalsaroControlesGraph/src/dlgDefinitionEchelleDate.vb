@@ -125,10 +125,17 @@ Public Class dlgDefinitionEchelleDate
 
             dt1 = New Date(MCDateDebut.SelectionStart.Year, MCDateDebut.SelectionStart.Month, MCDateDebut.SelectionStart.Day, h, mn, 0)
 
-            ' Without an inner Try, text too short here throws into the outer Catch and the dialog
-            ' stays open with no message.
-            Int32.TryParse(TXTHeureFin.Text.Substring(0, 2), h)
-            Int32.TryParse(TXTHeureFin.Text.Substring(3, 2), mn)
+            ' Same rule as the start time: text too short is caught and leaves 0.
+            h = 0
+            mn = 0
+            Try
+                Int32.TryParse(TXTHeureFin.Text.Substring(0, 2), h)
+            Catch
+            End Try
+            Try
+                Int32.TryParse(TXTHeureFin.Text.Substring(3, 2), mn)
+            Catch
+            End Try
 
             If h > 23 Then h = 23
             If mn > 59 Then mn = 59
