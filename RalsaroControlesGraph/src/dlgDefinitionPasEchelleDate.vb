@@ -93,6 +93,7 @@ Public Partial Class dlgDefinitionPasEchelleDate
 			' Vérification de la validité de la valeur du pas
 			If Not Integer.TryParse(Me.TXTValeur.Text, valeur) Then
 				MessageBox.Show(My.Resources.LA_VALEUR_DOIT_ETRE_NUMERIQUE, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+				m_Resultat = DialogResult.Cancel
 				Return
 			End If
 			
