@@ -104,7 +104,7 @@ Partial Public Class dlgLigne
 	''' </summary>
 	Public Sub DlgLignePaint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles Me.Paint
 		Try
-			Dim p As New Pen(m_Ligne.Couleur, 1.0F)
+			Using p As New Pen(m_Ligne.Couleur, 1.0F)
 			' The pattern is 4 units of dash then 3 of gap, scaled by the 1-unit pen width.
 			Dim dash As Single() = New Single() {4.0F, 3.0F}
 			p.DashStyle = System.Drawing.Drawing2D.DashStyle.Custom
@@ -118,6 +118,7 @@ Partial Public Class dlgLigne
 			p2.X = panTexteEtBoutonsCouleurs.Left + panTexteEtBoutonsCouleurs.Width - 10
 			p2.Y = panTexteEtBoutonsCouleurs.Top + BTNCouleurLigne.Top + CInt(BTNCouleurLigne.Height / 2)
 			e.Graphics.DrawLine(p, p1, p2)
+			End Using
 		Catch exc As Exception
 
 		End Try
@@ -226,7 +227,7 @@ Partial Public Class dlgLigne
 					m_Ligne.Orientation = LGLigne.e_Orientation.Verticale
 					' TXTHeure is read as "HH:mm", so hours are at positions 0-1 and minutes
 					' at 3-4. For example, "09:30" gives H = 9 and Mins = 30.
-					If Integer.TryParse(TXTHeure.Text.Substring(0, 2), H) = False Then
+					If TXTHeure.Text.Length < 2 OrElse Integer.TryParse(TXTHeure.Text.Substring(0, 2), H) = False Then
 						MessageBox.Show(My.Resources.L_HEURE_DONNEE_DOIT_ETRE_NUMERIQUE, Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 						TXTHeure.Focus()
 						TXTHeure.SelectAll()
