@@ -207,7 +207,9 @@ Public Class ParametresTests
         While principale Is Nothing AndAlso Now < limite
             Thread.Sleep(500)
             For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.FullName = "iMinilog.FRMMainMDI" AndAlso x.IsHandleCreated).ToList()
-                If CBool(f.Invoke(Function() f.Visible AndAlso f.MdiChildren.Any(Function(c) c.Visible))) Then principale = f
+                ' The Load's status messages run DoEvents, which may run this Invoke inside the
+                ' Load, while the window is still being shown (Activate then does nothing).
+                If CBool(f.Invoke(Function() f.Visible AndAlso f.MdiChildren.Any(Function(c) c.Visible) AndAlso Not Environment.StackTrace.Contains("FRMMainMDI_Load"))) Then principale = f
             Next
         End While
         Assert.NotNull(principale)
