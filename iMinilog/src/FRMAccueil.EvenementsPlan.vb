@@ -385,6 +385,7 @@ Partial Public Class FRMAccueil
                         Dim laVoie As New Voie(_pv.IdIminilide, _pv.NumeroVoie)
 
                         Dim menu As ContextMenuStrip = New ContextMenuStrip With {.ShowImageMargin = True}
+                        AddHandler menu.Closed, AddressOf MenuContextuel_Closed
                         ' The disabled first item is only a header naming the device and the
                         ' channel.
                         menu.Items.Add(appareil.Nom + " " + appareil.NumeroSerieToString + " : " + CStr(laVoie.Numero) + " - " + laVoie.NomSansSautsDeLigne).Enabled = False
@@ -438,6 +439,7 @@ Partial Public Class FRMAccueil
 
                         If lp.EstModifiable Then
                             Dim menu As ContextMenuStrip = New ContextMenuStrip With {.ShowImageMargin = True}
+                            AddHandler menu.Closed, AddressOf MenuContextuel_Closed
                             menu.Items.Add(My.Resources.COPIER_TOUS_LES_OBJETS_SELECTIONNES, My.Resources.groupe_selection_copier, AddressOf Copier_Objet_Clic_Droit).Enabled = lp.PossedeAuMoinsUneSelection()
                             menu.Items.Add(My.Resources.COLLER, My.Resources.page_paste, AddressOf Coller_objet_Clic_Droit).Enabled = DirectCast(lp.PressePapier, List(Of Object)).Count > 0
                             Dim supp_object As ToolStripItem = menu.Items.Add(My.Resources.SUPPRIMER_TOUS_LES_OBJETS_SELECTIONNES, My.Resources.groupe_selection_suppimer, AddressOf SupprimerObjectSurPlanClicDroit)
