@@ -72,10 +72,9 @@ Public Class dlgChoixEchelleDate
         Try
             Dim heure As Integer = 0
             Dim minute As Integer = 0
-            ' Characters 0-1 are the hour and 3-4 the minute. A non-numeric part stays 0, and text
-            ' under five characters throws, which leaves the dialog open.
-            Integer.TryParse(TXTHeure.Text.Substring(0, 2), heure)
-            Integer.TryParse(TXTHeure.Text.Substring(3, 2), minute)
+            ' Characters 0-1 are the hour and 3-4 the minute. A non-numeric or missing part stays 0.
+            Integer.TryParse(TXTHeure.Text.PadRight(5).Substring(0, 2), heure)
+            Integer.TryParse(TXTHeure.Text.PadRight(5).Substring(3, 2), minute)
             If heure > 23 Then heure = 23
             If minute > 59 Then minute = 59
             m_Resultat = Windows.Forms.DialogResult.OK
