@@ -385,9 +385,13 @@ Public Class AccueilAppareilsTests
             d.Invoke(Sub() trouve().Selected = True)
             d.BeginInvoke(New Action(AddressOf Controle(Of Button)(d, "BTNParametrer").PerformClick))
             Dim p As Form = Dialogue("FRMParametreIMinilide")
-            p.Invoke(Sub() Controle(Of TextBox)(p, "TXTNom1").Text = "Cave 2")
+            p.Invoke(Sub()
+                         Controle(Of TextBox)(p, "TXTNom1").Text = "Cave 2"
+                         Controle(Of TextBox)(p, "TXTNom2").Text = "Nord"
+                     End Sub)
             Cliquer(p, "BTNValider")
-            Assert.True(Attendre(Function() New Appareil(mAppareils.Adresse(2), 2).Nom = "Cave 2"))
+            ' The name's two lines go with a line break between them.
+            Assert.True(Attendre(Function() New Appareil(mAppareils.Adresse(2), 2).Nom = "Cave 2" & vbCrLf & "Nord"))
         Finally
             Fermer(f)
         End Try

@@ -182,6 +182,20 @@ Public Class ExportTests
         Finally
             alarmes.Close()
         End Try
+        ' Past 10000 rows a new section starts, and the rows before it stay in the document.
+        alarmes = Vue("FRMAlarmes", New List(Of Base.Voie) From {NouvelleBase()}, Jour, Jour.AddDays(1))
+        Try
+            Dim liste = Controles(alarmes).OfType(Of ListView).Single(Function(l) l.Name = "LVAlarmes")
+            liste.BeginUpdate()
+            While liste.Items.Count < 10001
+                liste.Items.Add(CType(liste.Items(0).Clone(), ListViewItem))
+            End While
+            liste.EndUpdate()
+            Dim ddl As String = MigraDocCore.DocumentObjectModel.IO.DdlWriter.WriteToString(CType(Appeler(alarmes, "IFenetreExportable", "GenererDocumentExport", MigraDocCore.DocumentObjectModel.Orientation.Landscape), Document))
+            Assert.Equal(10001, ddl.Split({"1 - Chambre froide"}, StringSplitOptions.None).Length - 1)
+        Finally
+            alarmes.Close()
+        End Try
     End Sub
 
     <Fact>

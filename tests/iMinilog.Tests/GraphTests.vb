@@ -81,6 +81,31 @@ Public Class GraphTests
             Assert.Equal(xmax, lg.X_Max)
             Assert.Equal(ymin, lg.Y_Min)
             Assert.Equal(ymax, lg.Y_Max)
+            ' Asking for more steps than are stored redoes, then undoes, all of them.
+            lg.Retablir_Action(5)
+            Assert.Equal(xmin.AddMinutes(10), lg.X_Min)
+            lg.Annuller_Action(5)
+            Assert.Equal(xmin, lg.X_Min)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ZoomGlobal_ChaqueEchelleUneFois()
+        Using lg = Graphique()
+            lg.AjouterEchelleY("°C")
+            Dim kwh = lg.AjouterEchelleY("kWh")
+            lg.Definir_Echelle_Y(0, 100)
+            lg.Definir_Echelle_Y(0, 1000, kwh, False)
+            Using bmp As New Bitmap(600, 400)
+                lg.DrawToBitmap(bmp, New Rectangle(0, 0, 600, 400))
+            End Using
+            lg.Zoom(False, 4)
+            Assert.Equal({25.0F, 75.0F, 250.0F, 750.0F}, {lg.Y_Min, lg.Y_Max, kwh.YMin, kwh.YMax})
+            lg.DeZoom(False, 2)
+            Assert.Equal({0.0F, 100.0F, 0.0F, 1000.0F}, {lg.Y_Min, lg.Y_Max, kwh.YMin, kwh.YMax})
+            ' Zooming one scale alone leaves the main one.
+            lg.Zoom(False, 4, kwh, False)
+            Assert.Equal({0.0F, 100.0F, 250.0F, 750.0F}, {lg.Y_Min, lg.Y_Max, kwh.YMin, kwh.YMax})
         End Using
     End Sub
 

@@ -197,6 +197,22 @@ Public Class LibrairiesTests
             Assert.Equal("Cuisine", montre)
             Assert.Equal({"Réserve", False, 30}, f.LesElements.Select(Function(e) e.Valeur))
         End Using
+        ' A wrong value, here a negative whole number, keeps the dialog open and every element as it was.
+        Dim messages As New List(Of Integer)
+        Using garde = Repondre(messages), f As New Ralsaro.Controles.FRMValeurs("Réglages")
+            f.AjouterElement("DELAI", "Délai", 15)
+            f.AjouterElement("PAS", "Pas", 5)
+            AddHandler f.Shown, Sub()
+                                    Dim lignes = Controle(Of FlowLayoutPanel)(f, "FLPGeneral").Controls.OfType(Of Ralsaro.Controles.UCValeur)().ToList()
+                                    Controle(Of TextBox)(lignes(0), "TXTChaineEntier").Text = "30"
+                                    Controle(Of TextBox)(lignes(1), "TXTChaineEntier").Text = "-5"
+                                    Controle(Of Button)(f, "BTNValider").PerformClick()
+                                    f.Close()
+                                End Sub
+            Assert.NotEqual(DialogResult.OK, f.ShowDialog())
+            Assert.Single(messages)
+            Assert.Equal({15, 5}, f.LesElements.Select(Function(e) e.Valeur))
+        End Using
     End Sub
 
     ' The loading step shows its progress, then "terminé".
@@ -301,6 +317,14 @@ Public Class LibrairiesTests
                 Assert.Equal(DialogResult.OK, d.Resultat)
                 Assert.Equal(JOUR.AddHours(16.5), d.Ligne_Arrivee.DateHeure)
                 Assert.Equal(JOUR.AddHours(14.5), depart.DateHeure)
+            End Using
+            ' The date and time given at 23:00 are those of the next day, 01:00.
+            depart.DateHeure = JOUR.AddHours(23)
+            Using d As New Ralsaro.Controles.Graph.dlgAjoutLigneMarqueurTemps(depart)
+                d.Show()
+                Controle(Of TabControl)(d, "TCPrincipal").SelectedIndex = 1
+                Controle(Of Button)(d, "BTNValider").PerformClick()
+                Assert.Equal(JOUR.AddHours(25), d.Ligne_Arrivee.DateHeure)
             End Using
         End Using
     End Sub

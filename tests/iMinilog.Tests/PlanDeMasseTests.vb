@@ -58,6 +58,9 @@ Public Class PlanDeMasseTests
             Assert.True(Compter(lp, Color.Cyan) > 0)
             Assert.True(Compter(lp, Color.Blue) > 0)
             Assert.Equal(0, Compter(lp, Color.Yellow) + Compter(lp, Color.Red))
+            ' A station still being drawn, with two points so far, leaves the rest of the plan drawn.
+            lp.LesPMPostes.Add(New PMPoste2 With {.NumEcran = 2, .LesPoints = New List(Of PointF) From {New PointF(10, 10), New PointF(20, 20)}})
+            Assert.True(Compter(lp, Color.Blue) > 0)
         End Using
     End Sub
 

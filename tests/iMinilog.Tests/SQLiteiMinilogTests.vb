@@ -179,7 +179,11 @@ Public Class SQLiteiMinilogTests
         Assert.True(al(0).AEteAcquittee)
         Assert.False(al(1).AEteAcquittee)
         Assert.Equal(New Date(2024, 1, 10, 14, 5, 0), al(1).DateHeureFin)
+        ' The acknowledgement comes back in this PC's zone, as the start and the end (the device's differs here).
+        Assert.Equal(New Date(2024, 1, 10, 11, 0, 0), al(0).DateHeureAcquitte)
         Assert.Empty(v.GetLesAlarmes(New Date(2024, 1, 11), New Date(2024, 1, 12), im.TZ))
+        ' Bounds taken from this PC's clock are of Local kind.
+        Assert.Equal(2, v.GetLesAlarmes(New Date(2024, 1, 10, 0, 0, 0, DateTimeKind.Local), New Date(2024, 1, 11, 0, 0, 0, DateTimeKind.Local), im.TZ).Count)
 
         Dim cycles As New List(Of Cycle)
         For Each lu In {New CycleLu(1, New Date(2024, 1, 10, 8, 0, 0), New Date(2024, 1, 10, 9, 0, 0), Base.Cycle.eTypeCycle.TERMINE_NON_CONFORME, 3.5),
@@ -201,7 +205,12 @@ Public Class SQLiteiMinilogTests
         Assert.InRange(cy(1).DateHeureFin, Now.AddMinutes(-1), Now)
         CType(cy(1), Cycle).Enregistrer()
         Assert.False(v.GetLesCycle(New Date(2024, 1, 10), New Date(2024, 1, 11), im.TZ)(1).EstTermine)
+        Assert.Equal(2, v.GetLesCycle(New Date(2024, 1, 10, 0, 0, 0, DateTimeKind.Local), New Date(2024, 1, 11, 0, 0, 0, DateTimeKind.Local), im.TZ).Count)
 
+        ' A base of a version without the parameters table keeps its measures in the one file.
+        ExecuterSQL(chemin, "DROP TABLE parametres")
+        Stockage.Init(chemin)
+        Assert.Equal(Stockage.eMethodeTableMesure.UnSeulFichierPourToutesLesDonnees, Stockage.GetMethodeTableMesure())
         Stockage.DeplacerMesuresVersUnFichierParIminilideParVoie()
         Assert.Equal(Stockage.eMethodeTableMesure.UnFichierParIminilideParVoie, Stockage.GetMethodeTableMesure())
         Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(chemin), "1080103914_" & im.Id, "2.db")))
@@ -212,6 +221,7 @@ Public Class SQLiteiMinilogTests
     <Fact>
     Public Sub UnFichierParVoie_MesuresEnregistreesEtRelues()
         NouvelleBase()
+        Voie.EnregistrerLesVoies(New List(Of Voie))
         VerifierMesures(EnregistrerAppareilEtMesures())
     End Sub
 
