@@ -121,12 +121,15 @@ Public Class Alarme
                 & " AND (dateheure_debut BETWEEN '" & toSQLTxt(TimeZoneInfo.ConvertTime(date_debut, Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz), TimeZoneInfo.Utc)) & "' AND '" & toSQLTxt(TimeZoneInfo.ConvertTime(date_fin, Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz), TimeZoneInfo.Utc)) & "'" _
                     & " OR dateheure_fin BETWEEN '" & toSQLTxt(TimeZoneInfo.ConvertTime(date_debut, Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz), TimeZoneInfo.Utc)) & "' AND '" & toSQLTxt(TimeZoneInfo.ConvertTime(date_fin, Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz), TimeZoneInfo.Utc)) & "')" _
                 & " ORDER BY dateheure_debut ASC", Nothing)
-        While dr.Read
-            Dim a As New Alarme
-            FromSQLiteDataReader(dr, a, tz)
-            ret.Add(a)
-        End While
-        FermerDataReader(dr)
+        Try
+            While dr.Read
+                Dim a As New Alarme
+                FromSQLiteDataReader(dr, a, tz)
+                ret.Add(a)
+            End While
+        Finally
+            FermerDataReader(dr)
+        End Try
         Return ret
     End Function
 

@@ -147,12 +147,15 @@ Public Class Cycle
                 & " AND (dateheure_debut BETWEEN '" & toSQLTxt(TimeZoneInfo.ConvertTime(date_debut, Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz), TimeZoneInfo.Utc)) & "' AND '" & toSQLTxt(TimeZoneInfo.ConvertTime(date_fin, Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz), TimeZoneInfo.Utc)) & "'" _
                 & " OR dateheure_fin BETWEEN '" & toSQLTxt(TimeZoneInfo.ConvertTime(date_debut, Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz), TimeZoneInfo.Utc)) & "' AND '" & toSQLTxt(TimeZoneInfo.ConvertTime(date_fin, Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz), TimeZoneInfo.Utc)) & "')" _
                 & " ORDER BY dateheure_debut ASC", Nothing)
-        While dr.Read
-            Dim c As New Cycle
-            FromSQLiteDataReader(dr, c, tz)
-            ret.Add(c)
-        End While
-        FermerDataReader(dr)
+        Try
+            While dr.Read
+                Dim c As New Cycle
+                FromSQLiteDataReader(dr, c, tz)
+                ret.Add(c)
+            End While
+        Finally
+            FermerDataReader(dr)
+        End Try
         Return ret
     End Function
 

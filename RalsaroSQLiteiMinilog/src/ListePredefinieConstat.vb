@@ -89,25 +89,28 @@ Public Class ListePredefinieConstat
         ' columns are NULL.
         Dim requete As String = "SELECT lpc.id, lpc.nom, llpc.id, llpc.id_iminilide, llpc.numero_voie, llpc.seuil_bas, llpc.seuil_haut, llpc.delai FROM listes_predefinies_constat AS lpc LEFT JOIN lignes_liste_predefinie_constat AS llpc ON llpc.id_liste_predefinie_constat=lpc.id ORDER BY lpc.nom ASC, lpc.id ASC, llpc.id ASC"
         Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(requete, Nothing)
-        Dim newLpc As ListePredefinieConstat = Nothing
-        While dr.Read
-            ' Rows of one list are contiguous because the query sorts by name then id, so a
-            ' change of id marks the start of the next list; two lists with the same name stay
-            ' separate.
-            If newLpc Is Nothing OrElse newLpc.mId <> dr.GetInt32(0) Then
-                If newLpc IsNot Nothing Then
-                    ret.Add(newLpc)
+        Try
+            Dim newLpc As ListePredefinieConstat = Nothing
+            While dr.Read
+                ' Rows of one list are contiguous because the query sorts by name then id, so a
+                ' change of id marks the start of the next list; two lists with the same name stay
+                ' separate.
+                If newLpc Is Nothing OrElse newLpc.mId <> dr.GetInt32(0) Then
+                    If newLpc IsNot Nothing Then
+                        ret.Add(newLpc)
+                    End If
+                    newLpc = New ListePredefinieConstat
                 End If
-                newLpc = New ListePredefinieConstat
+                FromSQLiteDataReader(dr, newLpc)
+            End While
+            ' The last list is never added inside the loop, since adding happens only when the id
+            ' changes.
+            If newLpc IsNot Nothing Then
+                ret.Add(newLpc)
             End If
-            FromSQLiteDataReader(dr, newLpc)
-        End While
-        ' The last list is never added inside the loop, since adding happens only when the id
-        ' changes.
-        If newLpc IsNot Nothing Then
-            ret.Add(newLpc)
-        End If
-        iMinilog.FermerDataReader(dr)
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
         Return ret
     End Function
 

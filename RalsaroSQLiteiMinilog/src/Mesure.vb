@@ -44,11 +44,14 @@ Public Class Mesure
             " ORDER BY numero DESC" & _
             " LIMIT 1"
         Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, If(methode_table = iMinilog.eMethodeTableMesure.UnFichierParIminilideParVoie, v, Nothing))
-        If dr.Read() Then
-            ' Timestamps are stored in UTC and converted here to the device's time zone.
-            FromSQLiteDataReader(dr, Me, im.TZ)
-        End If
-        iMinilog.FermerDataReader(dr)
+        Try
+            If dr.Read() Then
+                ' Timestamps are stored in UTC and converted here to the device's time zone.
+                FromSQLiteDataReader(dr, Me, im.TZ)
+            End If
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
     End Sub
     ''' <summary>
     ''' Same lookup as the constructor above, but the device is built from v.IdiMinilide only once a
@@ -69,11 +72,14 @@ Public Class Mesure
             " ORDER BY numero DESC" & _
             " LIMIT 1"
         Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, If(methode_table = iMinilog.eMethodeTableMesure.UnFichierParIminilideParVoie, v, Nothing))
-        If dr.Read() Then
-            Dim im As iMinilide = New iMinilide(v.IdiMinilide)
-            FromSQLiteDataReader(dr, Me, im.TZ)
-        End If
-        iMinilog.FermerDataReader(dr)
+        Try
+            If dr.Read() Then
+                Dim im As iMinilide = New iMinilide(v.IdiMinilide)
+                FromSQLiteDataReader(dr, Me, im.TZ)
+            End If
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
     End Sub
 
     ''' <summary>
@@ -217,12 +223,15 @@ Public Class Mesure
             dr = iMinilog.ExecuterRequeteResultats(req, Nothing)
         End If
 
-        While dr.Read()
-            Dim mesure As Mesure = New Mesure()
-            FromSQLiteDataReader(dr, mesure, tz, ignorer_id)
-            res.Add(mesure)
-        End While
-        iMinilog.FermerDataReader(dr)
+        Try
+            While dr.Read()
+                Dim mesure As Mesure = New Mesure()
+                FromSQLiteDataReader(dr, mesure, tz, ignorer_id)
+                res.Add(mesure)
+            End While
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
 
         Return res
     End Function
@@ -251,12 +260,15 @@ Public Class Mesure
             dr = iMinilog.ExecuterRequeteResultats(req, Nothing)
         End If
 
-        While dr.Read()
-            Dim mesure As Mesure = New Mesure()
-            FromSQLiteDataReader(dr, mesure, tz)
-            res.Add(mesure)
-        End While
-        iMinilog.FermerDataReader(dr)
+        Try
+            While dr.Read()
+                Dim mesure As Mesure = New Mesure()
+                FromSQLiteDataReader(dr, mesure, tz)
+                res.Add(mesure)
+            End While
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
 
         Return res
     End Function
@@ -287,12 +299,15 @@ Public Class Mesure
             dr = iMinilog.ExecuterRequeteResultats(req, Nothing)
         End If
 
-        While dr.Read()
-            Dim mesure As Mesure = New Mesure()
-            FromSQLiteDataReader(dr, mesure, tz)
-            res.Add(mesure)
-        End While
-        iMinilog.FermerDataReader(dr)
+        Try
+            While dr.Read()
+                Dim mesure As Mesure = New Mesure()
+                FromSQLiteDataReader(dr, mesure, tz)
+                res.Add(mesure)
+            End While
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
 
         Return res
     End Function
@@ -318,12 +333,15 @@ Public Class Mesure
             dr = iMinilog.ExecuterRequeteResultats(req, Nothing)
         End If
 
-        While dr.Read()
-            Dim mesure As Mesure = New Mesure()
-            FromSQLiteDataReader(dr, mesure, tz)
-            res = mesure
-        End While
-        iMinilog.FermerDataReader(dr)
+        Try
+            While dr.Read()
+                Dim mesure As Mesure = New Mesure()
+                FromSQLiteDataReader(dr, mesure, tz)
+                res = mesure
+            End While
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
 
         Return res
     End Function
@@ -352,12 +370,15 @@ Public Class Mesure
                                                     " LIMIT 1", Nothing)
         End If
 
-        While dr.Read()
-            Dim mesure As Mesure = New Mesure()
-            FromSQLiteDataReader(dr, mesure, tz)
-            res = mesure
-        End While
-        iMinilog.FermerDataReader(dr)
+        Try
+            While dr.Read()
+                Dim mesure As Mesure = New Mesure()
+                FromSQLiteDataReader(dr, mesure, tz)
+                res = mesure
+            End While
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
 
         Return res
     End Function
@@ -488,10 +509,13 @@ Public Class Mesure
                     " LIMIT 1"
         Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, If(methode_table = iMinilog.eMethodeTableMesure.UnFichierParIminilideParVoie, v, Nothing))
 
-        If dr.Read() Then
-            FromSQLiteDataReader(dr, mesure, im.TZ)
-        End If
-        iMinilog.FermerDataReader(dr)
+        Try
+            If dr.Read() Then
+                FromSQLiteDataReader(dr, mesure, im.TZ)
+            End If
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
 
         Return mesure
     End Function
@@ -514,10 +538,13 @@ Public Class Mesure
                     " ORDER BY numero ASC" & _
                     " LIMIT 1"
         Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, If(methode_table = iMinilog.eMethodeTableMesure.UnFichierParIminilideParVoie, v, Nothing))
-        If dr.Read() Then
-            FromSQLiteDataReader(dr, mesure, im.TZ)
-        End If
-        iMinilog.FermerDataReader(dr)
+        Try
+            If dr.Read() Then
+                FromSQLiteDataReader(dr, mesure, im.TZ)
+            End If
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
 
         Return mesure
     End Function

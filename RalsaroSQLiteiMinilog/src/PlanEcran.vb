@@ -56,28 +56,34 @@ Public Class PlanEcran
     ''' </summary>
     Public Overloads Sub GetNumeroEcranDisponible()
         Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats("SELECT MAX(numero) FROM plan_ecrans", Nothing)
-        If dr.Read() Then
-            If (Not dr.IsDBNull(0)) Then
-                mNumero = dr.GetInt32(0) + 1
-            Else
-                mNumero = 0
+        Try
+            If dr.Read() Then
+                If (Not dr.IsDBNull(0)) Then
+                    mNumero = dr.GetInt32(0) + 1
+                Else
+                    mNumero = 0
+                End If
             End If
-        End If
-        iMinilog.FermerDataReader(dr)
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
     End Sub
     ''' <summary>
     ''' Next ordre is MAX + 1 but starts at 1 on an empty table, unlike numero.
     ''' </summary>
     Public Overloads Sub GetDernierOrdreDisponible()
         Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats("SELECT MAX(ordre) FROM plan_ecrans", Nothing)
-        If dr.Read() Then
-            If (Not dr.IsDBNull(0)) Then
-                mOrdre = dr.GetInt32(0) + 1
-            Else
-                mOrdre = 1
+        Try
+            If dr.Read() Then
+                If (Not dr.IsDBNull(0)) Then
+                    mOrdre = dr.GetInt32(0) + 1
+                Else
+                    mOrdre = 1
+                End If
             End If
-        End If
-        iMinilog.FermerDataReader(dr)
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
     End Sub
 
     ''' <summary>
@@ -111,22 +117,28 @@ Public Class PlanEcran
                             " FROM plan_ecrans"
 
         Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(req, Nothing)
-        While dr.Read()
-            Dim pe As PlanEcran = New PlanEcran()
-            DataReaderIntoVoie(dr, pe)
-            lpe.Add(pe)
-        End While
-        iMinilog.FermerDataReader(dr)
+        Try
+            While dr.Read()
+                Dim pe As PlanEcran = New PlanEcran()
+                DataReaderIntoVoie(dr, pe)
+                lpe.Add(pe)
+            End While
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
 
         Return lpe
     End Function
     Private Sub SetId()
         If mId <= -1 Then
             Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats("SELECT id FROM plan_ecrans WHERE id = " & iMinilog.toSQLTxt(mId), Nothing)
-            If dr.Read Then
-                mId = dr.GetInt32(0)
-            End If
-            iMinilog.FermerDataReader(dr)
+            Try
+                If dr.Read Then
+                    mId = dr.GetInt32(0)
+                End If
+            Finally
+                iMinilog.FermerDataReader(dr)
+            End Try
         End If
     End Sub
 

@@ -206,14 +206,17 @@ Public Class PlanVoie
                                          "est_icone_logiciel, " & _
                                          "icone " & _
                                          "FROM plan_voies", Nothing)
-        While data.Read
-            Dim v As New PlanVoie
-            DataReaderIntoVoie(data, v)
+        Try
+            While data.Read
+                Dim v As New PlanVoie
+                DataReaderIntoVoie(data, v)
 
-            res.Add(v)
-        End While
-        ' The reader is closed only after every row has been read.
-        FermerDataReader(data)
+                res.Add(v)
+            End While
+            ' The reader is closed only after every row has been read.
+        Finally
+            FermerDataReader(data)
+        End Try
 
         Return res
     End Function
@@ -226,11 +229,13 @@ Public Class PlanVoie
 
         Dim req As SQLiteDataReader
         req = ExecuterRequeteResultats("SELECT id FROM plan_voies WHERE id = " & toSQLTxt(Me.mId), Nothing)
-        If req.Read Then
-            Me.mId = req.GetInt32(0)
-        End If
-
-        FermerDataReader(req)
+        Try
+            If req.Read Then
+                Me.mId = req.GetInt32(0)
+            End If
+        Finally
+            FermerDataReader(req)
+        End Try
     End Sub
 
     ''' <summary>

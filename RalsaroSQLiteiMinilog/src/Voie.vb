@@ -68,13 +68,15 @@ Public Class Voie
             Throw New ApplicationException("Erreur à l'exécution de la requête de récupération des iminilides : " & ex.ToString & " : " & ex.Message)
         End Try
 
-        ' When no row matches, the object keeps only mIdiMinilide, and mId stays at -1.
-        If dr.Read Then
-            DataReaderIntoVoie(dr, Me)
-            mNumeroSerieIminilide = im.NumeroSerie
-        End If
-
-        iMinilog.FermerDataReader(dr)
+        Try
+            ' When no row matches, the object keeps only mIdiMinilide, and mId stays at -1.
+            If dr.Read Then
+                DataReaderIntoVoie(dr, Me)
+                mNumeroSerieIminilide = im.NumeroSerie
+            End If
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
     End Sub
 
     Public Sub New(id_iminilide As Integer, numero As Integer)
@@ -90,11 +92,13 @@ Public Class Voie
             Throw New ApplicationException("Erreur à l'exécution de la requête de récupération des iminilides : " & ex.ToString & " : " & ex.Message)
         End Try
 
-        If dr.Read Then
-            DataReaderIntoVoie(dr, Me)
-        End If
-
-        iMinilog.FermerDataReader(dr)
+        Try
+            If dr.Read Then
+                DataReaderIntoVoie(dr, Me)
+            End If
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
     End Sub
 
     ''' <summary>
@@ -109,11 +113,13 @@ Public Class Voie
         ' A voie is identified in the table by the pair iMinilide id and numéro.
         Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats("SELECT id FROM voies WHERE id_iminilide='" & iMinilog.toSQLTxt(mIdiMinilide) & "' AND numero='" & iMinilog.toSQLTxt(mNumero) & "'", Nothing)
 
-        If dr.Read Then
-            mId = dr.GetInt32(0)
-        End If
-
-        iMinilog.FermerDataReader(dr)
+        Try
+            If dr.Read Then
+                mId = dr.GetInt32(0)
+            End If
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
     End Sub
 
     ''' <summary>
@@ -326,15 +332,17 @@ Public Class Voie
         ' Voies come back sorted by numéro.
         Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats("SELECT id, id_iminilide, numero, nom, type, etat_ferme, etat_ouvert, controle_alarme, alarme_seuil_bas, alarme_seuil_haut, etat_alarme, valeur_en_cours, nom_unite, sigle_unite, cycle_dateheure_debut, cycle_libelle, cycle_valeur_debut, alarme_delai, affichee FROM voies WHERE id_iminilide='" & iMinilog.toSQLTxt(im.Id) & "' ORDER BY numero", Nothing)
 
-        While dr.Read
-            Dim v As New Voie(im)
-            DataReaderIntoVoie(dr, v)
-            ' The column list has no numero_serie, so the serial number is taken from im.
-            v.mNumeroSerieIminilide = im.NumeroSerie
-            lesVoies.Add(v)
-        End While
-
-        iMinilog.FermerDataReader(dr)
+        Try
+            While dr.Read
+                Dim v As New Voie(im)
+                DataReaderIntoVoie(dr, v)
+                ' The column list has no numero_serie, so the serial number is taken from im.
+                v.mNumeroSerieIminilide = im.NumeroSerie
+                lesVoies.Add(v)
+            End While
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
 
         Return lesVoies
     End Function
@@ -477,18 +485,20 @@ Public Class Voie
 
         Dim dr As SQLiteDataReader = iMinilog.ExecuterRequeteResultats(sql, Nothing)
 
-        While dr.Read
-            For Each v As Voie In les_voies
-                ' Each row is matched to the first voie with the same iMinilide id and numéro.
-                ' A later voie in the list with the same pair keeps -1.
-                If v.IdiMinilide = dr.GetInt32(1) AndAlso v.Numero = dr.GetInt32(2) Then
-                    v.mId = dr.GetInt32(0)
-                    Exit For
-                End If
-            Next
-        End While
-
-        iMinilog.FermerDataReader(dr)
+        Try
+            While dr.Read
+                For Each v As Voie In les_voies
+                    ' Each row is matched to the first voie with the same iMinilide id and numéro.
+                    ' A later voie in the list with the same pair keeps -1.
+                    If v.IdiMinilide = dr.GetInt32(1) AndAlso v.Numero = dr.GetInt32(2) Then
+                        v.mId = dr.GetInt32(0)
+                        Exit For
+                    End If
+                Next
+            End While
+        Finally
+            iMinilog.FermerDataReader(dr)
+        End Try
 
     End Sub
 #End Region

@@ -373,10 +373,13 @@ Public Module iMinilog
 		' id_iminilide is compared as a quoted string. The integer column's affinity converts
 		' '5' to 5 before comparing. When no row matches, an empty string is returned.
 		Dim dr As SQLiteDataReader = ExecuterRequeteResultats("SELECT valeur FROM parametres WHERE nom='" & iMinilog.toSQLTxt(nom) & "' AND id_iminilide='" & iMinilog.toSQLTxt(id_iminilide) & "'")
-		If dr.Read() Then
-			valeur = dr.GetString(0)
-		End If
-		iMinilog.FermerDataReader(dr)
+		Try
+			If dr.Read() Then
+				valeur = dr.GetString(0)
+			End If
+		Finally
+			iMinilog.FermerDataReader(dr)
+		End Try
 		Return valeur
 	End Function
 
@@ -414,10 +417,13 @@ Public Module iMinilog
 
 		' A missing row leaves t at "0", which is read as the single-file mode.
 		Dim dr As SQLiteDataReader = ExecuterRequeteResultats("SELECT valeur FROM parametres WHERE nom='methode_table_mesures' AND id_iminilide=-1")
-		If dr.Read() Then
-			t = dr.GetString(0)
-		End If
-		iMinilog.FermerDataReader(dr)
+		Try
+			If dr.Read() Then
+				t = dr.GetString(0)
+			End If
+		Finally
+			iMinilog.FermerDataReader(dr)
+		End Try
 
 		Select Case t
 			Case "0"
