@@ -987,6 +987,7 @@ Public Class LidePlan2
                     mGraphics.FillRectangle(p.Brush, rectangleMouse)
                     p.Color = Color.FromArgb(255, 0, 82, 255)
                     mGraphics.DrawRectangle(p, rectangleMouse)
+                    p.Dispose()
                 End If
 
                 ' Drawn last, so the grey veil and its text cover everything, including the drag
@@ -996,6 +997,7 @@ Public Class LidePlan2
                     Dim p As Pen = New Pen(Color.FromArgb(125, 125, 125, 125))
 
                     mGraphics.FillRectangle(p.Brush, rectangle)
+                    p.Dispose()
 
                     Dim text As String = "CGLIDE STOPPÉE"
                     Dim font As New System.Drawing.Font("Arial", 30, FontStyle.Bold)
