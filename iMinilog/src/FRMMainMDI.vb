@@ -1038,9 +1038,9 @@ Public Class FRMMainMDI
             If chemin.StartsWith("\\\\") Then
                 chemin = chemin.Substring(2)
             End If
-            ' explorer gets the file name with /select and the full path with /root, each in
-            ' quotes so that spaces survive.
-            Process.Start("explorer.exe", "/select,""" & System.IO.Path.GetFileName(chemin) & """ /root,""" & chemin & """")
+            ' explorer opens the file's folder and selects the file by its full path, in quotes so
+            ' that spaces survive.
+            Process.Start("explorer.exe", "/select,""" & chemin & """")
         Catch ex As Exception
             AfficherMessageErreur(My.Resources.IMPOSSIBLE_OUVRIR_EXPLORATEUR, ex, True)
         End Try
