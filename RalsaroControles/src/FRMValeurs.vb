@@ -121,7 +121,6 @@ Public Class FRMValeurs
         For Each c As Control In FLPGeneral.Controls
             If TypeOf c Is UCValeur Then
                 Dim uc As UCValeur = CType(c, UCValeur)
-                If Not uc.ValeurCorrecte Then Exit Sub
                 ' The index relies on the panel's row order matching mLesElements, as built by
                 ' RemplirLesElements.
                 mLesElements(i) = uc.Element
