@@ -458,15 +458,6 @@ Partial Public Class FRMAccueil
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Releases a context menu once it has closed, after pending item clicks have run.
-    ''' </summary>
-    Private Sub MenuContextuel_Closed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs)
-        Dim m As ContextMenuStrip = CType(sender, ContextMenuStrip)
-        RemoveHandler m.Closed, AddressOf MenuContextuel_Closed
-        Me.BeginInvoke(New MethodInvoker(AddressOf m.Dispose))
-    End Sub
-
 #End Region
 
 End Class

@@ -585,7 +585,7 @@ Public Class FRMAlarmes
         Try
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 Dim cms As New ContextMenuStrip
-                AddHandler cms.Closed, Sub(s As Object, ev As ToolStripDropDownClosedEventArgs) Me.BeginInvoke(New MethodInvoker(AddressOf cms.Dispose))
+                AddHandler cms.Closed, AddressOf MenuContextuel_Closed
                 cms.ShowImageMargin = True
                 Dim a As Ralsaro.iMinilog.Alarme = Nothing
                 If TypeOf sender Is ListView Then

@@ -816,7 +816,7 @@ Public Class FRMConstat
                 If vp IsNot Nothing Then
                     Dim MenuContextuel As New ContextMenuStrip
                     MenuContextuel.ShowImageMargin = True
-                    AddHandler MenuContextuel.Closed, Sub(s As Object, a As ToolStripDropDownClosedEventArgs) Me.BeginInvoke(New Action(AddressOf MenuContextuel.Dispose))
+                    AddHandler MenuContextuel.Closed, AddressOf MenuContextuel_Closed
 
                     Dim it As ToolStripItem
 

@@ -682,7 +682,7 @@ Public Class FRMCycles6310
             Dim menu As ContextMenuStrip
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 menu = New ContextMenuStrip
-                AddHandler menu.Closed, Sub(s As Object, ev As ToolStripDropDownClosedEventArgs) Me.BeginInvoke(New MethodInvoker(AddressOf CType(s, ContextMenuStrip).Dispose))
+                AddHandler menu.Closed, AddressOf MenuContextuel_Closed
                 menu.ShowImageMargin = True
                 Dim Cycle As Ralsaro.iMinilog.Cycle = Nothing
                 If TypeOf sender Is ListView Then

@@ -2201,7 +2201,7 @@ Public Class FRMGraph
                 ' A new menu is built on each right click. Its only entry copies the current
                 ' selection.
                 Dim cms As New ContextMenuStrip()
-                AddHandler cms.Closed, Sub(s As Object, ev As ToolStripDropDownClosedEventArgs) Me.BeginInvoke(New MethodInvoker(AddressOf cms.Dispose))
+                AddHandler cms.Closed, AddressOf MenuContextuel_Closed
 
                 cms.Items.Add(My.Resources.COPY, My.Resources.page_copy, AddressOf Me.RGCTableau_CopierClick)
 

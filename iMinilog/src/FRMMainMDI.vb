@@ -405,7 +405,7 @@ Public Class FRMMainMDI
             ' carries the child to FRMEnfantMainMDI_Fermer, and an empty menu is not shown.
             If e.Button = Windows.Forms.MouseButtons.Right AndAlso TypeOf (sender) Is ToolStripItem Then
                 Dim menu As New ContextMenuStrip
-                AddHandler menu.Closed, Sub(s As Object, ev As ToolStripDropDownClosedEventArgs) Me.BeginInvoke(New MethodInvoker(AddressOf menu.Dispose))
+                AddHandler menu.Closed, AddressOf MenuContextuel_Closed
                 If TypeOf (DirectCast(sender, ToolStripItem).Tag) Is FRMEnfantMainMDI Then
                     If DirectCast(DirectCast(sender, ToolStripItem).Tag, FRMEnfantMainMDI).EstFermable Then
                         menu.ShowImageMargin = True

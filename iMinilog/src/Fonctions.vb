@@ -40,6 +40,15 @@ Public Module Fonctions
     End Sub
 
     ''' <summary>
+    ''' Libère un menu contextuel une fois fermé, après les clics sur ses éléments en attente.
+    ''' </summary>
+    Public Sub MenuContextuel_Closed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs)
+        Dim m As ContextMenuStrip = CType(sender, ContextMenuStrip)
+        RemoveHandler m.Closed, AddressOf MenuContextuel_Closed
+        m.BeginInvoke(New MethodInvoker(AddressOf m.Dispose))
+    End Sub
+
+    ''' <summary>
     ''' Langue de l'interface enregistrée (fr, en, de, es ou nl), le français par défaut.
     ''' </summary>
     Public Function GetCultureInfo() As System.Globalization.CultureInfo
