@@ -564,10 +564,6 @@ Partial Public Class SelviLin
                         ' ----- DéZoom std
                         Definir_Echelle_Y(echelle.YMin - v, echelle.YMax + v, echelle, True)
 
-                        ' ----- DéZoom DateHeure
-                        i = New System.TimeSpan(Me.X_Min.Ticks)
-                        i2 = New System.TimeSpan(Me.X_Max.Ticks)
-                        Definir_Echelle_X(Me.X_Min, Me.X_Max, False)
 
                         If Not Me.mBloquerInvalidate Then Me.Invalidate()
                     End If
@@ -869,8 +865,6 @@ Partial Public Class SelviLin
                         ' ----- DéZoom std
                         Definir_Echelle_Y(echelle.YMin + v, echelle.YMax - v, echelle, True)
 
-                        ' ----- DéZoom DateHeure
-                        Definir_Echelle_X(Me.X_Min, Me.X_Max, False)
 
                         If Not Me.mBloquerInvalidate Then Me.Invalidate()
                     End If
