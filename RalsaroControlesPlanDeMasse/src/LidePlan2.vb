@@ -1974,6 +1974,7 @@ Public Class LidePlan2
                     If newpoint.Y > mTaille.Height Then
                         newpoint = New PointF(newpoint.X, newpoint.Y - 2)
                     End If
+                    p.LesPoints(i) = newpoint
                 Next
 
                 mLesPMPostes.Add(p)

@@ -707,8 +707,9 @@ Public Class PMCapteur2
                 ' The caption font grows one pixel at a time until its measured height is
                 ' greater than the contour thickness times the line count. Each line is
                 ' therefore at least as tall as the contour band. The size never shrinks below
-                ' ContourPolice.Size, which is reused as a pixel size.
-                While tailleTexteContour.Height <= (cotourTailleEcran * nbLine)
+                ' ContourPolice.Size, which is reused as a pixel size. An empty text measures
+                ' nothing at any size, so it keeps that size.
+                While mContourTexte <> "" AndAlso tailleTexteContour.Height <= (cotourTailleEcran * nbLine)
                     taillePoliceContour += 1
                     fontTexteContour = New Font(ContourPolice.FontFamily, taillePoliceContour, ContourPolice.Style, GraphicsUnit.Pixel)
                     tailleTexteContour = pm.Graphics.MeasureString(mContourTexte, fontTexteContour)

@@ -184,8 +184,8 @@ Public Class UCCaseMesure
         texte = mDetails2
         taille_texte = g.MeasureString(texte, police_texte)
         ' Details2 sits one line above Details3. For example, a 16 px line puts Details3 18 px and
-        ' Details2 32 px above the frame bottom.
-        g.DrawString(texte, police_texte, Brushes.Black, r.X + (r.Width - taille_texte.Width) / 2, r.Y + (r.Height - ((taille_texte.Height + 2) * 2 - 4)))
+        ' Details2 36 px above the frame bottom.
+        g.DrawString(texte, police_texte, Brushes.Black, r.X + (r.Width - taille_texte.Width) / 2, r.Y + (r.Height - (taille_texte.Height + 2) * 2))
 
         'Détails3
         police_texte.Dispose()

@@ -61,6 +61,9 @@ Public Class PlanDeMasseTests
             ' A station still being drawn, with two points so far, leaves the rest of the plan drawn.
             lp.LesPMPostes.Add(New PMPoste2 With {.NumEcran = 2, .LesPoints = New List(Of PointF) From {New PointF(10, 10), New PointF(20, 20)}})
             Assert.True(Compter(lp, Color.Blue) > 0)
+            ' A contour shown with its default empty caption is drawn.
+            lp.LesPMCapteurs(1).ContourAffiche = True
+            Assert.True(Compter(lp, Color.Blue) > 0)
         End Using
     End Sub
 
@@ -120,6 +123,14 @@ Public Class PlanDeMasseTests
             Assert.Equal(1, source.NumEcran)
             Assert.True(lp.PlanModifie)
             Assert.True(Compter(lp, Color.Red) > 0)
+
+            ' A room with all its corners selected is pasted one unit off.
+            Dim salle As New PMPoste2 With {.NumEcran = 2, .LesPoints = New List(Of PointF) From {New PointF(10, 10), New PointF(20, 10), New PointF(20, 20)}}
+            salle.LesPointsSelectionne.AddRange({0, 1, 2})
+            lp.LesPMPostes.Add(salle)
+            lp.Mettre_Selection_Dans_Presse_Papier()
+            lp.Coller()
+            Assert.Equal({New PointF(11, 11), New PointF(21, 11), New PointF(21, 21)}, lp.LesPMPostes.Last().LesPoints)
         End Using
     End Sub
 
