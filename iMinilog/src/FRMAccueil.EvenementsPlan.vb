@@ -25,8 +25,8 @@ Partial Public Class FRMAccueil
 
 
     ''' <summary>
-    ''' The save button is disabled first, so it stays off even if a later step throws, because
-    ''' exceptions are swallowed. The queued deletions run before every object is written.
+    ''' The save button is disabled first, and turned back on with an error message if a later
+    ''' step throws. The queued deletions run before every object is written.
     ''' </summary>
     Private Sub EnregistrerPlan(sender As Object) Handles LidePlan2.EnregistrerPlan
         Try
@@ -68,7 +68,7 @@ Partial Public Class FRMAccueil
             mListeDesSuppressionDuPlan.Clear()
 
             ' Each PMEcran2.Tag must hold its PlanEcran, and each PMCapteur2.Tag its PlanVoie. A
-            ' wrong Tag makes DirectCast throw and silently ends the whole save.
+            ' wrong Tag makes DirectCast throw and ends the whole save with an error.
             For Each pm_e As PMEcran2 In lp.LesPMEcrans
                 Dim p_ecran As PlanEcran = DirectCast(pm_e.Tag, PlanEcran)
                 ' ajout de l'écran à jour dans la base
@@ -90,7 +90,8 @@ Partial Public Class FRMAccueil
             LidePlanControleSimple2.RemplirListeEcran(LidePlan2.LesPMEcrans)
 
         Catch ex As Exception
-
+            LidePlanControleSimple2.Btn_Enregistrer_Plan.Enabled = True
+            AfficherMessageErreur(My.Resources.ERREUR, ex, True)
         End Try
     End Sub
 

@@ -16,7 +16,7 @@ Partial Public Class FRMAccueil
 
     ''' <summary>
     ''' Refreshes one device row and its channel rows in place. The device row is found by reference
-    ''' (Tag Is im). When the list is empty, cpt stays -1 and the row is appended.
+    ''' (Tag Is im). When no row holds the device, cpt is -1 and the row is appended.
     ''' </summary>
     Private Sub MettreAJouriMinilideListe(ByVal im As SQLite.iMinilog.iMinilide)
         ' BeginUpdate calls are counted and must be balanced by EndUpdate. Redrawing resumes only
@@ -33,6 +33,7 @@ Partial Public Class FRMAccueil
                 Exit For
             End If
         Next
+        If cpt >= 0 AndAlso LViMinilides.Items(cpt).Tag IsNot im Then cpt = -1
 
         If cpt >= 0 AndAlso cpt < LViMinilides.Items.Count Then
             LViMinilides.BeginUpdate()
@@ -90,12 +91,13 @@ Partial Public Class FRMAccueil
                 LViMinilides.EndUpdate()
                 Application.DoEvents()
 
-                ' A displayed channel with no existing row is inserted at an offset equal to its
-                ' number. For example, with the device at row 4, channel 2 goes to row 6.
+                ' A displayed channel with no existing row is inserted after the rows of the
+                ' displayed channels before it. For example, with the device at row 4 and
+                ' channels 1 and 2 displayed, channel 2 goes to row 6.
                 If Not ligne_trouvee AndAlso v.Affichee Then
                     item = VoieToListViewItem(v, im)
                     LViMinilides.BeginUpdate()
-                    LViMinilides.Items.Insert(cpt + v.Numero, item)
+                    LViMinilides.Items.Insert(cpt + 1 + lv.TakeWhile(Function(x) x IsNot v).Count(Function(x) x.Affichee), item)
                     LViMinilides.EndUpdate()
                     Application.DoEvents()
                 End If
