@@ -239,13 +239,9 @@ Public Class FRMProduits
     Private Sub BTNEnvoyerAppareil_Click(sender As System.Object, e As System.EventArgs) Handles BTNEnvoyerAppareil.Click
         Try
             Dim lp As New List(Of Produits)
-            ' The list sent is built from the rows shown. With filter text present, only matching
-            ' products go to the device, in displayed order.
-            For Each li As ListViewItem In LVProduits.Items
-                If TypeOf (li.Tag) Is Produits Then
-                    lp.Add(DirectCast(li.Tag, Produits))
-                End If
-            Next
+            ' The whole list is sent, whatever the filter shows, since it replaces the device's
+            ' list.
+            lp.AddRange(mLesProduits)
             mIminilide.SetLesProduits(lp)
 
             MessageBox.Show(My.Resources.ENREGISTREMENT_PRODUITS_OK, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)

@@ -130,9 +130,9 @@ Public Class ParametresTests
 
     ' The products window on the stand-in device: a product added with the automatic code, the list
     ' exported to CSV (";", UTF-8 with a BOM) and imported back in the program's own format, then
-    ' only the rows left by the filter sent to the device; an unsent change asks before closing.
+    ' the whole list sent to the device while a filter hides a row; an unsent change asks before closing.
     <Fact>
-    Public Sub Produits_AjoutExportImportEtEnvoiDesLignesAffichees()
+    Public Sub Produits_AjoutExportImportEtEnvoiDeTouteLaListe()
         Dim im As New Ralsaro.XMLD.iMinilog.iMinilide(mAdresse, 2)
         Dim csv As String = Path.GetTempFileName()
         Dim messages As New List(Of Integer)
@@ -151,9 +151,11 @@ Public Class ParametresTests
             Appeler(f, "AjouterListeDepuisFichierCSV", fichier, True, True, ";")
             Assert.Equal(liste, Lignes(f))
 
+            ' The products hidden by the filter are sent too.
             Controle(Of TextBox)(f, "TBFiltre").Text = "crème"
+            Assert.Equal({"0001|Crème brûlée"}, Lignes(f))
             Controle(Of Button)(f, "BTNEnvoyerAppareil").PerformClick()
-            Assert.Equal({"0001|Crème brûlée"}, im.GetLesProduits().Select(Function(p) p.Code & "|" & p.Nom))
+            Assert.Equal(liste, im.GetLesProduits().Select(Function(p) p.Code & "|" & p.Nom))
             Assert.Single(messages)
             Controle(Of Button)(f, "BTNRetirer").PerformClick()
             f.Close()
