@@ -126,21 +126,21 @@ Public Class XMLDConversion
     '*/
     Public Shared Function StringToBoolean(ByVal s As String, Optional ByRef resultat As Boolean = False, Optional ByVal exception_si_echec As Boolean = False) As Boolean
         If Not exception_si_echec Then
-            ' "0", "True" and "O" all map to True; "O" and "N" are what BooleanToString sends.
-            If s = "0" OrElse s = "True" OrElse s = "O" Then
+            ' "1", "-1", "True" and "O" map to True; "O" and "N" are what BooleanToString sends.
+            If s = "1" OrElse s = "-1" OrElse s = "True" OrElse s = "O" Then
                 resultat = True
                 Return True
-            ElseIf s = "1" OrElse s = "-1" OrElse s = "False" OrElse s = "N" Then
+            ElseIf s = "0" OrElse s = "False" OrElse s = "N" Then
                 resultat = False
                 Return True
             Else
                 Return False
             End If
         Else
-            If s = "0" OrElse s = "True" OrElse s = "O" Then
+            If s = "1" OrElse s = "-1" OrElse s = "True" OrElse s = "O" Then
                 resultat = True
                 Return True
-            ElseIf s = "1" OrElse s = "-1" OrElse s = "False" OrElse s = "N" Then
+            ElseIf s = "0" OrElse s = "False" OrElse s = "N" Then
                 resultat = False
                 Return True
             Else

@@ -53,12 +53,17 @@ Public Class LibrairiesTests
         Assert.Equal(New Byte() {7, 8, 9}, recu)
     End Sub
 
-    ' RalsaroComXMLD: "1" reads as False whether a failure throws or not; other text throws.
+    ' RalsaroComXMLD: "1" and "-1" read as True, "0" as False, whether a failure throws or not;
+    ' other text throws.
     <Fact>
     Public Sub XMLDConversion_StringToBoolean()
         For Each exception_si_echec In {False, True}
-            Dim resultat As Boolean = True
+            Dim resultat As Boolean = False
             Assert.True(XMLDConversion.StringToBoolean("1", resultat, exception_si_echec))
+            Assert.True(resultat)
+            XMLDConversion.StringToBoolean("-1", resultat, exception_si_echec)
+            Assert.True(resultat)
+            Assert.True(XMLDConversion.StringToBoolean("0", resultat, exception_si_echec))
             Assert.False(resultat)
         Next
         Assert.Throws(Of Exception)(Function() XMLDConversion.StringToBoolean("oui", False, True))
