@@ -292,9 +292,9 @@ Public Module Conversion
         'essai europe:                                 [d]d/MM/yy[yy]
         If Not r Then
             Try
-                ' Fixed positions dd?MM?yy with any one separator character. The year is always
-                ' placed in the 2000s, so a year field of 99 gives 2099.
-                d = New DateTime(2000 + CInt(s.Substring(6, 2)), CInt(s.Substring(3, 2)), CInt(s.Substring(0, 2)))
+                ' Fixed positions dd?MM?yy or, ten characters long, dd?MM?yyyy, with any one
+                ' separator character. A two-digit year is placed in the 2000s, so 99 gives 2099.
+                d = New DateTime(If(s.Length = 10, CInt(s.Substring(6, 4)), 2000 + CInt(s.Substring(6, 2))), CInt(s.Substring(3, 2)), CInt(s.Substring(0, 2)))
                 r = True
             Catch ex As Exception
 

@@ -135,23 +135,25 @@ namespace Ralsaro.IO
             switch (mTypeOuvertureFichier)
             {
                 case General.eTypeOuvertureFichier.LectureSeuleNonBlocante:
-                    i = mFileStream.ReadByte();
+                    // The file is read one code unit at a time: one byte, two in UTF-16, four in UTF-32.
+                    byte[] unite = new byte[encoding.GetByteCount("\n")];
+                    i = mFileStream.Read(unite, 0, unite.Length) == unite.Length ? 0 : -1;
                     while (i >= 0)
                     {
-                        byte octet_courant = (byte)i;
-                        if (octet_courant == Convert.ToByte('\r') || octet_courant == Convert.ToByte('\n'))
+                        string caractere_courant = encoding.GetString(unite);
+                        if (caractere_courant == "\r" || caractere_courant == "\n")
                         {
-                            if (octet_courant != Convert.ToByte('\r'))
+                            if (caractere_courant != "\r")
                                 break;
-                            i = mFileStream.ReadByte();
-                            if (i == Convert.ToInt32('\n') || i < 0)
+                            i = mFileStream.Read(unite, 0, unite.Length) == unite.Length ? 0 : -1;
+                            if (i < 0 || encoding.GetString(unite) == "\n")
                                 break;
-                            mFileStream.Seek(-1, System.IO.SeekOrigin.Current);
+                            mFileStream.Seek(-unite.Length, System.IO.SeekOrigin.Current);
                             break;
                         }
-                        Array.Resize(ref ligne_octets, ligne_octets.Length + 1);
-                        ligne_octets[ligne_octets.Length - 1] = octet_courant;
-                        i = mFileStream.ReadByte();
+                        Array.Resize(ref ligne_octets, ligne_octets.Length + unite.Length);
+                        unite.CopyTo(ligne_octets, ligne_octets.Length - unite.Length);
+                        i = mFileStream.Read(unite, 0, unite.Length) == unite.Length ? 0 : -1;
                     }
                     break;
                 default:

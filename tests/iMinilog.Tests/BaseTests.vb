@@ -25,6 +25,8 @@ Public Class BaseTests
 
         Assert.Equal("2024-03-05", Ralsaro.Conversion.DateToString(New Date(2024, 3, 5)))
         Assert.Equal("2024-03-05 14:07:09", Ralsaro.Conversion.DateToString(New Date(2024, 3, 5, 14, 7, 9)))
+        ' A day-month-year date with dashes keeps its four-digit year.
+        Assert.Equal(New Date(2024, 3, 15), Ralsaro.Conversion.StringToDate("15-03-2024"))
 
         Assert.Equal("", Ralsaro.Conversion.TimeSpanToString(TimeSpan.FromMilliseconds(500)))
         Assert.Equal("01h 05min 03s ", Ralsaro.Conversion.TimeSpanToString(New TimeSpan(1, 5, 3)))
@@ -100,6 +102,13 @@ Public Class BaseTests
             Assert.Equal("troisième", f.LireLigne())
             Assert.Null(f.LireLigne())
             f.FermerFichier()
+            ' UTF-16 and UTF-32 files are cut at their own line ends.
+            For Each encodage As Encoding In {Encoding.Unicode, Encoding.BigEndianUnicode, New UTF32Encoding(False, True)}
+                File.WriteAllText(chemin, "première;1" & vbCrLf & "deuxième", encodage)
+                f = New Ralsaro.IO.Fichier(chemin, Ralsaro.IO.General.eTypeOuvertureFichier.LectureSeuleNonBlocante)
+                Assert.Equal({"première;1", "deuxième", Nothing}, {f.LireLigne(), f.LireLigne(), f.LireLigne()})
+                f.FermerFichier()
+            Next
         Finally
             File.Delete(chemin)
         End Try
