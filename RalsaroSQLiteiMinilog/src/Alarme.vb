@@ -179,13 +179,13 @@ Public Class Alarme
         a.mNumero = dr.GetInt32(1)
         a.mIdiMinilide = dr.GetInt32(2)
         a.mNumeroVoie = dr.GetInt32(3)
-        ' The ticks are rewrapped as Utc whatever Kind the reader gives, so ToLocalTime shifts by
-        ' the machine's offset, not by tz.
-        a.mDateHeureDebut = New DateTime(dr.GetDateTime(4).Ticks, DateTimeKind.Utc).ToLocalTime
-        a.mDateHeureFin = New DateTime(dr.GetDateTime(5).Ticks, DateTimeKind.Utc).ToLocalTime
+        ' The ticks are rewrapped as Utc whatever Kind the reader gives, then shown in the zone tz,
+        ' as the measures and the bounds of GetLesAlarmes.
+        a.mDateHeureDebut = TimeZoneInfo.ConvertTime(New DateTime(dr.GetDateTime(4).Ticks, DateTimeKind.Utc), Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz))
+        a.mDateHeureFin = TimeZoneInfo.ConvertTime(New DateTime(dr.GetDateTime(5).Ticks, DateTimeKind.Utc), Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz))
         ' NULL becomes DateTime.MinValue, the same value Enregistrer turns into NULL.
         If Not dr.IsDBNull(6) Then
-            a.mDateHeureAcquitte = New DateTime(dr.GetDateTime(6).Ticks, DateTimeKind.Utc).ToLocalTime
+            a.mDateHeureAcquitte = TimeZoneInfo.ConvertTime(New DateTime(dr.GetDateTime(6).Ticks, DateTimeKind.Utc), Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz))
         Else
             a.mDateHeureAcquitte = DateTime.MinValue
         End If

@@ -421,7 +421,7 @@ Public Class Mesure
                         End If
                     Else
                         ' On est sur une autre voie: on ne la met donc pas dans la liste par voie
-                        If la_mesure.NumeroVoie = v.Numero Then
+                        If la_mesure.NumeroVoie = v.Numero AndAlso la_mesure.mIdiMinilide = v.IdiMinilide Then
                             ' ... sauf si elle appartient à la même que l'actuelle
                             les_mesures_par_voie.Add(la_mesure)
                         End If

@@ -178,9 +178,9 @@ Public Class SQLiteiMinilogTests
         Assert.Equal({1, 2}, al.Select(Function(a) a.Numero))
         Assert.True(al(0).AEteAcquittee)
         Assert.False(al(1).AEteAcquittee)
-        Assert.Equal(New Date(2024, 1, 10, 14, 5, 0), al(1).DateHeureFin)
-        ' The acknowledgement comes back in this PC's zone, as the start and the end (the device's differs here).
-        Assert.Equal(New Date(2024, 1, 10, 11, 0, 0), al(0).DateHeureAcquitte)
+        ' The end and the acknowledgement come back in the device's zone, as the measures and the bounds.
+        Assert.Equal(Lue(New Date(2024, 1, 10, 14, 5, 0)), al(1).DateHeureFin)
+        Assert.Equal(Lue(New Date(2024, 1, 10, 11, 0, 0)), al(0).DateHeureAcquitte)
         Assert.Empty(v.GetLesAlarmes(New Date(2024, 1, 11), New Date(2024, 1, 12), im.TZ))
         ' Bounds taken from this PC's clock are of Local kind.
         Assert.Equal(2, v.GetLesAlarmes(New Date(2024, 1, 10, 0, 0, 0, DateTimeKind.Local), New Date(2024, 1, 11, 0, 0, 0, DateTimeKind.Local), im.TZ).Count)
@@ -222,7 +222,27 @@ Public Class SQLiteiMinilogTests
     Public Sub UnFichierParVoie_MesuresEnregistreesEtRelues()
         NouvelleBase()
         Voie.EnregistrerLesVoies(New List(Of Voie))
-        VerifierMesures(EnregistrerAppareilEtMesures())
+        Dim im = EnregistrerAppareilEtMesures()
+        VerifierMesures(im)
+        ' Measures of two devices on the same channel number, saved together, each go to their own device.
+        Dim autre As New iMinilide()
+        autre.CopieDepuis(New AppareilLu(1080103915))
+        autre.Enregistrer()
+        Dim v As New Voie(autre)
+        v.CopieDepuis(New VoieLue(2))
+        Voie.EnregistrerLesVoies(New List(Of Voie) From {v})
+        Dim mesures As New List(Of Mesure)
+        For Each appareil In {im, autre}
+            Dim m As New Mesure()
+            m.CopieDepuis(New MesureLue(7, 2, New Date(2024, 1, 10, 11, 0, 0), appareil.NumeroSerie Mod 10))
+            m.SetiMinilide(appareil)
+            mesures.Add(m)
+        Next
+        Mesure.EnregistrerLesMesures(mesures, Nothing)
+        For Each appareil In {im, autre}
+            Dim lue = Voie.GetLesVoies(appareil).Cast(Of Voie).Last().GetLesMesures(New Date(2024, 1, 10, 10, 30, 0), New Date(2024, 2, 1), im.TZ)
+            Assert.Equal(CDbl(appareil.NumeroSerie Mod 10), lue.Single().Valeur)
+        Next
     End Sub
 
     ' On a PC in Paris, measures saved at 10:01, 10:02 and 10:03: a period that ends at 10:02
