@@ -717,14 +717,11 @@ Public Class FRMGraph
                         If nb_colonnes > 0 Then
                             nb_lignes = Math.Ceiling(nb_salles / nb_colonnes)
                         End If
-                        TLPGraph.RowCount = nb_lignes
-                        TLPGraph.ColumnCount = nb_colonnes
-                        While TLPGraph.ColumnStyles.Count < TLPGraph.ColumnCount
-                            TLPGraph.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, CSng(100.0 / TLPGraph.ColumnCount)))
-                        End While
-                        While TLPGraph.RowStyles.Count < TLPGraph.RowCount
-                            TLPGraph.RowStyles.Add(New RowStyle(SizeType.Percent, CSng(100.0 / TLPGraph.RowCount)))
-                        End While
+                        Try
+                            Me.Invoke(New DefinirNbColonnesLignesCallBack(AddressOf DefinirNbColonnesLignes), nb_colonnes, nb_lignes)
+                        Catch ex As Exception
+
+                        End Try
 
                         ' Numéro de la courgbe que l'on va ajouter
                         Dim numero_courbe As Integer = 0
@@ -1122,14 +1119,14 @@ Public Class FRMGraph
 
             Dim a_traiter As Boolean = False
 
-            ' Each pass writes one row for one timestamp. Every curve whose next point has exactly
-            ' that timestamp fills its own column. The loop ends when every cursor has passed the
-            ' end of its curve.
+            ' Each pass writes one row for the earliest timestamp among the curves' next points.
+            ' Every curve whose next point has exactly that timestamp fills its own column. The
+            ' loop ends when every cursor has passed the end of its curve.
             Do
                 a_traiter = False
                 date_courante = DateTime.MaxValue
                 For i As Integer = 0 To les_courbes.Count - 1
-                    If mLesIndexPoints(i) < les_courbes(i).Courbe.Les_Points.Count Then
+                    If mLesIndexPoints(i) < les_courbes(i).Courbe.Les_Points.Count AndAlso les_courbes(i).Courbe.Les_Points(mLesIndexPoints(i)).DateHeure < date_courante Then
                         date_courante = les_courbes(i).Courbe.Les_Points(mLesIndexPoints(i)).DateHeure
                         a_traiter = True
                     End If
@@ -1453,7 +1450,8 @@ Public Class FRMGraph
     End Sub
 
     Private Sub ChargerThreadTempsReel()
-        If mThreadTempsReel IsNot Nothing Then
+        ' Called from the refresh thread itself after an error, it leaves that thread to end.
+        If mThreadTempsReel IsNot Nothing AndAlso mThreadTempsReel IsNot Thread.CurrentThread Then
             Try
                 mThreadTempsReel.Abort()
             Catch ex As Exception
@@ -1465,8 +1463,8 @@ Public Class FRMGraph
             End Try
         End If
 
-        ' Threads created with New Thread are foreground. This endless loop would keep the process
-        ' alive unless it is aborted when the form closes.
+        ' Threads created with New Thread are foreground. This loop would keep the process alive
+        ' unless it is aborted when the form closes or finds the form disposed.
         mThreadTempsReel = New Thread(AddressOf TempsReel)
         mThreadTempsReel.Start()
     End Sub
@@ -1497,8 +1495,9 @@ Public Class FRMGraph
         End Try
 
         Try
-            While (True)
-                ' One pass every 10 seconds. The loop only ends through ThreadAbortException.
+            While Not Me.IsDisposed
+                ' One pass every 10 seconds. The loop ends through ThreadAbortException, or
+                ' once the window is disposed, if it was closed before the thread started.
                 System.Threading.Thread.Sleep(GRAPH_TEMPS_REEL_NB_SECONDES_CHARGEMENT * 1000)
 
                 ' Recuperer de La BDD toutes les courbes.

@@ -174,7 +174,16 @@ Public Class VuesTests
             graphes(0).Affichage_Delimitation_Jour = Not graphes(1).Affichage_Delimitation_Jour
             Assert.Equal(graphes(0).Affichage_Axes, graphes(1).Affichage_Axes)
             Assert.Equal(graphes(0).Affichage_Delimitation_Jour, graphes(1).Affichage_Delimitation_Jour)
+            ' The table lists the times of both channels in order.
+            Dim ws As Object = Champ(f, "_RGCTableau").CurrentWorksheet
+            Assert.Equal({0, 10, 20, 30}, Enumerable.Range(1, ws.Rows - 1).Select(Function(r) CInt((CDate(ws.Cells(r, 0).Tag) - Jour.AddHours(10)).TotalMinutes)))
         End Using
+        ' A window closed while its curves load leaves no refresh running.
+        Dim fermee = Vue("FRMGraph", voies, Jour, Jour, True, True, Programme.GetType("iMinilog.FrmChoixCapteur+e_Mode_Superposition_Courbes").GetField("Aucune").GetValue(Nothing), False, False, -1, True)
+        fermee.Show()
+        fermee.Close()
+        Attendre(Function() Not CType(Champ(fermee, "mThreadChargementDesCourbes"), Threading.Thread).IsAlive)
+        Attendre(Function() Not If(CType(Champ(fermee, "mThreadTempsReel"), Threading.Thread)?.IsAlive, False))
     End Sub
 
     ' One group per day, newest first; the alarm still open at the channel's last measure, on a
