@@ -181,11 +181,12 @@ Public Class Alarme
         a.mNumeroVoie = dr.GetInt32(3)
         ' The ticks are rewrapped as Utc whatever Kind the reader gives, then shown in the zone tz,
         ' as the measures and the bounds of GetLesAlarmes.
-        a.mDateHeureDebut = TimeZoneInfo.ConvertTime(New DateTime(dr.GetDateTime(4).Ticks, DateTimeKind.Utc), Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz))
-        a.mDateHeureFin = TimeZoneInfo.ConvertTime(New DateTime(dr.GetDateTime(5).Ticks, DateTimeKind.Utc), Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz))
+        Dim fuseau As TimeZoneInfo = Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz)
+        a.mDateHeureDebut = TimeZoneInfo.ConvertTime(New DateTime(dr.GetDateTime(4).Ticks, DateTimeKind.Utc), fuseau)
+        a.mDateHeureFin = TimeZoneInfo.ConvertTime(New DateTime(dr.GetDateTime(5).Ticks, DateTimeKind.Utc), fuseau)
         ' NULL becomes DateTime.MinValue, the same value Enregistrer turns into NULL.
         If Not dr.IsDBNull(6) Then
-            a.mDateHeureAcquitte = TimeZoneInfo.ConvertTime(New DateTime(dr.GetDateTime(6).Ticks, DateTimeKind.Utc), Global.Ralsaro.iMinilog.iMinilide.UnixTZToTimeZoneInfo(tz))
+            a.mDateHeureAcquitte = TimeZoneInfo.ConvertTime(New DateTime(dr.GetDateTime(6).Ticks, DateTimeKind.Utc), fuseau)
         Else
             a.mDateHeureAcquitte = DateTime.MinValue
         End If
