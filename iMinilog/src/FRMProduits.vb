@@ -174,7 +174,7 @@ Public Class FRMProduits
 #Region "Interface"
 
     ''' <summary>
-    ''' Set by adding, removing and importing; cleared by a successful send.
+    ''' Set by adding, renaming, removing and importing; cleared by a successful send.
     ''' </summary>
     Private mAModifieSansEnvoyer As Boolean = False
 
@@ -268,6 +268,7 @@ Public Class FRMProduits
                         LVProduits.SelectedItems(0).SubItems(i).Text = li.SubItems(i).Text
                     End If
                 Next
+                mAModifieSansEnvoyer = True
 
             Else
                 Dim p As Ralsaro.XMLD.iMinilog.Produits = New Ralsaro.XMLD.iMinilog.Produits()

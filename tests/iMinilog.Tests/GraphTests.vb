@@ -86,6 +86,14 @@ Public Class GraphTests
             Assert.Equal(xmin.AddMinutes(10), lg.X_Min)
             lg.Annuller_Action(5)
             Assert.Equal(xmin, lg.X_Min)
+            ' The live refit takes the visible points with a 10 % margin, and keeps the value scale
+            ' when no point is in the date window.
+            lg.VoirTousLesPointsEnVisu(10, False, 10)
+            Dim refit = {lg.Y_Min, lg.Y_Max}
+            Assert.Equal({-4.0F, 44.0F}, refit)
+            lg.Definir_Echelle_X(xmax.AddHours(1), xmax.AddHours(2), False)
+            lg.VoirTousLesPointsEnVisu(10, False, 10)
+            Assert.Equal(refit, {lg.Y_Min, lg.Y_Max})
         End Using
     End Sub
 

@@ -130,7 +130,7 @@ Public Class ParametresTests
 
     ' The products window on the stand-in device: a product added with the automatic code, the list
     ' exported to CSV (";", UTF-8 with a BOM) and imported back in the program's own format, then
-    ' the whole list sent to the device while a filter hides a row; an unsent change asks before closing.
+    ' the whole list sent to the device while a filter hides a row; an unsent change (a removal, a rename) asks before closing.
     <Fact>
     Public Sub Produits_AjoutExportImportEtEnvoiDeTouteLaListe()
         Dim im As New Ralsaro.XMLD.iMinilog.iMinilide(mAdresse, 2)
@@ -161,6 +161,16 @@ Public Class ParametresTests
             f.Close()
             Assert.Equal(2, messages.Count)
             Assert.False(f.Visible)
+            ' A rename alone asks too.
+            Using g = Fenetre("FRMProduits", im)
+                g.Show()
+                Controle(Of ListView)(g, "LVProduits").Items(1).Selected = True
+                Controle(Of TextBox)(g, "TBNom").Text = "Crème caramel"
+                Controle(Of Button)(g, "BTNEnregistrer").PerformClick()
+                Assert.Equal({"P01|Gratin & légumes", "0001|Crème caramel"}, Lignes(g))
+                g.Close()
+                Assert.Equal(3, messages.Count)
+            End Using
         End Using
     End Sub
 
