@@ -23,7 +23,6 @@ Partial Public Class FRMCycles
     Private mDateDebut As DateTime = Now.Date.AddDays(-1)
     Private mDateFin As DateTime = Now.Date
     Private mLesCycles As List(Of Ralsaro.iMinilog.Cycle)
-    Private mMenuContextuel As ContextMenuStrip
 #End Region
 
     Public Event DemandeChargementGraph(ByVal sender As Object, ByVal e As Constantes.DemandeChargementGraphAvecCycleEventArgs)
@@ -661,11 +660,8 @@ Partial Public Class FRMCycles
     Private Sub LVCycles_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LVCycles.MouseDown
         Try
             If (e.Button = Windows.Forms.MouseButtons.Right) Then
-                If Not Me.mMenuContextuel Is Nothing Then
-                    Me.mMenuContextuel.Dispose()
-                End If
                 Dim contextual_menu As New ContextMenuStrip
-                Me.mMenuContextuel = contextual_menu
+                AddHandler contextual_menu.Closed, AddressOf MenuContextuel_Closed
                 contextual_menu.ShowImageMargin = True
                 Dim contextual_menu_item As ToolStripItem
 
@@ -690,6 +686,8 @@ Partial Public Class FRMCycles
                             contextual_menu.Show(e.Location)
                         End If
                     End If
+                Else
+                    contextual_menu.Dispose()
                 End If
 
             End If
